@@ -1,0 +1,126 @@
+''' <summary>
+''' Department picker over mst_Section; the caller reads yameta and selectedSectionID after the
+''' dialog closes.
+''' </summary>
+Public Class frmSelectSection
+
+    Public yameta As Boolean
+    Public selectedSectionID As Integer
+
+    ''' <summary>
+    ''' 一覧表示欄に項目セットするルーチン
+    ''' </summary>
+    ''' <param name="toLst">表示先リストボックス</param>
+    ''' <param name="motoTable">データ元テーブル名</param>
+    ''' <param name="strField">表示</param>
+    ''' <param name="IDField">キー項目名</param>
+    ''' <param name="Hyoujijun">ソートオーダーの有無</param>
+    ''' <param name="Subete">全てorなし追加の有無</param>
+    ''' <param name="subeteType">追加可能な種類</param>
+    ''' <param name="Sonota">その他条件</param>
+    ''' <param name="matchID">初期選択値</param>
+    Private Sub listSet(ByVal toLst As System.Windows.Forms.ListBox, ByVal motoTable As String, ByVal strField As String, ByVal IDField As String, ByVal Hyoujijun As Boolean, ByVal Subete As Boolean, ByVal subeteType As Integer, ByVal Sonota As String, ByVal matchID As Integer)
+        Dim cn As Object
+        Dim dr As Object
+        Dim str As String
+        Dim cm As Object
+
+        ' Sonota is raw SQL condition text, and an empty string adds no WHERE. Hyoujijun True
+        ' needs a sortOrder column in the table.
+        str = "SELECT * FROM " & motoTable
+
+        If Sonota <> "" Then
+            str &= " WHERE " & Sonota
+        End If
+        If Hyoujijun = True Then
+            str &= " ORDER BY sortOrder;"
+        Else
+            str &= ";"
+        End If
+
+        ' DBType 0 is SQLite, 1 is Access and anything else is SQL Server; the command switch
+        ' below must use the same mapping.
+        Select Case DBType
+            Case 0 'SQLite
+                cn = New SQLite.SQLiteConnection
+            Case 1 'Access
+                cn = New System.Data.OleDb.OleDbConnection
+            Case Else 'SQLServer
+                cn = New System.Data.SqlClient.SqlConnection
+        End Select
+
+        cn.ConnectionString = pbl_strConnectionString
+        cn.Open()
+
+        Select Case DBType
+            Case 0 'SQLite
+                cm = New SQLite.SQLiteCommand(str, cn)
+            Case 1 'Access
+                cm = New System.Data.OleDb.OleDbCommand(str, cn)
+            Case Else 'SQLServer
+                cm = New System.Data.SqlClient.SqlCommand(str, cn)
+        End Select
+
+        dr = cm.ExecuteReader()
+
+        toLst.Items.Clear()
+
+        ' The extra item has ID 0; a subeteType outside 0 to 2 adds no item.
+        If Subete = True Then
+            Select Case subeteType
+                Case 0
+                    toLst.Items.Add(New MyList("なし", 0, ""))
+                Case 1
+                    toLst.Items.Add(New MyList("全て", 0, ""))
+                Case 2
+                    toLst.Items.Add(New MyList("選択して下さい", 0, ""))
+            End Select
+        End If
+
+        If dr.hasrows = True Then
+            Do While dr.Read()
+                toLst.Items.Add(New MyList(dr.Item(strField).ToString, CInt(dr.Item(IDField).ToString), ""))
+                ' With several matching rows, the last one stays selected.
+                If dr.Item(IDField) = matchID Then
+                    toLst.SelectedIndex = toLst.Items.Count - 1
+                End If
+            Loop
+        End If
+
+        dr.Close()
+        cn.Close()
+
+        '個別設定
+        If matchID = 0 Then
+            ' matchID 0 means no initial choice, so this undoes any match on a row with ID 0.
+            toLst.SelectedIndex = -1
+        End If
+
+    End Sub
+
+    Private Sub frmSelectSection_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Call listSet(lstSection, "mst_Section", "SectionName", "SectionID", True, False, 1, "", 0)
+        ' An empty table leaves nothing selected, so OK shows the message.
+        If lstSection.Items.Count > 0 Then
+            lstSection.SelectedIndex = 0
+        End If
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        yameta = True
+        Me.Close()
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If lstSection.SelectedIndex < 0 Then
+            MsgBox("部署が選択されていません")
+            Exit Sub
+        End If
+
+        yameta = False
+
+        ' Val turns non-numeric itemdata into 0 instead of throwing.
+        selectedSectionID = CInt(Val(lstSection.SelectedItem.itemdata))
+        Me.Close()
+    End Sub
+End Class
