@@ -57,9 +57,9 @@ Partial Public Class Main
         End If
 
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cn = New SQLiteConnection
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cn = New OleDbConnection
             Case Else
                 cn = New SqlConnection
@@ -70,9 +70,9 @@ Partial Public Class Main
         '**
         sql = "SELECT SectionID, StaffID, InChildID FROM mst_Staff"
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -83,9 +83,9 @@ Partial Public Class Main
         '**
         sql = "SELECT SectionID, ClassifyID, InChildID FROM mst_Classify"
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -96,9 +96,9 @@ Partial Public Class Main
         '**
         sql = "SELECT SectionID, WorkPatID, InChildID FROM mst_WorkPat"
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -109,9 +109,9 @@ Partial Public Class Main
         '**
         sql = "SELECT SalaryItemID FROM mst_SalaryItem"
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -123,9 +123,9 @@ Partial Public Class Main
         sql += " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_SalaryForItem.StaffID"
         sql += " WHERE mst_Staff.SectionID = " & importSectionID.ToString()
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -137,9 +137,9 @@ Partial Public Class Main
         sql = "SELECT holyday FROM data_Holyday WHERE SectionID = " & importSectionID.ToString()
         sql += " AND holyday >= '" & judgeDay.ToString("yyyyMMdd") & "'"
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -154,9 +154,9 @@ Partial Public Class Main
         sql += " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_ReciptSaraly.StaffID"
         sql += " WHERE mst_Staff.SectionID = " & importSectionID.ToString()
         Select Case DBType
-            Case DBKinds.SQLite
+            Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case DBKinds.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 cmd = New SqlDataAdapter(sql, pbl_strConnectionString)
@@ -164,7 +164,7 @@ Partial Public Class Main
         dtReciptSalary = New DataSet
         cmd.Fill(dtReciptSalary)
 
-        If DBType = DBKinds.SQLite Then
+        If DBType = DBTypes.SQLite Then
             tr = cn.BeginTransaction
         End If
 
@@ -199,9 +199,9 @@ Partial Public Class Main
                         'すべて消す
                         strSQL = "DELETE FROM data_SectionDate WHERE SectionID = " & importSectionID.ToString()
                         Select Case DBType
-                            Case DBKinds.SQLite
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                            Case DBKinds.OLEDB
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                             Case Else
                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -212,9 +212,9 @@ Partial Public Class Main
                         strSQL = "DELETE FROM data_TimeBand WHERE SectionID = " & importSectionID.ToString()
                         strSQL += " OR StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString() & ")"
                         Select Case DBType
-                            Case DBKinds.SQLite
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                            Case DBKinds.OLEDB
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                             Case Else
                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -224,9 +224,9 @@ Partial Public Class Main
                         'すべて消す
                         strSQL = "DELETE FROM data_AutoBalance WHERE SectionID = " & importSectionID.ToString()
                         Select Case DBType
-                            Case DBKinds.SQLite
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                            Case DBKinds.OLEDB
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                             Case Else
                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -236,9 +236,9 @@ Partial Public Class Main
                         'すべて消す
                         strSQL = "DELETE FROM data_Salary WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString() & ")"
                         Select Case DBType
-                            Case DBKinds.SQLite
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                            Case DBKinds.OLEDB
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                             Case Else
                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -248,15 +248,15 @@ Partial Public Class Main
                         'すべて消す
                         strSQL = "DELETE FROM data_RecordTime WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString() & ")"
                         Select Case DBType
-                            Case DBKinds.SQLServer
+                            Case DBTypes.SQLServer
                                 sql += " AND recordTime >= '" & judgeDay.ToString() & "'"
                             Case Else
                                 sql += " AND recordTime >=" & judgeDay.ToOADate.ToString()
                         End Select
                         Select Case DBType
-                            Case DBKinds.SQLite
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                            Case DBKinds.OLEDB
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                             Case Else
                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -266,15 +266,15 @@ Partial Public Class Main
                         'すべて消す
                         strSQL = "DELETE FROM data_Schedule WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString() & ")"
                         Select Case DBType
-                            Case DBKinds.SQLServer
+                            Case DBTypes.SQLServer
                                 sql += " AND entryDate >= '" & judgeDay.ToString() & "'"
                             Case Else
                                 sql += " AND entryDate >=" & judgeDay.ToOADate.ToString()
                         End Select
                         Select Case DBType
-                            Case DBKinds.SQLite
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                            Case DBKinds.OLEDB
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                             Case Else
                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -325,7 +325,7 @@ Partial Public Class Main
                                 strSQL = "UPDATE mst_Section "
                                 strSQL &= " SET InChildID = " & bindValue(prms, dtIndata.Rows(j)("SectionID"))
                                 strSQL &= ", LoginID = " & bindValue(prms, dtIndata.Rows(j)("LoginID").ToString())
-                                If DBType = DBKinds.OLEDB Then
+                                If DBType = DBTypes.Access Then
                                     strSQL &= ", dbname_PassWord = " & bindValue(prms, dtIndata.Rows(j)("PassWord").ToString())
                                 Else
                                     strSQL &= ", PassWord = " & bindValue(prms, dtIndata.Rows(j)("PassWord").ToString())
@@ -355,9 +355,9 @@ Partial Public Class Main
                                 strSQL += " WHERE SectionID = " & importSectionID.ToString()
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -382,19 +382,19 @@ Partial Public Class Main
 
                                 intNewID += 1
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         strSQL = "INSERT INTO mst_Staff (SectionID, StaffID, InChildID) VALUES (" & importSectionID.ToString() & "," & intNewID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("StaffID")) & ") "
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         strSQL = "INSERT INTO mst_Staff (SectionID, InChildID) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("StaffID")) & ") "
                                     Case Else
                                         strSQL = "INSERT INTO mst_Staff (SectionID, InChildID) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("StaffID")) & ") SELECT @StaffID=SCOPE_IDENTITY();"
                                 End Select
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
                                         applyValues(cmd, prms)
                                         cmd.ExecuteNonQuery()
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                         applyValues(cmd, prms)
                                         cmd.ExecuteNonQuery()
@@ -426,9 +426,9 @@ Partial Public Class Main
                                 strSQL += " VALUES (" & importSectionID.ToString() & "," & intNewID.ToString() & "," & Now.ToOADate & ");"
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -448,7 +448,7 @@ Partial Public Class Main
                             strSQL &= ", StaffName = " & bindValue(prms, dtIndata.Rows(j)("StaffName").ToString())
                             strSQL &= ", StaffNameKana = " & bindValue(prms, dtIndata.Rows(j)("StaffNameKana").ToString())
                             strSQL &= ", LoginID = " & bindValue(prms, dtIndata.Rows(j)("LoginID").ToString())
-                            If DBType = DBKinds.OLEDB Then
+                            If DBType = DBTypes.Access Then
                                 strSQL &= ", dbname_PassWord = " & bindValue(prms, dtIndata.Rows(j)("PassWord").ToString())
                             Else
                                 strSQL &= ", PassWord = " & bindValue(prms, dtIndata.Rows(j)("PassWord").ToString())
@@ -486,7 +486,7 @@ Partial Public Class Main
                             strSQL &= ", sex = " & bindValue(prms, dtIndata.Rows(j)("sex"))
                             strSQL &= ", eto = " & bindValue(prms, dtIndata.Rows(j)("eto"))
                             strSQL &= ", Email = " & bindValue(prms, dtIndata.Rows(j)("Email").ToString())
-                            If DBType = DBKinds.OLEDB Then
+                            If DBType = DBTypes.Access Then
                                 strSQL &= ", dbname_memo = " & bindValue(prms, dtIndata.Rows(j)("memo").ToString())
                             Else
                                 strSQL &= ", memo = " & bindValue(prms, dtIndata.Rows(j)("memo").ToString())
@@ -502,9 +502,9 @@ Partial Public Class Main
                             strSQL += " WHERE StaffID = " & intChildCode.ToString()
 
                             Select Case DBType
-                                Case DBKinds.SQLite
+                                Case DBTypes.SQLite
                                     cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                Case DBKinds.OLEDB
+                                Case DBTypes.Access
                                     cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                 Case Else
                                     cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -529,19 +529,19 @@ Partial Public Class Main
 
                                     intNewID += 1
                                     Select Case DBType
-                                        Case DBKinds.SQLite
+                                        Case DBTypes.SQLite
                                             strSQL = "INSERT INTO mst_Classify (SectionID, ClassifyID, InChildID) VALUES (" & importSectionID.ToString() & "," & intNewID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("ClassifyID")) & ") "
-                                        Case DBKinds.OLEDB
+                                        Case DBTypes.Access
                                             strSQL = "INSERT INTO mst_Classify (SectionID, InChildID) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("ClassifyID")) & ");"
                                         Case Else
                                             strSQL = "INSERT INTO mst_Classify (SectionID, InChildID) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("ClassifyID")) & ") SELECT @ClassifyID=SCOPE_IDENTITY();"
                                     End Select
                                     Select Case DBType
-                                        Case DBKinds.SQLite
+                                        Case DBTypes.SQLite
                                             cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
                                             applyValues(cmd, prms)
                                             cmd.ExecuteNonQuery()
-                                        Case DBKinds.OLEDB
+                                        Case DBTypes.Access
                                             cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                             applyValues(cmd, prms)
                                             cmd.ExecuteNonQuery()
@@ -579,9 +579,9 @@ Partial Public Class Main
                                 strSQL += " WHERE ClassifyID = " & intChildCode.ToString()
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -607,19 +607,19 @@ Partial Public Class Main
 
                                     intNewID += 1
                                     Select Case DBType
-                                        Case DBKinds.SQLite
+                                        Case DBTypes.SQLite
                                             strSQL = "INSERT INTO mst_WorkPat (SectionID, WorkPatID, InChildID) VALUES (" & importSectionID.ToString() & "," & intNewID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("WorkPatID")) & ") "
-                                        Case DBKinds.OLEDB
+                                        Case DBTypes.Access
                                             strSQL = "INSERT INTO mst_WorkPat (SectionID, InChildID) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("WorkPatID")) & ");"
                                         Case Else
                                             strSQL = "INSERT INTO mst_WorkPat (SectionID, InChildID) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("WorkPatID")) & ") SELECT @WorkPatID=SCOPE_IDENTITY();"
                                     End Select
                                     Select Case DBType
-                                        Case DBKinds.SQLite
+                                        Case DBTypes.SQLite
                                             cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
                                             applyValues(cmd, prms)
                                             cmd.ExecuteNonQuery()
-                                        Case DBKinds.OLEDB
+                                        Case DBTypes.Access
                                             cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                             applyValues(cmd, prms)
                                             cmd.ExecuteNonQuery()
@@ -661,9 +661,9 @@ Partial Public Class Main
                                 strSQL += " WHERE WorkPatID = " & intChildCode.ToString()
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -675,9 +675,9 @@ Partial Public Class Main
                             If flgOwner = True Then
                                 strSQL = "INSERT INTO data_SectionDate (SectionID, CloseDay, SaralyDay) VALUES (" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("CloseDay")) & "," & bindValue(prms, dtIndata.Rows(j)("SaralyDay")) & ");"
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -712,9 +712,9 @@ Partial Public Class Main
                                 strSQL += ");"
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -727,9 +727,9 @@ Partial Public Class Main
                             If flgOwner = True Then
                                 strSQL = "INSERT INTO data_AutoBalance (SectionID, judgeMinute, balanceMinute) VALUES(" & importSectionID.ToString() & "," & bindValue(prms, dtIndata.Rows(j)("judgeMinute")) & "," & bindValue(prms, dtIndata.Rows(j)("balanceMinute")) & ");"
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -746,9 +746,9 @@ Partial Public Class Main
                                 strSQL &= drWork(0)("StaffID")
                                 strSQL &= "," & bindValue(prms, dtIndata.Rows(j)("appDate").ToString()) & "," & bindValue(prms, dtIndata.Rows(j)("salary")) & ");"
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -776,7 +776,7 @@ Partial Public Class Main
                                             strSQL &= ", forBaseFlg = " & bindValue(prms, dtIndata.Rows(j)("forBaseFlg"))
                                             strSQL += " WHERE StaffID = " & StaffID.ToString & _
                                                                  " AND SalaryItemID = " & SalaryItemID.ToString()
-                                            If DBType = DBKinds.OLEDB Then
+                                            If DBType = DBTypes.Access Then
                                                 strSQL &= " AND appDate = " & bindValue(prms, dtIndata.Rows(j)("appDate")) & ";"
                                             Else
                                                 strSQL &= " AND appDate = " & bindValue(prms, dtIndata.Rows(j)("appDate").ToString()) & ";"
@@ -794,9 +794,9 @@ Partial Public Class Main
                                             dtSalaryForItem.Tables(0).Rows.Add(tmpRow)
                                         End If
                                         Select Case DBType
-                                            Case DBKinds.SQLite
+                                            Case DBTypes.SQLite
                                                 cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                            Case DBKinds.OLEDB
+                                            Case DBTypes.Access
                                                 cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                             Case Else
                                                 cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -818,9 +818,9 @@ Partial Public Class Main
                                 End If
                                 If strSQL <> "" Then
                                     Select Case DBType
-                                        Case DBKinds.SQLite
+                                        Case DBTypes.SQLite
                                             cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                        Case DBKinds.OLEDB
+                                        Case DBTypes.Access
                                             cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                         Case Else
                                             cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -855,7 +855,7 @@ Partial Public Class Main
                                     strSQL &= ", totalHours = " & bindValue(prms, dtIndata.Rows(j)("totalHours"))
                                     strSQL &= ", totalKyukei = " & bindValue(prms, dtIndata.Rows(j)("totalKyukei"))
                                     strSQL += " WHERE StaffID = " & StaffID.ToString()
-                                    If DBType = DBKinds.OLEDB Then
+                                    If DBType = DBTypes.Access Then
                                         strSQL &= " AND SaralyCloseDate = " & bindValue(prms, dtIndata.Rows(j)("SaralyCloseDate")) & ";"
                                     Else
                                         strSQL &= " AND SaralyCloseDate = " & bindValue(prms, dtIndata.Rows(j)("SaralyCloseDate").ToString()) & ";"
@@ -898,9 +898,9 @@ Partial Public Class Main
                                     dtReciptSalary.Tables(0).Rows.Add(tmpRow)
                                 End If
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -932,9 +932,9 @@ Partial Public Class Main
                                 strSQL += ");"
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -965,9 +965,9 @@ Partial Public Class Main
                                 strSQL += ");"
 
                                 Select Case DBType
-                                    Case DBKinds.SQLite
+                                    Case DBTypes.SQLite
                                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                                    Case DBKinds.OLEDB
+                                    Case DBTypes.Access
                                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                                     Case Else
                                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -986,7 +986,7 @@ Partial Public Class Main
                 strSQL = "INSERT INTO data_SalaryForItem (StaffID,forBaseFlg,appDate,SalaryItemID) "
                 strSQL += " SELECT " & intNewID.ToString()
                 strSQL += ",1"
-                If DBType = DBKinds.SQLServer Then
+                If DBType = DBTypes.SQLServer Then
                     strSQL += ",'1900/01/01'"
                 Else
                     strSQL += ",0"
@@ -996,9 +996,9 @@ Partial Public Class Main
                 strSQL += "  WHERE flgDelete = 0"
                 strSQL += "  AND SalaryItemID NOT IN (SELECT SalaryItemID FROM data_SalaryForItem WHERE StaffID = " & intNewID.ToString() & ")"
                 Select Case DBType
-                    Case DBKinds.SQLite
+                    Case DBTypes.SQLite
                         cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                    Case DBKinds.OLEDB
+                    Case DBTypes.Access
                         cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                     Case Else
                         cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -1010,9 +1010,9 @@ Partial Public Class Main
                 If IsDBNull(dtHoliday.Tables(0).Rows(saf)("あり")) = True Then
                     strSQL = "DELETE FROM data_Holyday WHERE holyday = '" & dtHoliday.Tables(0).Rows(saf)("holyday") & "'"
                     Select Case DBType
-                        Case DBKinds.SQLite
+                        Case DBTypes.SQLite
                             cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))
-                        Case DBKinds.OLEDB
+                        Case DBTypes.Access
                             cmd = New OleDbCommand(strSQL, CType(cn, OleDbConnection))
                         Case Else
                             cmd = New SqlCommand(strSQL, CType(cn, SqlConnection))
@@ -1021,7 +1021,7 @@ Partial Public Class Main
                 End If
             Next
 
-            If DBType = DBKinds.SQLite Then
+            If DBType = DBTypes.SQLite Then
                 tr.Commit()
             End If
             cn.Close()
@@ -1032,7 +1032,7 @@ Partial Public Class Main
         Catch exp As Exception
 
             getChildDataFromParent = False
-            If DBType = DBKinds.SQLite Then
+            If DBType = DBTypes.SQLite Then
                 tr.Rollback()
             End If
             frmP.Close()
@@ -1042,7 +1042,7 @@ Partial Public Class Main
 
     Private Function bindValue(ByVal prms As List(Of Object), ByVal value As Object) As String
         prms.Add(value)
-        If DBType = DBKinds.OLEDB Then
+        If DBType = DBTypes.Access Then
             Return "?"
         End If
         Return "@p" & (prms.Count - 1).ToString()

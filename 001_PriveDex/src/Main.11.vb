@@ -1311,11 +1311,6 @@ Partial Public Class Main
 
     End Function
 
-    Private Function bindValue(ByVal prm As System.Collections.Generic.List(Of Object), ByVal value As Object) As String
-        prm.Add(value)
-        Return "@p" & (prm.Count - 1).ToString
-    End Function
-
     Private Sub addBoundValues(ByVal cm As Object, ByVal prm As System.Collections.Generic.List(Of Object))
         For n As Integer = 0 To prm.Count - 1
             Select Case DBType

@@ -81,9 +81,9 @@ Partial Public Class Main
 
         Dim objcn2 As Object
         Select Case DBType
-            Case mdlConst.DB_TYPE.SQLITE_
+            Case DBTypes.SQLite
                 objcn2 = New SQLite.SQLiteConnection
-            Case mdlConst.DB_TYPE.ACCESS_
+            Case DBTypes.Access
                 objcn2 = New OleDb.OleDbConnection
             Case Else
                 objcn2 = New SqlClient.SqlConnection
@@ -95,9 +95,9 @@ Partial Public Class Main
 
             Dim objCom As Object
             Select Case DBType
-                Case mdlConst.DB_TYPE.SQLITE_
+                Case DBTypes.SQLite
                     objCom = New SQLite.SQLiteCommand(sql, objcn2)
-                Case mdlConst.DB_TYPE.ACCESS_
+                Case DBTypes.Access
                     objCom = New OleDb.OleDbCommand(sql, objcn2)
                 Case Else
                     objCom = New SqlClient.SqlCommand(sql, objcn2)
@@ -118,7 +118,7 @@ Partial Public Class Main
         Dim rs As Object
         Dim sql, tstr As String
         tstr = ""
-        If DBType = mdlConst.DB_TYPE.SQLITE_ Then '古いタイプのデータベースの場合
+        If DBType = DBTypes.SQLite Then '古いタイプのデータベースの場合
             sql = "SELECT recordType, recordTime FROM data_RecordTime"
             sql = sql & " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
             sql = sql & " AND flgDelete = 0"
@@ -132,9 +132,9 @@ Partial Public Class Main
 
         Dim objcn2 As Object
         Select Case DBType
-            Case mdlConst.DB_TYPE.SQLITE_
+            Case DBTypes.SQLite
                 objcn2 = New SQLite.SQLiteConnection
-            Case mdlConst.DB_TYPE.ACCESS_
+            Case DBTypes.Access
                 objcn2 = New OleDb.OleDbConnection
             Case Else
                 objcn2 = New SqlClient.SqlConnection
@@ -146,9 +146,9 @@ Partial Public Class Main
 
             Dim objCom As Object
             Select Case DBType
-                Case mdlConst.DB_TYPE.SQLITE_
+                Case DBTypes.SQLite
                     objCom = New SQLite.SQLiteCommand(sql, objcn2)
-                Case mdlConst.DB_TYPE.ACCESS_
+                Case DBTypes.Access
                     objCom = New OleDb.OleDbCommand(sql, objcn2)
                 Case Else
                     objCom = New SqlClient.SqlCommand(sql, objcn2)
@@ -194,7 +194,7 @@ Partial Public Class Main
         frm.truePass = ""
 
         'ユーザー個人のパスワードを確認
-        If DBType = mdlConst.DB_TYPE.ACCESS_ Then
+        If DBType = DBTypes.Access Then
             ' Access reads the password from column dbname_PassWord and the other types read it
             ' from PassWord. The reader below must use the same name.
             sql = "SELECT dbname_PassWord FROM mst_Staff "
@@ -206,9 +206,9 @@ Partial Public Class Main
 
         Dim objcn2 As Object
         Select Case DBType
-            Case mdlConst.DB_TYPE.SQLITE_
+            Case DBTypes.SQLite
                 objcn2 = New SQLite.SQLiteConnection
-            Case mdlConst.DB_TYPE.ACCESS_
+            Case DBTypes.Access
                 objcn2 = New OleDb.OleDbConnection
             Case Else
                 objcn2 = New SqlClient.SqlConnection
@@ -219,9 +219,9 @@ Partial Public Class Main
 
             Dim objCom As Object
             Select Case DBType
-                Case mdlConst.DB_TYPE.SQLITE_
+                Case DBTypes.SQLite
                     objCom = New SQLite.SQLiteCommand(sql, objcn2)
-                Case mdlConst.DB_TYPE.ACCESS_
+                Case DBTypes.Access
                     objCom = New OleDb.OleDbCommand(sql, objcn2)
                 Case Else
                     objCom = New SqlClient.SqlCommand(sql, objcn2)
@@ -230,7 +230,7 @@ Partial Public Class Main
             rs = objCom.ExecuteReader
             ' If no mst_Staff row matches, truePass stays empty.
             If rs.read Then
-                If DBType = mdlConst.DB_TYPE.ACCESS_ Then
+                If DBType = DBTypes.Access Then
                     frm.truePass = rs.item("dbname_PassWord")
                 Else
                     frm.truePass = rs.item("PassWord")
@@ -281,7 +281,7 @@ Partial Public Class Main
     Private Sub btnGetOldData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetOldData.Click
         ' The import routines open SQLiteConnection directly, so the import is refused for any
         ' other database type.
-        If DBType > mdlConst.DB_TYPE.SQLITE_ Then
+        If DBType > DBTypes.SQLite Then
             MsgBox("この処理はデータベースにSQLiteを指定して行ってください")
             Exit Sub
         End If

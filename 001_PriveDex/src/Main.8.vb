@@ -62,7 +62,7 @@ Partial Public Class Main
                 '''''''''''''''''''''
                 'テーブル一覧取得
                 '''''''''''''''''''''
-                If DBType = DBKind.xls Then
+                If DBType = DBTypes.Access Then
                     objCon = New OleDbConnection
                     objCon.ConnectionString = pbl_strConnectionString
                     objCon.open()
@@ -116,7 +116,7 @@ Partial Public Class Main
                     objCon.close()
                 Else
                     Dim strSQL As String
-                    If DBType = DBKind.SQLExpress Then
+                    If DBType = DBTypes.SQLServer Then
                         ' sysobjects lists every object type, not only tables. Only names passing
                         ' the filter below are kept.
                         strSQL = " SELECT NAME "
@@ -128,9 +128,9 @@ Partial Public Class Main
 
                     '-- 既存テーブルを列挙する
                     Select Case DBType
-                        Case DBKind.SQLite
+                        Case DBTypes.SQLite
                             objCon = New SQLiteConnection()
-                        Case DBKind.xls
+                        Case DBTypes.Access
                             objCon = New OleDbConnection()
                         Case Else
                             objCon = New SqlConnection()
@@ -139,9 +139,9 @@ Partial Public Class Main
                     objCon.Open()
 
                     Select Case DBType
-                        Case DBKind.SQLite
+                        Case DBTypes.SQLite
                             objCmd = New SQLiteCommand(strSQL, objCon)
-                        Case DBKind.xls
+                        Case DBTypes.Access
                             objCmd = New OleDbCommand(strSQL, objCon)
                         Case Else
                             objCmd = New SqlCommand(strSQL, objCon)
@@ -253,7 +253,7 @@ Partial Public Class Main
                         strSQL = strSQL & " AND (forBaseFlg = 1 "
                         strSQL = strSQL & " OR "
                         Select Case DBType
-                            Case DBKind.SQLExpress
+                            Case DBTypes.SQLServer
                                 ' SQL Server compares against the date as text. The other
                                 ' databases compare against the OLE Automation day number, a
                                 ' Double counting days from 1899-12-30 (midnight gives a whole
@@ -278,7 +278,7 @@ Partial Public Class Main
                         strSQL = strSQL & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_RecordTime.StaffID"
                         strSQL = strSQL & " WHERE mst_Staff.SectionID = " & intSectionID.ToString
                         Select Case DBType
-                            Case DBKind.SQLExpress
+                            Case DBTypes.SQLServer
                                 strSQL = strSQL & " AND data_RecordTime.recordDate >= '" & dtAppDate.ToString & "'"
                             Case Else
                                 strSQL = strSQL & " AND data_RecordTime.recordDate >=" & dtAppDate.ToOADate.ToString
@@ -290,7 +290,7 @@ Partial Public Class Main
                         strSQL = strSQL & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_Schedule.StaffID"
                         strSQL = strSQL & " WHERE mst_Staff.SectionID = " & intSectionID.ToString
                         Select Case DBType
-                            Case DBKind.SQLExpress
+                            Case DBTypes.SQLServer
                                 strSQL = strSQL & " AND data_Schedule.entryDate >= '" & dtAppDate.ToString & "'"
                             Case Else
                                 strSQL = strSQL & " AND data_Schedule.entryDate >=" & dtAppDate.ToOADate.ToString
@@ -302,7 +302,7 @@ Partial Public Class Main
                         strSQL = strSQL & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_ReciptSaraly.StaffID"
                         strSQL = strSQL & " WHERE mst_Staff.SectionID = " & intSectionID.ToString
                         Select Case DBType
-                            Case DBKind.SQLExpress
+                            Case DBTypes.SQLServer
                                 strSQL = strSQL & " AND SaralyCloseDate >= '" & dtAppDate.ToString & "'"
                             Case Else
                                 strSQL = strSQL & " AND SaralyCloseDate >=" & dtAppDate.ToOADate.ToString
@@ -324,11 +324,11 @@ Partial Public Class Main
 
 
                     Select Case DBType
-                        Case DBKind.SQLite
+                        Case DBTypes.SQLite
                             ' The adapter opens and closes its own connection from the connection
                             ' string.
                             objDa = New SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-                        Case DBKind.xls
+                        Case DBTypes.Access
                             objDa = New OleDbDataAdapter(strSQL, pbl_strConnectionString)
                         Case Else
                             objDa = New SqlDataAdapter(strSQL, pbl_strConnectionString)

@@ -91,7 +91,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objConn = New SQLite.SQLiteConnection
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objConn = New OleDb.OleDbConnection
             Case Else
                 objConn = New SqlClient.SqlConnection
@@ -103,7 +103,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -124,7 +124,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -137,7 +137,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -155,7 +155,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -168,7 +168,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -186,7 +186,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -199,7 +199,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -217,7 +217,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -230,7 +230,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -248,7 +248,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -261,7 +261,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -279,7 +279,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -292,7 +292,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -310,7 +310,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -323,7 +323,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -341,7 +341,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -354,7 +354,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -372,7 +372,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -385,7 +385,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 objCmd = New SQLite.SQLiteCommand(strSQL, objConn)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 objCmd = New OleDb.OleDbCommand(strSQL, objConn)
             Case Else
                 objCmd = New SqlClient.SqlCommand(strSQL, objConn)
@@ -407,7 +407,7 @@ Public Class SetUp
             Select Case DBType
                 Case DBTypes.SQLite
                     objCmd = New SQLite.SQLiteCommand(sqlCommand, objConn)
-                Case DBTypes.MDB
+                Case DBTypes.Access
                     objCmd = New OleDb.OleDbCommand(sqlCommand, objConn)
                 Case Else
                     objCmd = New SqlClient.SqlCommand(sqlCommand, objConn)
@@ -469,7 +469,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 cmdConn = New SQLite.SQLiteConnection
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 cmdConn = New OleDb.OleDbConnection
             Case Else
                 cmdConn = New SqlClient.SqlConnection
@@ -504,7 +504,7 @@ Public Class SetUp
                 Select Case DBType
                     Case DBTypes.SQLite
                         cmdButten = New SQLite.SQLiteCommand(cmdSet(i), cmdConn)
-                    Case DBTypes.MDB
+                    Case DBTypes.Access
                         cmdButten = New OleDb.OleDbCommand(cmdSet(i), cmdConn)
                     Case Else
                         cmdButten = New SqlClient.SqlCommand(cmdSet(i), cmdConn)
@@ -626,7 +626,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 connection = New SQLite.SQLiteConnection
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 connection = New OleDb.OleDbConnection
             Case Else
                 connection = New SqlClient.SqlConnection
@@ -637,7 +637,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 deleteObj = New SQLite.SQLiteCommand(sqlCmd, connection)
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 deleteObj = New OleDb.OleDbCommand(sqlCmd, connection)
             Case Else
                 deleteObj = New SqlClient.SqlCommand(sqlCmd, connection)
@@ -756,7 +756,7 @@ Public Class SetUp
         Select Case DBType
             Case DBTypes.SQLite
                 pbl_strConnectionString = "Data Source=bssift.db"
-            Case DBTypes.MDB
+            Case DBTypes.Access
                 If System.IO.File.Exists(pbl_strAppPath + "\shiftdb.mdb") = False Then
                     MsgBox("MDBのファイルが存在しません。インターネットに接続できる環境でソフトを起動していただくと、ファイルが自動的にダウンロードされます。その後でデータベースタイプをMDBにご変更ください。")
                     ' When the MDB file is missing, the switch falls back to SQLite and saves

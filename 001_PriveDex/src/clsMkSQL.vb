@@ -24,9 +24,9 @@ Public Class clsMkSQL
         Dim wCon As Object
         Try
             Select Case DBType
-                Case mdlStd.DBtypeList.SQLite
+                Case DBTypes.SQLite
                     wCon = New SQLite.SQLiteConnection(pbl_strConnectionString)
-                Case mdlStd.DBtypeList.Access
+                Case DBTypes.Access
                     wCon = New OleDb.OleDbConnection()
                     wCon.ConnectionString = pbl_strConnectionString
                 Case Else
@@ -134,9 +134,9 @@ Public Class clsMkSQL
         Dim wCon As Object
         TblCheck = False
         Select Case DBType
-            Case mdlStd.DBtypeList.SQLite
+            Case DBTypes.SQLite
                 wCon = New SQLite.SQLiteConnection(pbl_strConnectionString)
-            Case mdlStd.DBtypeList.Access
+            Case DBTypes.Access
                 wCon = New OleDb.OleDbConnection()
                 wCon.ConnectionString = pbl_strConnectionString
             Case Else
@@ -155,7 +155,7 @@ Public Class clsMkSQL
             ' data_StaffSection read mst_Staff, and the column upgrades alter tables created
             ' earlier. New steps that depend on a table must come after its CREATE.
             Select Case DBType
-                Case mdlStd.DBtypeList.SQLite
+                Case DBTypes.SQLite
 
                     Dim dtr As SQLiteDataReader
                     ' Existence probe: the select throws when ZipCode is missing, and the Catch
@@ -896,7 +896,7 @@ Public Class clsMkSQL
 
                     End Try
 
-                Case mdlStd.DBtypeList.Access
+                Case DBTypes.Access
 
                     ' The table list is read once, before anything is created. Each table name is
                     ' checked only once below, so tables created during this run do not need to
@@ -2415,7 +2415,7 @@ Public Class clsMkSQL
 
         Select Case DBType
 
-            Case mdlStd.DBtypeList.SQLite
+            Case DBTypes.SQLite
 
                 Dim mcn As SQLiteConnection
                 ' The connection string is the same one TblCheck uses, so ZipCode must already
@@ -2495,7 +2495,7 @@ Public Class clsMkSQL
                 mcn.Close()
 
 
-            Case mdlStd.DBtypeList.Access
+            Case DBTypes.Access
 
                 Dim mcn As OleDbConnection
                 mcn = New OleDbConnection

@@ -31,9 +31,9 @@ Public Class frmCalendar
         ' The connection and command are late-bound, so the same calls work with SQLite, OleDb for
         ' Access, and SqlClient for any other DBType.
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 conn = New System.Data.SQLite.SQLiteConnection()
-            Case DBType.accsess
+            Case DBTypes.Access
                 conn = New System.Data.OleDb.OleDbConnection()
             Case Else
                 conn = New System.Data.SqlClient.SqlConnection()
@@ -45,9 +45,9 @@ Public Class frmCalendar
 
         Dim sqcm
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 sqcm = New System.Data.SQLite.SQLiteCommand(dbCmd, conn)
-            Case DBType.accsess
+            Case DBTypes.Access
                 sqcm = New System.Data.OleDb.OleDbCommand(dbCmd, conn)
             Case Else
                 sqcm = New System.Data.SqlClient.SqlCommand(dbCmd, conn)
@@ -166,11 +166,11 @@ Public Class frmCalendar
         ' 1st of the next month.
         dbCmd = "SELECT * FROM data_Holyday WHERE holyday >= '" & indicateDate.ToShortDateString & "' AND holyday < '" & indicateDate.AddMonths(1).ToShortDateString & "' AND SectionID = " & lstSection.SelectedItem.itemdata.ToString & ";"
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 dbAdp = New System.Data.SQLite.SQLiteDataAdapter(dbCmd, pbl_strConnectionString) '2012/4/19 []除去
-            Case DBType.accsess
+            Case DBTypes.Access
                 dbAdp = New System.Data.OleDb.OleDbDataAdapter(dbCmd, pbl_strConnectionString) '2012/4/19 []除去
-            Case DBType.SQLSvr
+            Case DBTypes.SQLServer
                 dbAdp = New System.Data.SqlClient.SqlDataAdapter(dbCmd, pbl_strConnectionString) '2012/4/19 []除去
         End Select
         Dim holiList As New DataSet
@@ -248,9 +248,9 @@ Public Class frmCalendar
                 Dim conn
 
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         conn = New System.Data.SQLite.SQLiteConnection()
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         conn = New System.Data.OleDb.OleDbConnection()
                     Case Else
                         conn = New System.Data.SqlClient.SqlConnection()
@@ -261,9 +261,9 @@ Public Class frmCalendar
                 End With
                 Dim sqcm
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         sqcm = New System.Data.SQLite.SQLiteCommand(dbCmd, conn)
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         sqcm = New System.Data.OleDb.OleDbCommand(dbCmd, conn)
                     Case Else
                         sqcm = New System.Data.SqlClient.SqlCommand(dbCmd, conn)
@@ -286,9 +286,9 @@ Public Class frmCalendar
                 ' The reader is closed before the next command runs on the same connection.
                 result.Close()
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         sqcm = New System.Data.SQLite.SQLiteCommand(dbCmd, conn)
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         sqcm = New System.Data.OleDb.OleDbCommand(dbCmd, conn)
                     Case Else
                         sqcm = New System.Data.SqlClient.SqlCommand(dbCmd, conn)
@@ -327,9 +327,9 @@ Public Class frmCalendar
 
         Dim conn
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 conn = New System.Data.SQLite.SQLiteConnection()
-            Case DBType.accsess
+            Case DBTypes.Access
                 conn = New System.Data.OleDb.OleDbConnection()
             Case Else
                 conn = New System.Data.SqlClient.SqlConnection()
@@ -350,9 +350,9 @@ Public Class frmCalendar
                 dbCmd = dbCmd & " AND holyday = '" & editDate.ToString("yyyy/MM/dd") & "'"
 
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         sqCmd = New System.Data.SQLite.SQLiteCommand(dbCmd, conn)
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         sqCmd = New System.Data.OleDb.OleDbCommand(dbCmd, conn)
                     Case Else
                         sqCmd = New System.Data.SqlClient.SqlCommand(dbCmd, conn)
@@ -374,9 +374,9 @@ Public Class frmCalendar
         For i As Integer = 0 To UBound(ST)
             If ST(i) <> "" Then
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         sqCmd = New System.Data.SQLite.SQLiteCommand(ST(i), conn)
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         sqCmd = New System.Data.OleDb.OleDbCommand(ST(i), conn)
                     Case Else
                         sqCmd = New System.Data.SqlClient.SqlCommand(ST(i), conn)
@@ -405,9 +405,9 @@ Public Class frmCalendar
 
         Dim conn
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 conn = New System.Data.SQLite.SQLiteConnection()
-            Case DBType.accsess
+            Case DBTypes.Access
                 conn = New System.Data.OleDb.OleDbConnection()
             Case Else
                 conn = New System.Data.SqlClient.SqlConnection()
@@ -427,9 +427,9 @@ Public Class frmCalendar
                 dbCmd = dbCmd & " AND holyday = '" & editDate.ToString("yyyy/MM/dd") & "'"
 
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         sqCmd = New System.Data.SQLite.SQLiteCommand(dbCmd, conn)
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         sqCmd = New System.Data.OleDb.OleDbCommand(dbCmd, conn)
                     Case Else
                         sqCmd = New System.Data.SqlClient.SqlCommand(dbCmd, conn)
@@ -447,9 +447,9 @@ Public Class frmCalendar
         For i As Integer = 0 To UBound(ST)
             If ST(i) <> "" Then
                 Select Case DBType
-                    Case DBType.SQLite
+                    Case DBTypes.SQLite
                         sqCmd = New System.Data.SQLite.SQLiteCommand(ST(i), conn)
-                    Case DBType.accsess
+                    Case DBTypes.Access
                         sqCmd = New System.Data.OleDb.OleDbCommand(ST(i), conn)
                     Case Else
                         sqCmd = New System.Data.SqlClient.SqlCommand(ST(i), conn)
@@ -484,7 +484,7 @@ Public Class frmCalendar
         Dim addCmd As String
         ' The Access table uses the column names dbname_Month and dbname_date, while the other
         ' databases use Month and date.
-        If DBType = DBType.accsess Then
+        If DBType = DBTypes.Access Then
             dbCmd = dbCmd & " WHERE dbname_Month = " & indicateDate.Month.ToString
         Else
             dbCmd = dbCmd & " WHERE Month = " & indicateDate.Month.ToString
@@ -495,9 +495,9 @@ Public Class frmCalendar
 
 
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 ds = New System.Data.SQLite.SQLiteConnection()
-            Case DBType.accsess
+            Case DBTypes.Access
                 ds = New System.Data.OleDb.OleDbConnection()
             Case Else
                 ds = New System.Data.SqlClient.SqlConnection()
@@ -509,9 +509,9 @@ Public Class frmCalendar
         Dim rdCmd
 
         Select Case DBType
-            Case DBType.SQLite
+            Case DBTypes.SQLite
                 rdCmd = New System.Data.SQLite.SQLiteCommand(dbCmd, ds)
-            Case DBType.accsess
+            Case DBTypes.Access
                 rdCmd = New System.Data.OleDb.OleDbCommand(dbCmd, ds)
             Case Else
                 rdCmd = New System.Data.SqlClient.SqlCommand(dbCmd, ds)
@@ -522,7 +522,7 @@ Public Class frmCalendar
             ReDim Preserve holdStr(i)
             ReDim Preserve holNameStr(i)
             Dim tmpCalDate As Date
-            If DBType = DBType.accsess Then
+            If DBType = DBTypes.Access Then
                 ' Type 0 is a fixed day of the month. Type 1 is the Nth weekday, built from Nweek
                 ' and Dweek by mkHolidayStr.
                 Select Case CInt(rs.item("type"))
@@ -655,9 +655,9 @@ Public Class frmCalendar
             dbCmd = dbCmd & " AND holyday = '" & holdStr(j) & "'"
 
             Select Case DBType
-                Case DBType.SQLite
+                Case DBTypes.SQLite
                     rdCmd = New System.Data.SQLite.SQLiteCommand(dbCmd, ds)
-                Case DBType.accsess
+                Case DBTypes.Access
                     rdCmd = New System.Data.OleDb.OleDbCommand(dbCmd, ds)
                 Case Else
                     rdCmd = New System.Data.SqlClient.SqlCommand(dbCmd, ds)
@@ -675,9 +675,9 @@ Public Class frmCalendar
             For k As Integer = 0 To UBound(ST)
                 If ST(k) <> "" Then
                     Select Case DBType
-                        Case DBType.SQLite
+                        Case DBTypes.SQLite
                             rdCmd = New System.Data.SQLite.SQLiteCommand(ST(k), ds)
-                        Case DBType.accsess
+                        Case DBTypes.Access
                             rdCmd = New System.Data.OleDb.OleDbCommand(ST(k), ds)
                         Case Else
                             rdCmd = New System.Data.SqlClient.SqlCommand(ST(k), ds)

@@ -27,9 +27,9 @@ Partial Public Class frmMasterBySection
 
             ' Any DBType other than SQLite or Access falls through to SQL Server.
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cn = New SQLite.SQLiteConnection()
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cn = New OleDb.OleDbConnection()
                 Case Else
                     cn = New SqlClient.SqlConnection()
@@ -38,9 +38,9 @@ Partial Public Class frmMasterBySection
             cn.Open()
 
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cmdDB = New SQLite.SQLiteCommand(strSQL, cn)
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cmdDB = New OleDb.OleDbCommand(strSQL, cn)
                 Case Else
                     cmdDB = New SqlClient.SqlCommand(strSQL, cn)
@@ -94,9 +94,9 @@ Partial Public Class frmMasterBySection
             strSQL = strSQL & " WHERE SectionID = " & CInt(sender.SelectedItem.itemdata).ToString
 
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cmdDB = New SQLite.SQLiteCommand(strSQL, cn)
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cmdDB = New OleDb.OleDbCommand(strSQL, cn)
                 Case Else
                     cmdDB = New SqlClient.SqlCommand(strSQL, cn)
@@ -154,9 +154,9 @@ Partial Public Class frmMasterBySection
             Dim cn As Object
 
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cn = New SQLite.SQLiteConnection()
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cn = New OleDb.OleDbConnection()
                 Case Else
                     cn = New SqlClient.SqlConnection()
@@ -165,9 +165,9 @@ Partial Public Class frmMasterBySection
             cn.Open()
 
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cmdDB = New SQLite.SQLiteCommand(strSQL, cn)
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cmdDB = New OleDb.OleDbCommand(strSQL, cn)
                 Case Else
                     cmdDB = New SqlClient.SqlCommand(strSQL, cn)
@@ -208,9 +208,9 @@ Partial Public Class frmMasterBySection
             Dim cn As Object
 
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cn = New SQLite.SQLiteConnection()
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cn = New OleDb.OleDbConnection()
                 Case Else
                     cn = New SqlClient.SqlConnection()
@@ -219,9 +219,9 @@ Partial Public Class frmMasterBySection
             cn.Open()
 
             Select Case DBType
-                Case DBKind.kind_SQLite
+                Case DBTypes.SQLite
                     cmdDB = New SQLite.SQLiteCommand(strSQL, cn)
-                Case DBKind.kind_mdb
+                Case DBTypes.Access
                     cmdDB = New OleDb.OleDbCommand(strSQL, cn)
                 Case Else
                     cmdDB = New SqlClient.SqlCommand(strSQL, cn)

@@ -43,9 +43,9 @@ Partial Public Class frmMasterBySection
         ' The provider is picked from DBType here and again for every command, because each
         ' command must be of the same provider as cn.
         Select Case DBType
-            Case DBA.SQLITE
+            Case DBTypes.SQLite
                 cn = New SQLiteConnection
-            Case DBA.OLEDB
+            Case DBTypes.Access
                 cn = New OleDbConnection
             Case Else
                 cn = New SqlConnection
@@ -53,9 +53,9 @@ Partial Public Class frmMasterBySection
         cn.ConnectionString = pbl_strConnectionString   '書き込み可能
         cn.Open()
         Select Case DBType
-            Case DBA.SQLITE
+            Case DBTypes.SQLite
                 cmd = New System.Data.SQLite.SQLiteCommand(strSQL, cn)
-            Case DBA.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbCommand(strSQL, cn)
             Case Else
                 cmd = New SqlCommand(strSQL, cn)
@@ -78,9 +78,9 @@ Partial Public Class frmMasterBySection
 
         strSQL = "SELECT sortOrder FROM " & TblName & " WHERE " & TblID & "ID = " & intId2.ToString & ";"
         Select Case DBType
-            Case DBA.SQLITE
+            Case DBTypes.SQLite
                 cmd = New System.Data.SQLite.SQLiteCommand(strSQL, cn)
-            Case DBA.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbCommand(strSQL, cn)
             Case Else
                 cmd = New SqlCommand(strSQL, cn)
@@ -103,9 +103,9 @@ Partial Public Class frmMasterBySection
         ' Both sort values are read before either write, so the second UPDATE still uses the old
         ' value. With sorts 3 and 5, the selected row gets 5 and the row below gets 3.
         Select Case DBType
-            Case DBA.SQLITE
+            Case DBTypes.SQLite
                 cmd = New SQLiteCommand(strSQL, cn)
-            Case DBA.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbCommand(strSQL, cn)
             Case Else
                 cmd = New SqlCommand(strSQL, cn)
@@ -115,9 +115,9 @@ Partial Public Class frmMasterBySection
         strSQL = "UPDATE " & TblName & " SET sortOrder = " & intSort1.ToString & _
                     " WHERE " & TblID & "ID = " & intId2.ToString & ";"
         Select Case DBType
-            Case DBA.SQLITE
+            Case DBTypes.SQLite
                 cmd = New SQLiteCommand(strSQL, cn)
-            Case DBA.OLEDB
+            Case DBTypes.Access
                 cmd = New OleDbCommand(strSQL, cn)
             Case Else
                 cmd = New SqlCommand(strSQL, cn)
@@ -292,9 +292,9 @@ Partial Public Class frmMasterBySection
 
             Dim cn As Object
             Select Case DBType
-                Case DBA.SQLITE
+                Case DBTypes.SQLite
                     cn = New SQLiteConnection
-                Case DBA.OLEDB
+                Case DBTypes.Access
                     cn = New OleDbConnection
                 Case Else
                     cn = New SqlConnection
@@ -315,9 +315,9 @@ Partial Public Class frmMasterBySection
             strSQL = strSQL & " WHERE SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
             Select Case DBType
-                Case DBA.SQLITE
+                Case DBTypes.SQLite
                     CMD = New SQLiteCommand(strSQL, cn)
-                Case DBA.OLEDB
+                Case DBTypes.Access
                     CMD = New OleDbCommand(strSQL, cn)
                 Case Else
                     CMD = New SqlCommand(strSQL, cn)

@@ -20,6 +20,10 @@ Partial Public Class frmMstStaff
         Dim addDoller As Boolean
 
     End Structure
+    ''' <summary>St_InCode.Type の値</summary>
+    Private Const INDICATE_STRING As Integer = 0
+    Private Const INDICATE_CHECK As Integer = 1
+    Private Const INDICATE_COMBO As Integer = 2
 
     Private Sub gridHolyday_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridHolyday.CellValueChanged
 

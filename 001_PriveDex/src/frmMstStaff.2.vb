@@ -34,9 +34,9 @@ Partial Public Class frmMstStaff
         ' Every DBType other than SQLite and Access2003 uses SqlClient.
         Dim Cn As Object
         Select Case mdlStd.DBType
-            Case mdlStd.DBT.SQLite
+            Case DBTypes.SQLite
                 Cn = New SQLite.SQLiteConnection
-            Case mdlStd.DBT.Access2003
+            Case DBTypes.Access
                 Cn = New OleDbConnection
             Case Else
                 Cn = New SqlClient.SqlConnection
@@ -45,9 +45,9 @@ Partial Public Class frmMstStaff
         Cn.Open()
         Dim Cm As Object
         Select Case mdlStd.DBType
-            Case mdlStd.DBT.SQLite
+            Case DBTypes.SQLite
                 Cm = New SQLite.SQLiteCommand(strSQL, Cn)
-            Case mdlStd.DBT.Access2003
+            Case DBTypes.Access
                 Cm = New OleDbCommand(strSQL, Cn)
             Case Else
                 Cm = New SqlClient.SqlCommand(strSQL, Cn)
@@ -111,9 +111,9 @@ Partial Public Class frmMstStaff
         End If
         Dim Cn As Object
         Select Case mdlStd.DBType
-            Case mdlStd.DBT.SQLite
+            Case DBTypes.SQLite
                 Cn = New SQLite.SQLiteConnection
-            Case mdlStd.DBT.Access2003
+            Case DBTypes.Access
                 Cn = New OleDbConnection
             Case Else
                 Cn = New SqlClient.SqlConnection
@@ -122,9 +122,9 @@ Partial Public Class frmMstStaff
         Cn.Open()
         Dim Cm As Object
         Select Case mdlStd.DBType
-            Case mdlStd.DBT.SQLite
+            Case DBTypes.SQLite
                 Cm = New SQLite.SQLiteCommand(strSQL, Cn)
-            Case mdlStd.DBT.Access2003
+            Case DBTypes.Access
                 Cm = New OleDbCommand(strSQL, Cn)
             Case Else
                 Cm = New SqlClient.SqlCommand(strSQL, Cn)

@@ -25,9 +25,9 @@ Partial Public Class frmMstStaff
                    " WHERE SectionID = " & cmbSection.SelectedItem.itemdata.ToString & " ;"
 
         Select Case DBType
-            Case DBTYPE_SQLITE
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(sqlClass, pbl_strConnectionString)
-            Case DBTYPE_ACCESS
+            Case DBTypes.Access
                 da = New System.Data.OleDb.OleDbDataAdapter(sqlClass, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(sqlClass, pbl_strConnectionString)
@@ -47,7 +47,7 @@ Partial Public Class frmMstStaff
         '給料種別とってくる
         sTypeData = New DataTable
         sTypeData.Columns.Add("給料種別名", Type.GetType("System.String"))
-        If DBType = DBTYPE_SQLITE Then
+        If DBType = DBTypes.SQLite Then
             ' System.Data.SQLite fills INTEGER columns as Int64, and the combo column looks a cell
             ' value up by equality, so an Int32 0 would not match an Int64 0. Each lookup ID
             ' column therefore takes the provider's integer type. The same rule applies to every
@@ -75,7 +75,7 @@ Partial Public Class frmMstStaff
         '所得税とってくる
         tTypeData = New DataTable
         tTypeData.Columns.Add("SinkokuTypeName", Type.GetType("System.String"))
-        If DBType = DBTYPE_SQLITE Then
+        If DBType = DBTypes.SQLite Then
             tTypeData.Columns.Add("SinkokuTypeID", Type.GetType("System.Int64"))
         Else
             tTypeData.Columns.Add("SinkokuTypeID", Type.GetType("System.Int32"))
@@ -96,9 +96,9 @@ Partial Public Class frmMstStaff
                                 " FROM mst_WorkPat" & _
                                 " WHERE SectionID = " & cmbSection.SelectedItem.itemdata.ToString & " ;"
         Select Case DBType
-            Case DBTYPE_SQLITE
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(sqlWork, pbl_strConnectionString)
-            Case DBTYPE_ACCESS
+            Case DBTypes.Access
                 da = New System.Data.OleDb.OleDbDataAdapter(sqlWork, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(sqlWork, pbl_strConnectionString)
@@ -122,7 +122,7 @@ Partial Public Class frmMstStaff
         howToComeTable = New DataTable
         howToComeTable.Columns.Add("howToName", Type.GetType("System.String"))
 
-        If DBType = DBTYPE_SQLITE Then
+        If DBType = DBTypes.SQLite Then
             howToComeTable.Columns.Add("howToID", Type.GetType("System.Int64"))
         Else
             howToComeTable.Columns.Add("howToID", Type.GetType("System.Int32"))
@@ -140,7 +140,7 @@ Partial Public Class frmMstStaff
         '性別テーブル作る
         sexTable = New DataTable
         sexTable.Columns.Add("sexName", Type.GetType("System.String"))
-        If DBType = DBTYPE_SQLITE Then
+        If DBType = DBTypes.SQLite Then
             sexTable.Columns.Add("sexID", Type.GetType("System.Int64"))
         Else
             sexTable.Columns.Add("sexID", Type.GetType("System.Int32"))
@@ -157,7 +157,7 @@ Partial Public Class frmMstStaff
         '干支用テーブル作る
         etoTable = New DataTable
         etoTable.Columns.Add("etoName", Type.GetType("System.String"))
-        If DBType = DBTYPE_SQLITE Then
+        If DBType = DBTypes.SQLite Then
             etoTable.Columns.Add("etoID", Type.GetType("System.Int64"))
         Else
             etoTable.Columns.Add("etoID", Type.GetType("System.Int32"))
@@ -212,7 +212,7 @@ Partial Public Class frmMstStaff
         HyoujiItem(27).Name = "Email"
         ' On Access the memo and password fields are read under the dbname_ names. Items 28 and 36
         ' switch with DBType so the binding still finds them.
-        If DBType = DBTYPE_ACCESS Then
+        If DBType = DBTypes.Access Then
             HyoujiItem(28).Name = "dbname_memo"
         Else
             HyoujiItem(28).Name = "memo"
@@ -224,7 +224,7 @@ Partial Public Class frmMstStaff
         HyoujiItem(33).Name = "tellBuilding"
         HyoujiItem(34).Name = "tellTell"
         HyoujiItem(35).Name = "tellMemo"
-        If DBType = DBTYPE_ACCESS Then
+        If DBType = DBTypes.Access Then
             HyoujiItem(36).Name = "dbname_PassWord"
         Else
             HyoujiItem(36).Name = "PassWord"
@@ -380,7 +380,7 @@ Partial Public Class frmMstStaff
         sqlStr = "SELECT salary "
         ' STR pads numbers on the left (STR(4) gives "         4"), so LTRIM is needed to build
         ' the text 年 月 日 label on SQL Server. Other databases return appDate unchanged.
-        If DBType = DBTYPE_SQL Then
+        If DBType = DBTypes.SQLServer Then
             sqlStr &= ", (LTRIM(STR(DATEPART(year, appDate))) + '年' + LTRIM(STR(DATEPART(month, appDate))) + '月' + LTRIM(STR(DATEPART(day, appDate))) + '日') AS 適用日"
         Else
             sqlStr &= ", appDate AS 適用日"
@@ -514,9 +514,9 @@ Partial Public Class frmMstStaff
         Dim table As DataTable
         Try
             Select Case DBType
-                Case DBTYPE_SQLITE
+                Case DBTypes.SQLite
                     adapter = New SQLite.SQLiteDataAdapter(selectCommand, pbl_strConnectionString)
-                Case DBTYPE_ACCESS
+                Case DBTypes.Access
                     adapter = New System.Data.OleDb.OleDbDataAdapter(selectCommand, pbl_strConnectionString)
                 Case Else
                     adapter = New SqlClient.SqlDataAdapter(selectCommand, pbl_strConnectionString)

@@ -11,9 +11,9 @@ Partial Public Class frmMstStaff
         ' three providers. Their members are resolved at run time, which needs Option Strict Off.
         Dim CONtmp As Object
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CONtmp = New System.Data.SQLite.SQLiteConnection
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CONtmp = New OleDbConnection
             Case Else
                 CONtmp = New System.Data.SqlClient.SqlConnection
@@ -35,9 +35,9 @@ Partial Public Class frmMstStaff
         strSQL = "SELECT 都道府県名,市区町村名,町域名 FROM ZipCode WHERE 郵便番号7 = @zip;"
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CMDtmp = New System.Data.SQLite.SQLiteCommand(strSQL, CONtmp)
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CMDtmp = New OleDbCommand(strSQL, CONtmp)
             Case Else
                 CMDtmp = New System.Data.SqlClient.SqlCommand(strSQL, CONtmp)
@@ -327,9 +327,9 @@ Partial Public Class frmMstStaff
         strSQL = "UPDATE mst_Staff SET sortOrder = 0 WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString & ";"
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CONtmp = New System.Data.SQLite.SQLiteConnection
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CONtmp = New OleDb.OleDbConnection
             Case Else
                 CONtmp = New System.Data.SqlClient.SqlConnection
@@ -340,9 +340,9 @@ Partial Public Class frmMstStaff
         Dim CMDtmp As Object
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CMDtmp = New System.Data.SQLite.SQLiteCommand(strSQL, CONtmp)
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CMDtmp = New OleDb.OleDbCommand(strSQL, CONtmp)
             Case Else
                 CMDtmp = New System.Data.SqlClient.SqlCommand(strSQL, CONtmp)
@@ -354,9 +354,9 @@ Partial Public Class frmMstStaff
         strSQL = "SELECT StaffID FROM mst_Staff ORDER BY sortOrder;"
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CMDtmp = New System.Data.SQLite.SQLiteCommand(strSQL, CONtmp)
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CMDtmp = New OleDb.OleDbCommand(strSQL, CONtmp)
             Case Else
                 CMDtmp = New System.Data.SqlClient.SqlCommand(strSQL, CONtmp)
@@ -400,9 +400,9 @@ Partial Public Class frmMstStaff
         For iii = 0 To UBound(sqlTmp)
             If sqlTmp(iii) <> "" Then
                 Select Case DBType
-                    Case DBVendor.SQLite
+                    Case DBTypes.SQLite
                         CMDtmp = New System.Data.SQLite.SQLiteCommand(sqlTmp(iii), CONtmp)
-                    Case DBVendor.Access
+                    Case DBTypes.Access
                         CMDtmp = New OleDb.OleDbCommand(sqlTmp(iii), CONtmp)
                     Case Else
                         CMDtmp = New System.Data.SqlClient.SqlCommand(sqlTmp(iii), CONtmp)
@@ -438,9 +438,9 @@ Partial Public Class frmMstStaff
         strSQL = "UPDATE mst_Staff SET sortOrder = 99999999 WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString & ";"
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CONtmp = New System.Data.SQLite.SQLiteConnection
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CONtmp = New OleDb.OleDbConnection
             Case Else
                 CONtmp = New System.Data.SqlClient.SqlConnection
@@ -451,9 +451,9 @@ Partial Public Class frmMstStaff
         Dim CMDtmp As Object
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CMDtmp = New System.Data.SQLite.SQLiteCommand(strSQL, CONtmp)
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CMDtmp = New OleDb.OleDbCommand(strSQL, CONtmp)
             Case Else
                 CMDtmp = New System.Data.SqlClient.SqlCommand(strSQL, CONtmp)
@@ -465,9 +465,9 @@ Partial Public Class frmMstStaff
         strSQL = "SELECT StaffID FROM mst_Staff ORDER BY sortOrder;"
 
         Select Case DBType
-            Case DBVendor.SQLite
+            Case DBTypes.SQLite
                 CMDtmp = New System.Data.SQLite.SQLiteCommand(strSQL, CONtmp)
-            Case DBVendor.Access
+            Case DBTypes.Access
                 CMDtmp = New OleDb.OleDbCommand(strSQL, CONtmp)
             Case Else
                 CMDtmp = New System.Data.SqlClient.SqlCommand(strSQL, CONtmp)
@@ -502,9 +502,9 @@ Partial Public Class frmMstStaff
         For iii = 0 To UBound(sqlTmp)
             If sqlTmp(iii) <> "" Then
                 Select Case DBType
-                    Case DBVendor.SQLite
+                    Case DBTypes.SQLite
                         CMDtmp = New System.Data.SQLite.SQLiteCommand(sqlTmp(iii), CONtmp)
-                    Case DBVendor.Access
+                    Case DBTypes.Access
                         CMDtmp = New OleDb.OleDbCommand(sqlTmp(iii), CONtmp)
                     Case Else
                         CMDtmp = New System.Data.SqlClient.SqlCommand(sqlTmp(iii), CONtmp)

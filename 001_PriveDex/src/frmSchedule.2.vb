@@ -39,9 +39,9 @@ Partial Public Class frmSchedule
         End If
 
         Select Case DBType
-            Case DBProviderType.pvSQLite
+            Case DBTypes.SQLite
                 cn = New System.Data.SQLite.SQLiteConnection
-            Case DBProviderType.pvOleDb
+            Case DBTypes.Access
                 cn = New System.Data.OleDb.OleDbConnection
             Case Else
                 cn = New System.Data.SqlClient.SqlConnection
@@ -51,9 +51,9 @@ Partial Public Class frmSchedule
 
         'コマンドオブジェクトを作る 
         Select Case DBType
-            Case DBProviderType.pvSQLite
+            Case DBTypes.SQLite
                 cm = New System.Data.SQLite.SQLiteCommand(strSql, cn)
-            Case DBProviderType.pvOleDb
+            Case DBTypes.Access
                 cm = New System.Data.OleDb.OleDbCommand(strSql, cn)
             Case Else
                 cm = New System.Data.SqlClient.SqlCommand(strSql, cn)
@@ -132,9 +132,9 @@ Partial Public Class frmSchedule
         End If
 
         Select Case DBType
-            Case DBProviderType.pvSQLite
+            Case DBTypes.SQLite
                 cn = New System.Data.SQLite.SQLiteConnection
-            Case DBProviderType.pvOleDb
+            Case DBTypes.Access
                 cn = New System.Data.OleDb.OleDbConnection
             Case Else
                 cn = New System.Data.SqlClient.SqlConnection
@@ -144,9 +144,9 @@ Partial Public Class frmSchedule
 
         'コマンドオブジェクトを作る 
         Select Case DBType
-            Case DBProviderType.pvSQLite
+            Case DBTypes.SQLite
                 cm = New System.Data.SQLite.SQLiteCommand(strSql, cn)
-            Case DBProviderType.pvOleDb
+            Case DBTypes.Access
                 cm = New System.Data.OleDb.OleDbCommand(strSql, cn)
             Case Else
                 cm = New System.Data.SqlClient.SqlCommand(strSql, cn)

@@ -70,9 +70,9 @@ Public Class frmSpanSalaryList
 
         Dim cn As Object
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 cn = New SQLite.SQLiteConnection
-            Case DBKind.Access
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -82,9 +82,9 @@ Public Class frmSpanSalaryList
 
         Dim myCmd As Object
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 myCmd = New SQLite.SQLiteCommand(sql, cn)
-            Case DBKind.Access
+            Case DBTypes.Access
                 myCmd = New OleDb.OleDbCommand(sql, cn)
             Case Else
                 myCmd = New SqlClient.SqlCommand(sql, cn)
@@ -138,9 +138,9 @@ Public Class frmSpanSalaryList
 
         Dim cn As Object
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 cn = New SQLite.SQLiteConnection
-            Case DBKind.Access
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -150,9 +150,9 @@ Public Class frmSpanSalaryList
 
         Dim myCmd As Object
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 myCmd = New SQLite.SQLiteCommand(sql, cn)
-            Case DBKind.Access
+            Case DBTypes.Access
                 myCmd = New OleDb.OleDbCommand(sql, cn)
             Case Else
                 myCmd = New SqlClient.SqlCommand(sql, cn)
@@ -233,9 +233,9 @@ Public Class frmSpanSalaryList
 
         Dim cn As Object
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 cn = New SQLite.SQLiteConnection
-            Case DBKind.Access
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -258,9 +258,9 @@ Public Class frmSpanSalaryList
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 Cm = New SQLite.SQLiteCommand(SQL, cn)
-            Case DBKind.Access
+            Case DBTypes.Access
                 Cm = New OleDb.OleDbCommand(SQL, cn)
             Case Else
                 Cm = New SqlClient.SqlCommand(SQL, cn)
@@ -283,9 +283,9 @@ Public Class frmSpanSalaryList
         SQL = SQL & " ORDER BY CloseDay"
 
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case DBKind.Access
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -336,7 +336,7 @@ Public Class frmSpanSalaryList
             SQL = "SELECT StaffCode"
 
             Select Case DBType
-                Case DBKind.SQLite
+                Case DBTypes.SQLite
                     ' In the all-sections list each StaffCode becomes one entry. Its StaffID and
                     ' StaffName come from its lowest-sortOrder row. SQLite takes LIMIT 1 at the
                     ' end, the others TOP 1.
@@ -348,11 +348,11 @@ Public Class frmSpanSalaryList
             SQL = SQL & "   FROM mst_Staff AS staff"
             SQL = SQL & "   WHERE staff.StaffCode = mst_Staff.StaffCode"
             SQL = SQL & "   ORDER BY staff.sortOrder"
-            If DBType = DBKind.SQLite Then SQL = SQL & " LIMIT 1"
+            If DBType = DBTypes.SQLite Then SQL = SQL & " LIMIT 1"
             SQL = SQL & " ) AS StaffID"
 
             Select Case DBType
-                Case DBKind.SQLite
+                Case DBTypes.SQLite
                     SQL = SQL & ", (SELECT staff.StaffName"
                 Case Else
                     SQL = SQL & ", (SELECT TOP 1 staff.StaffName"
@@ -361,7 +361,7 @@ Public Class frmSpanSalaryList
             SQL = SQL & "   FROM mst_Staff AS staff"
             SQL = SQL & "   WHERE staff.StaffCode = mst_Staff.StaffCode"
             SQL = SQL & "   ORDER BY staff.sortOrder"
-            If DBType = DBKind.SQLite Then SQL = SQL & " LIMIT 1"
+            If DBType = DBTypes.SQLite Then SQL = SQL & " LIMIT 1"
             SQL = SQL & " ) AS StaffName"
 
             SQL = SQL & " FROM mst_Staff"
@@ -371,9 +371,9 @@ Public Class frmSpanSalaryList
 
             SQL = SQL & " GROUP BY mst_Staff.StaffCode"
             Select Case DBType
-                Case DBKind.SQLite
+                Case DBTypes.SQLite
                     cn = New SQLite.SQLiteConnection
-                Case DBKind.Access
+                Case DBTypes.Access
                     cn = New OleDb.OleDbConnection
                 Case Else
                     cn = New SqlClient.SqlConnection
@@ -381,9 +381,9 @@ Public Class frmSpanSalaryList
             cn.ConnectionString = pbl_strConnectionString
             cn.Open()
             Select Case DBType
-                Case DBKind.SQLite
+                Case DBTypes.SQLite
                     Cm = New SQLite.SQLiteCommand(SQL, cn)
-                Case DBKind.Access
+                Case DBTypes.Access
                     Cm = New OleDb.OleDbCommand(SQL, cn)
                 Case Else
                     Cm = New SqlClient.SqlCommand(SQL, cn)
@@ -581,7 +581,7 @@ Public Class frmSpanSalaryList
 
 
                 Select Case DBType
-                    Case DBKind.SQLite
+                    Case DBTypes.SQLite
                         SQL = SQL & ", (SELECT staff.StaffName"
                     Case Else
                         SQL = SQL & ", (SELECT TOP 1 staff.StaffName"
@@ -590,7 +590,7 @@ Public Class frmSpanSalaryList
                 SQL = SQL & "   FROM mst_Staff AS staff"
                 SQL = SQL & "   WHERE staff.StaffCode = mst_Staff.StaffCode"
                 SQL = SQL & "   ORDER BY staff.sortOrder"
-                If DBType = DBKind.SQLite Then SQL = SQL & " LIMIT 1"
+                If DBType = DBTypes.SQLite Then SQL = SQL & " LIMIT 1"
                 SQL = SQL & " ) AS StaffName"
 
                 SQL = SQL & " FROM mst_Staff"
@@ -609,9 +609,9 @@ Public Class frmSpanSalaryList
                 End If
             End If
             Select Case DBType
-                Case DBKind.SQLite
+                Case DBTypes.SQLite
                     dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-                Case DBKind.Access
+                Case DBTypes.Access
                     dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
                 Case Else
                     dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -638,7 +638,7 @@ Public Class frmSpanSalaryList
             If CInt(cmbSection.SelectedItem.itemdata) = 0 Then
                 SQL = SQL & " AND data_SalaryForItem.StaffID = "
                 Select Case DBType
-                    Case DBKind.SQLite
+                    Case DBTypes.SQLite
                         SQL = SQL & " (SELECT staff.StaffID"
                     Case Else
                         SQL = SQL & " (SELECT TOP 1 staff.StaffID"
@@ -646,7 +646,7 @@ Public Class frmSpanSalaryList
                 SQL = SQL & "   FROM mst_Staff AS staff"
                 SQL = SQL & "   WHERE staff.StaffCode = '" & Replace(CStr(lstStaff.SelectedItem.code), "'", "''") & "'"
                 SQL = SQL & "   ORDER BY staff.sortOrder"
-                If DBType = DBKind.SQLite Then SQL = SQL & " LIMIT 1"
+                If DBType = DBTypes.SQLite Then SQL = SQL & " LIMIT 1"
                 SQL = SQL & " )"
             Else
                 SQL = SQL & " AND data_SalaryForItem.StaffID = " & lstStaff.SelectedItem.itemdata.ToString
@@ -655,9 +655,9 @@ Public Class frmSpanSalaryList
         End If
 
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case DBKind.Access
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -679,7 +679,7 @@ Public Class frmSpanSalaryList
             SQL = SQL & ", data_SalaryForItem.appDate"
         End If
         SQL = SQL & ", SUM("
-        If DBType = DBKind.Access Then
+        If DBType = DBTypes.Access Then
             SQL = SQL & "IIF("
         Else
             SQL = SQL & "CASE WHEN"
@@ -688,13 +688,13 @@ Public Class frmSpanSalaryList
             SQL = SQL & "              mst_SalaryItem.forAnyTime = 1"
             SQL = SQL & "             OR (mst_SalaryItem.forTrafic = 1"
             SQL = SQL & "               AND (SELECT"
-            If DBType <> DBKind.SQLite Then
+            If DBType <> DBTypes.SQLite Then
                 SQL = SQL & "                     TOP 1"
             End If
             ' For all sections, SaralyType comes from the lowest-sortOrder staff row sharing the
             ' StaffCode. SQLite takes LIMIT 1 at the end, the others TOP 1.
             SQL = SQL & "                     staff.SaralyType FROM mst_Staff AS staff WHERE staff.StaffCode = mst_Staff.StaffCode"
-            If DBType = DBKind.SQLite Then
+            If DBType = DBTypes.SQLite Then
                 SQL = SQL & "                     LIMIT 1"
             End If
             SQL = SQL & "                    ) <> 2"
@@ -703,7 +703,7 @@ Public Class frmSpanSalaryList
             '個人選択の時
             SQL = SQL & "              mst_SalaryItem.forAnyTime = 1 OR (mst_SalaryItem.forTrafic = 1 AND mst_Staff.SaralyType <> 2) "
         End If
-        If DBType = DBKind.Access Then
+        If DBType = DBTypes.Access Then
             SQL = SQL & " ,"
         Else
             SQL = SQL & " THEN"
@@ -712,13 +712,13 @@ Public Class frmSpanSalaryList
         ' multiplied by the record's totalDays. Example: salary 500 and totalDays 20 give 10000.
         ' Other items are summed as stored.
         SQL = SQL & " data_SalaryForItem.salary * data_ReciptSaraly.totalDays"
-        If DBType = DBKind.Access Then
+        If DBType = DBTypes.Access Then
             SQL = SQL & " ,"
         Else
             SQL = SQL & " ELSE"
         End If
         SQL = SQL & " data_SalaryForItem.salary"
-        If DBType = DBKind.Access Then
+        If DBType = DBTypes.Access Then
             SQL = SQL & " )"
         Else
             SQL = SQL & " END"
@@ -737,7 +737,7 @@ Public Class frmSpanSalaryList
             If CInt(cmbSection.SelectedItem.itemdata) = 0 Then
                 SQL = SQL & " AND data_SalaryForItem.StaffID = "
                 Select Case DBType
-                    Case DBKind.SQLite
+                    Case DBTypes.SQLite
                         SQL = SQL & " (SELECT staff.StaffID"
                     Case Else
                         SQL = SQL & " (SELECT TOP 1 staff.StaffID"
@@ -745,7 +745,7 @@ Public Class frmSpanSalaryList
                 SQL = SQL & "   FROM mst_Staff AS staff"
                 SQL = SQL & "   WHERE staff.StaffCode = '" & Replace(CStr(lstStaff.SelectedItem.code), "'", "''") & "'"
                 SQL = SQL & "   ORDER BY staff.sortOrder"
-                If DBType = DBKind.SQLite Then SQL = SQL & " LIMIT 1"
+                If DBType = DBTypes.SQLite Then SQL = SQL & " LIMIT 1"
                 SQL = SQL & " )"
             Else
                 SQL = SQL & " AND data_SalaryForItem.StaffID = " & lstStaff.SelectedItem.itemdata.ToString
@@ -754,7 +754,7 @@ Public Class frmSpanSalaryList
         SQL = SQL & " AND mst_SalaryItem.flgDelete = 0"
 
         '日付を検索項目に加える
-        If DBType = DBKind.SQLServer Then
+        If DBType = DBTypes.SQLServer Then
             SQL = SQL & " AND appDate >= '" & dtmFrom.ToString & "'"
             SQL = SQL & " AND appDate <= '" & dtmSimeTo.ToString & "'"
         Else
@@ -778,9 +778,9 @@ Public Class frmSpanSalaryList
         End If
 
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case DBKind.Access
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -835,7 +835,7 @@ Public Class frmSpanSalaryList
         End If
 
         '日付を検索項目に加える
-        If DBType = DBKind.SQLServer Then
+        If DBType = DBTypes.SQLServer Then
             ' In the per-employee branch there is no WHERE clause, so these two conditions extend
             ' the ON clause of the INNER JOIN above. For an inner join this keeps the same rows a
             ' WHERE would.
@@ -859,9 +859,9 @@ Public Class frmSpanSalaryList
         End If
 
         Select Case DBType
-            Case DBKind.SQLite
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case DBKind.Access
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -937,7 +937,7 @@ Public Class frmSpanSalaryList
                         topRow.Item("タイトル") = dtmSimeTo.ToString("yyyy/MM/dd")
                     End If
 
-                    If DBType = DBKind.SQLServer Then
+                    If DBType = DBTypes.SQLServer Then
                         Drs = dataSet3.Tables(0).Select("SaralyCloseDate = '" & dtmSimeTo.ToString & "'")
                     Else
                         Drs = dataSet3.Tables(0).Select("SaralyCloseDate = " & dtmSimeTo.ToOADate.ToString)

@@ -24,9 +24,9 @@ Partial Public Class frmTimeCard
 
         ' Any DBType other than SQLite or Access uses SQL Server.
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 DBConnection = New SQLite.SQLiteConnection
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 DBConnection = New OleDb.OleDbConnection
             Case Else
                 DBConnection = New SqlClient.SqlConnection
@@ -38,9 +38,9 @@ Partial Public Class frmTimeCard
         Dim mySQLcmd As Object
 
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 mySQLcmd = New SQLite.SQLiteCommand(selectSQLstr, DBConnection)
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 mySQLcmd = New OleDb.OleDbCommand(selectSQLstr, DBConnection)
             Case Else
                 mySQLcmd = New SqlClient.SqlCommand(selectSQLstr, DBConnection)
@@ -93,9 +93,9 @@ Partial Public Class frmTimeCard
         If Hyoujijun Then selectSQLstr += " ORDER BY sortOrder;" Else selectSQLstr += ";"
 
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 DBConnection = New SQLite.SQLiteConnection
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 DBConnection = New OleDb.OleDbConnection
             Case Else
                 DBConnection = New SqlClient.SqlConnection
@@ -107,9 +107,9 @@ Partial Public Class frmTimeCard
         Dim mySQLcmd As Object
 
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 mySQLcmd = New SQLite.SQLiteCommand(selectSQLstr, DBConnection)
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 mySQLcmd = New OleDb.OleDbCommand(selectSQLstr, DBConnection)
             Case Else
                 mySQLcmd = New SqlClient.SqlCommand(selectSQLstr, DBConnection)
@@ -187,9 +187,9 @@ Partial Public Class frmTimeCard
         selectSQLstr += " WHERE SectionID = " & Me.cmbSection.SelectedItem.itemdata.ToString
 
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 DBConnection = New SQLite.SQLiteConnection
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 DBConnection = New OleDb.OleDbConnection
             Case Else
                 DBConnection = New SqlClient.SqlConnection
@@ -199,9 +199,9 @@ Partial Public Class frmTimeCard
         DBConnection.Open()
 
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 mySQLcmd = New SQLite.SQLiteCommand(selectSQLstr, DBConnection)
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 mySQLcmd = New OleDb.OleDbCommand(selectSQLstr, DBConnection)
             Case Else
                 mySQLcmd = New SqlClient.SqlCommand(selectSQLstr, DBConnection)
@@ -243,9 +243,9 @@ Partial Public Class frmTimeCard
         selectSQLstr += " ORDER BY CloseDay"
 
         Select Case DBType
-            Case DBTypeEnum.sqlite_db
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(selectSQLstr, pbl_strConnectionString)
-            Case DBTypeEnum.access_db
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(selectSQLstr, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(selectSQLstr, pbl_strConnectionString)

@@ -10,9 +10,9 @@ Partial Public Class frmTimeCard
         Dim sql As String, cmd As Object, rio As Object, dr As Object
         sql = "SELECT * FROM mst_Staff " & "WHERE StaffID = @StaffID"
         Select Case DBType
-            Case DBMS.SQLite
+            Case DBTypes.SQLite
                 cmd = New System.Data.SQLite.SQLiteConnection
-            Case DBMS.Access
+            Case DBTypes.Access
                 cmd = New System.Data.OleDb.OleDbConnection
             Case Else
                 cmd = New System.Data.SqlClient.SqlConnection
@@ -21,9 +21,9 @@ Partial Public Class frmTimeCard
         cmd.Open()
 
         Select Case DBType
-            Case DBMS.SQLite
+            Case DBTypes.SQLite
                 rio = New System.Data.SQLite.SQLiteCommand(sql, cmd)
-            Case DBMS.Access
+            Case DBTypes.Access
                 rio = New System.Data.OleDb.OleDbCommand(sql, cmd)
             Case Else
                 rio = New System.Data.SqlClient.SqlCommand(sql, cmd)
@@ -68,7 +68,7 @@ Partial Public Class frmTimeCard
         sql = "SELECT salary "
         ' SQL Server returns the date as year年month月day日 text. The other databases return appDate
         ' as an OLE Automation number, which is converted with Date.FromOADate below.
-        If DBType = DBMS.SQLSERVER Then
+        If DBType = DBTypes.SQLServer Then
             sql = sql & ", (LTRIM(STR(DATEPART(year, appDate))) + '年' + LTRIM(STR(DATEPART(month, appDate))) + '月' + LTRIM(STR(DATEPART(day, appDate))) + '日') AS 適用日"
         Else
             sql = sql & ", appDate AS 適用日"
@@ -80,9 +80,9 @@ Partial Public Class frmTimeCard
         sql = sql & " ORDER BY appDate DESC;"
         lstSaraly.Items.Clear()
         Select Case DBType
-            Case DBMS.SQLite
+            Case DBTypes.SQLite
                 rio = New System.Data.SQLite.SQLiteCommand(sql, cmd)
-            Case DBMS.Access
+            Case DBTypes.Access
                 rio = New System.Data.OleDb.OleDbCommand(sql, cmd)
             Case Else
                 rio = New System.Data.SqlClient.SqlCommand(sql, cmd)
@@ -96,7 +96,7 @@ Partial Public Class frmTimeCard
         Do Until dr.read = False
             ReDim Preserve staffSaraly(staffSaralySuu)
             staffSaraly(staffSaralySuu).saralyUnit = dr.item("salary")
-            If DBType = DBMS.SQLSERVER Then
+            If DBType = DBTypes.SQLServer Then
                 staffSaraly(staffSaralySuu).appDate = dr.item("適用日")
                 ' The format escapes the backslash as a literal, so 1200 shows as \1,200. A salary
                 ' of 0 shows only the backslash.
@@ -122,9 +122,9 @@ Partial Public Class frmTimeCard
             End If
             sql &= " ORDER BY startTime"
             Select Case DBType
-                Case DBMS.SQLite
+                Case DBTypes.SQLite
                     rio = New System.Data.SQLite.SQLiteCommand(sql, cmd)
-                Case DBMS.Access
+                Case DBTypes.Access
                     rio = New System.Data.OleDb.OleDbCommand(sql, cmd)
                 Case Else
                     rio = New System.Data.SqlClient.SqlCommand(sql, cmd)

@@ -46,7 +46,7 @@ Partial Public Class frmTimeCard
         strSQL = strSQL & "," & dForm.addType.ToString
 
         Select Case DBType
-            Case DBName.SQLServer
+            Case DBTypes.SQLServer
                 ' SQL Server gets the date as quoted text instead.
                 strSQL = strSQL & "," & "'" & addDateTime.ToString & "'"
                 strSQL = strSQL & "," & "'" & nomalDateTime.ToString & "'"
@@ -64,9 +64,9 @@ Partial Public Class frmTimeCard
         strSQL = strSQL & ",1);"
 
         Select Case DBType
-            Case DBName.SQLite3
+            Case DBTypes.SQLite
                 objConnection = New System.Data.SQLite.SQLiteConnection()
-            Case DBName.MSAcess
+            Case DBTypes.Access
                 objConnection = New System.Data.OleDb.OleDbConnection()
             Case Else
                 objConnection = New System.Data.SqlClient.SqlConnection()
@@ -77,9 +77,9 @@ Partial Public Class frmTimeCard
         objConnection.Open()
 
         Select Case DBType
-            Case DBName.SQLite3
+            Case DBTypes.SQLite
                 objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-            Case DBName.MSAcess
+            Case DBTypes.Access
                 objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
             Case Else
                 objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)
@@ -139,9 +139,9 @@ Partial Public Class frmTimeCard
                     strSQL = strSQL & " WHERE recordTimeID = " & selectedRecID.ToString
 
                     Select Case DBType
-                        Case DBName.SQLite3
+                        Case DBTypes.SQLite
                             objConnection = New System.Data.SQLite.SQLiteConnection()
-                        Case DBName.MSAcess
+                        Case DBTypes.Access
                             objConnection = New System.Data.OleDb.OleDbConnection()
                         Case Else
                             objConnection = New System.Data.SqlClient.SqlConnection()
@@ -151,9 +151,9 @@ Partial Public Class frmTimeCard
                     objConnection.Open()
 
                     Select Case DBType
-                        Case DBName.SQLite3
+                        Case DBTypes.SQLite
                             objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-                        Case DBName.MSAcess
+                        Case DBTypes.Access
                             objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
                         Case Else
                             objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)
@@ -173,9 +173,9 @@ Partial Public Class frmTimeCard
             If System.Text.RegularExpressions.Regex.IsMatch(grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString, "^[0-9]{2}:[0-9]{2}$") = True Then
 
                 Select Case DBType
-                    Case DBName.SQLite3
+                    Case DBTypes.SQLite
                         objConnection = New System.Data.SQLite.SQLiteConnection()
-                    Case DBName.MSAcess
+                    Case DBTypes.Access
                         objConnection = New System.Data.OleDb.OleDbConnection()
                     Case Else
                         objConnection = New System.Data.SqlClient.SqlConnection()
@@ -196,7 +196,7 @@ Partial Public Class frmTimeCard
                     strSQL = "UPDATE data_RecordTime"
 
                     Select Case DBType
-                        Case DBName.SQLServer
+                        Case DBTypes.SQLServer
                             strSQL = strSQL & " SET recordTime = '" & addDateTime.ToString & "'"
                         Case Else
                             strSQL = strSQL & " SET recordTime = " & addDateTime.ToOADate.ToString
@@ -228,7 +228,7 @@ Partial Public Class frmTimeCard
                     End If
 
                     Select Case DBType
-                        Case DBName.SQLServer
+                        Case DBTypes.SQLServer
                             strSQL = strSQL & "," & "'" & addDateTime.ToString & "'"
                             strSQL = strSQL & "," & "'" & addDateDay.ToShortDateString & "'"
 
@@ -243,9 +243,9 @@ Partial Public Class frmTimeCard
                 End If
 
                 Select Case DBType
-                    Case DBName.SQLite3
+                    Case DBTypes.SQLite
                         objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-                    Case DBName.MSAcess
+                    Case DBTypes.Access
                         objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
                     Case Else
                         objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)
@@ -301,7 +301,7 @@ Partial Public Class frmTimeCard
                 strSQL = strSQL & " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
 
                 Select Case DBType
-                    Case DBName.SQLServer
+                    Case DBTypes.SQLServer
                         strSQL = strSQL & " AND appDate = '" & lastDay.ToShortDateString & "'"
                     Case Else
                         strSQL = strSQL & " AND appDate = " & lastDay.ToOADate.ToString
@@ -313,9 +313,9 @@ Partial Public Class frmTimeCard
                 strSQL = strSQL & " AND SalaryItemID = " & gridTeate.Item("SalaryItemID", gridTeate.SelectedCells(0).RowIndex).Value.ToString
 
                 Select Case DBType
-                    Case DBName.SQLite3
+                    Case DBTypes.SQLite
                         objConnection = New System.Data.SQLite.SQLiteConnection()
-                    Case DBName.MSAcess
+                    Case DBTypes.Access
                         objConnection = New System.Data.OleDb.OleDbConnection()
                     Case Else
                         objConnection = New System.Data.SqlClient.SqlConnection()
@@ -325,9 +325,9 @@ Partial Public Class frmTimeCard
                 objConnection.Open()
 
                 Select Case DBType
-                    Case DBName.SQLite3
+                    Case DBTypes.SQLite
                         objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-                    Case DBName.MSAcess
+                    Case DBTypes.Access
                         objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
                     Case Else
                         objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)
@@ -364,7 +364,7 @@ Partial Public Class frmTimeCard
                 strSQL = strSQL & " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
 
                 Select Case DBType
-                    Case DBName.SQLServer
+                    Case DBTypes.SQLServer
                         strSQL = strSQL & " AND appDate = '" & lastDay.ToShortDateString & "'"
                     Case Else
                         strSQL = strSQL & " AND appDate = " & lastDay.ToOADate.ToString
@@ -374,9 +374,9 @@ Partial Public Class frmTimeCard
                 strSQL = strSQL & " AND SalaryItemID = " & gridKoujo.Item("SalaryItemID", gridKoujo.SelectedCells(0).RowIndex).Value.ToString
 
                 Select Case DBType
-                    Case DBName.SQLite3
+                    Case DBTypes.SQLite
                         objConnection = New System.Data.SQLite.SQLiteConnection()
-                    Case DBName.MSAcess
+                    Case DBTypes.Access
                         objConnection = New System.Data.OleDb.OleDbConnection()
                     Case Else
                         objConnection = New System.Data.SqlClient.SqlConnection()
@@ -386,9 +386,9 @@ Partial Public Class frmTimeCard
                 objConnection.Open()
 
                 Select Case DBType
-                    Case DBName.SQLite3
+                    Case DBTypes.SQLite
                         objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-                    Case DBName.MSAcess
+                    Case DBTypes.Access
                         objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
                     Case Else
                         objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)
@@ -431,16 +431,16 @@ Partial Public Class frmTimeCard
         strSQL = "SELECT * FROM data_ReciptSaraly"
         strSQL = strSQL & " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
         Select Case DBType
-            Case DBName.SQLServer
+            Case DBTypes.SQLServer
                 strSQL = strSQL & " AND SaralyCloseDate = '" & lastDay.ToShortDateString & "'"
             Case Else
                 strSQL = strSQL & " AND SaralyCloseDate = " & lastDay.ToOADate.ToString
         End Select
 
         Select Case DBType
-            Case DBName.SQLite3
+            Case DBTypes.SQLite
                 objConnection = New System.Data.SQLite.SQLiteConnection()
-            Case DBName.MSAcess
+            Case DBTypes.Access
                 objConnection = New System.Data.OleDb.OleDbConnection()
             Case Else
                 objConnection = New System.Data.SqlClient.SqlConnection()
@@ -450,9 +450,9 @@ Partial Public Class frmTimeCard
         objConnection.Open()
 
         Select Case DBType
-            Case DBName.SQLite3
+            Case DBTypes.SQLite
                 objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-            Case DBName.MSAcess
+            Case DBTypes.Access
                 objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
             Case Else
                 objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)
@@ -483,7 +483,7 @@ Partial Public Class frmTimeCard
             strSQL = strSQL & " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
 
             Select Case DBType
-                Case DBName.SQLServer
+                Case DBTypes.SQLServer
                     strSQL = strSQL & " AND SaralyCloseDate = '" & lastDay.ToShortDateString & "'"
                 Case Else
                     strSQL = strSQL & " AND SaralyCloseDate = " & lastDay.ToOADate.ToString
@@ -494,7 +494,7 @@ Partial Public Class frmTimeCard
             strSQL = strSQL & "(" & lstStaff.SelectedItem.itemdata.ToString
 
             Select Case DBType
-                Case DBName.SQLServer
+                Case DBTypes.SQLServer
                     strSQL = strSQL & ",'" & lastDay.ToShortDateString & "'"
                 Case Else
                     strSQL = strSQL & "," & lastDay.ToOADate.ToString
@@ -519,9 +519,9 @@ Partial Public Class frmTimeCard
 
         foundRec.close()
         Select Case DBType
-            Case DBName.SQLite3
+            Case DBTypes.SQLite
                 objCommand = New System.Data.SQLite.SQLiteCommand(strSQL, objConnection)
-            Case DBName.MSAcess
+            Case DBTypes.Access
                 objCommand = New System.Data.OleDb.OleDbCommand(strSQL, objConnection)
             Case Else
                 objCommand = New System.Data.SqlClient.SqlCommand(strSQL, objConnection)

@@ -101,7 +101,7 @@ Partial Public Class frmTimeCard
                     stSQL = stSQL & " AND data_SalaryForItem.StaffID = " & lstStaff.SelectedItem.itemdata.ToString
                     stSQL = stSQL & " AND mst_SalaryItem.flgDelete = 0"
                     Select Case DBType
-                        Case enuDBType.SQLServer
+                        Case DBTypes.SQLServer
                             ' SQL Server gets the date as quoted text from lastDay.ToString. The
                             ' other providers store appDate as an OLE Automation day number, a
                             ' Double from ToOADate.
@@ -110,9 +110,9 @@ Partial Public Class frmTimeCard
                             stSQL = stSQL & " AND data_SalaryForItem.appDate = " & lastDay.ToOADate.ToString
                     End Select
                     Select Case DBType
-                        Case enuDBType.SQLite
+                        Case DBTypes.SQLite
                             dataAdapter = New SQLiteDataAdapter(stSQL, pbl_strConnectionString)
-                        Case enuDBType.Access
+                        Case DBTypes.Access
                             dataAdapter = New OleDbDataAdapter(stSQL, pbl_strConnectionString)
                         Case Else
                             dataAdapter = New SqlClient.SqlDataAdapter(stSQL, pbl_strConnectionString)
@@ -147,14 +147,14 @@ Partial Public Class frmTimeCard
                         ' opener, the separators, then ")" for Access or "END" for the others. A
                         ' change to one branch needs the matching change in every pair.
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & ", IIF("
                             Case Else
                                 stSQL = stSQL & ", CASE WHEN"
                         End Select
                         stSQL = stSQL & "     (SELECT ("
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         IIF("
                             Case Else
                                 stSQL = stSQL & "         CASE WHEN"
@@ -164,21 +164,21 @@ Partial Public Class frmTimeCard
                         ' with totalDays 20 gives 10000.
                         stSQL = stSQL & "                 mst_SalaryItem.forAnyTime = 1 OR (mst_SalaryItem.forTrafic = 1 AND mst_Staff.SaralyType <> 2)"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         THEN"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary * data_ReciptSaraly.totalDays"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         ELSE"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         )"
                             Case Else
                                 stSQL = stSQL & "         END"
@@ -192,7 +192,7 @@ Partial Public Class frmTimeCard
 
                         stSQL = stSQL & " AND data_SalaryForItem.SalaryItemID = " & drwList(idx0)("SalaryItemID")
                         Select Case DBType
-                            Case enuDBType.SQLServer
+                            Case DBTypes.SQLServer
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = '" & lastDay.ToString & "'"
                             Case Else
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = " & lastDay.ToOADate.ToString
@@ -202,42 +202,42 @@ Partial Public Class frmTimeCard
                         stSQL = stSQL & " AND data_SalaryForItem.StaffID = mst_Staff.StaffID)"
                         stSQL = stSQL & " IS NULL"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & " ,"
                             Case Else
                                 stSQL = stSQL & " THEN"
                         End Select
                         stSQL = stSQL & " 0"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & " ,"
                             Case Else
                                 stSQL = stSQL & " ELSE"
                         End Select
                         stSQL = stSQL & "     (SELECT ("
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         IIF("
                             Case Else
                                 stSQL = stSQL & "         CASE WHEN"
                         End Select
                         stSQL = stSQL & "                 mst_SalaryItem.forAnyTime = 1 OR (mst_SalaryItem.forTrafic = 1 AND mst_Staff.SaralyType <> 2)"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         THEN"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary * data_ReciptSaraly.totalDays"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         ELSE"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         )"
                             Case Else
                                 stSQL = stSQL & "         END"
@@ -250,14 +250,14 @@ Partial Public Class frmTimeCard
                         stSQL = stSQL & " AND mst_SalaryItem.flgDelete = 0"
                         stSQL = stSQL & " AND data_SalaryForItem.SalaryItemID = " & drwList(idx0)("SalaryItemID")
                         Select Case DBType
-                            Case enuDBType.SQLServer
+                            Case DBTypes.SQLServer
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = '" & lastDay.ToString & "'"
                             Case Else
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = " & lastDay.ToOADate.ToString
                         End Select
                         stSQL = stSQL & " AND data_SalaryForItem.StaffID = mst_Staff.StaffID)"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & " )"
                             Case Else
                                 stSQL = stSQL & " END"
@@ -278,35 +278,35 @@ Partial Public Class frmTimeCard
                     idx2 = drwList.Length
                     For idx0 = 0 To drwList.Length - 1
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & ", IIF("
                             Case Else
                                 stSQL = stSQL & ", CASE WHEN"
                         End Select
                         stSQL = stSQL & "         (SELECT ("
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         IIF("
                             Case Else
                                 stSQL = stSQL & "         CASE WHEN"
                         End Select
                         stSQL = stSQL & "                 mst_SalaryItem.forAnyTime = 1 OR (mst_SalaryItem.forTrafic = 1 AND mst_Staff.SaralyType <> 2)"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         THEN"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary * data_ReciptSaraly.totalDays"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         ELSE"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         )"
                             Case Else
                                 stSQL = stSQL & "         END"
@@ -319,7 +319,7 @@ Partial Public Class frmTimeCard
                         stSQL = stSQL & " AND mst_SalaryItem.flgDelete = 0"
                         stSQL = stSQL & " AND data_SalaryForItem.SalaryItemID = " & drwList(idx0)("SalaryItemID")
                         Select Case DBType
-                            Case enuDBType.SQLServer
+                            Case DBTypes.SQLServer
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = '" & lastDay.ToString & "'"
                             Case Else
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = " & lastDay.ToOADate.ToString
@@ -327,42 +327,42 @@ Partial Public Class frmTimeCard
                         stSQL = stSQL & " AND data_SalaryForItem.StaffID = mst_Staff.StaffID)"
                         stSQL = stSQL & " IS NULL"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & " ,"
                             Case Else
                                 stSQL = stSQL & " THEN"
                         End Select
                         stSQL = stSQL & " 0"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & " ,"
                             Case Else
                                 stSQL = stSQL & " ELSE"
                         End Select
                         stSQL = stSQL & "         (SELECT ("
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         IIF("
                             Case Else
                                 stSQL = stSQL & "         CASE WHEN"
                         End Select
                         stSQL = stSQL & "                 mst_SalaryItem.forAnyTime = 1 OR (mst_SalaryItem.forTrafic = 1 AND mst_Staff.SaralyType <> 2)"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         THEN"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary * data_ReciptSaraly.totalDays"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         ,"
                             Case Else
                                 stSQL = stSQL & "         ELSE"
                         End Select
                         stSQL = stSQL & "                 data_SalaryForItem.salary"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & "         )"
                             Case Else
                                 stSQL = stSQL & "         END"
@@ -375,14 +375,14 @@ Partial Public Class frmTimeCard
                         stSQL = stSQL & " AND mst_SalaryItem.flgDelete = 0"
                         stSQL = stSQL & " AND data_SalaryForItem.SalaryItemID = " & drwList(idx0)("SalaryItemID")
                         Select Case DBType
-                            Case enuDBType.SQLServer
+                            Case DBTypes.SQLServer
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = '" & lastDay.ToString & "'"
                             Case Else
                                 stSQL = stSQL & " AND data_SalaryForItem.appDate = " & lastDay.ToOADate.ToString
                         End Select
                         stSQL = stSQL & " AND data_SalaryForItem.StaffID = mst_Staff.StaffID)"
                         Select Case DBType
-                            Case enuDBType.Access
+                            Case DBTypes.Access
                                 stSQL = stSQL & " )"
                             Case Else
                                 stSQL = stSQL & " END"
@@ -411,7 +411,7 @@ Partial Public Class frmTimeCard
                     stSQL = stSQL & " WHERE mst_Staff.StaffID = " & lstStaff.SelectedItem.itemdata.ToString
 
                     Select Case DBType
-                        Case enuDBType.SQLServer
+                        Case DBTypes.SQLServer
                             stSQL = stSQL & " AND SaralyCloseDate = '" & lastDay.ToString & "'"
                         Case Else
                             stSQL = stSQL & " AND SaralyCloseDate = " & lastDay.ToOADate.ToString
@@ -422,9 +422,9 @@ Partial Public Class frmTimeCard
                     oclsPrint.payMonth = dtpSaralyDay.Value.ToString("yyyy年MM月dd日")
                     oclsPrint.ShiftDate = indicateData.ToString("yyyy/MM/dd") & "～" & lastDay.ToString("yyyy/MM/dd")
                     Select Case DBType
-                        Case enuDBType.SQLite
+                        Case DBTypes.SQLite
                             dataAdapter = New SQLiteDataAdapter(stSQL, pbl_strConnectionString)
-                        Case enuDBType.Access
+                        Case DBTypes.Access
                             dataAdapter = New OleDbDataAdapter(stSQL, pbl_strConnectionString)
                         Case Else
                             dataAdapter = New SqlClient.SqlDataAdapter(stSQL, pbl_strConnectionString)
@@ -509,9 +509,9 @@ Partial Public Class frmTimeCard
                     Dim drB As Object
 
                     Select Case DBType
-                        Case enuDBType.SQLite
+                        Case DBTypes.SQLite
                             cn = New SQLiteConnection
-                        Case enuDBType.Access
+                        Case DBTypes.Access
                             cn = New OleDbConnection
                         Case Else
                             cn = New SqlClient.SqlConnection
@@ -520,9 +520,9 @@ Partial Public Class frmTimeCard
                     cn.Open()
 
                     Select Case DBType
-                        Case enuDBType.SQLite
+                        Case DBTypes.SQLite
                             cmdB = New SQLiteCommand(stSQL, cn)
-                        Case enuDBType.Access
+                        Case DBTypes.Access
                             cmdB = New OleDbCommand(stSQL, cn)
                         Case Else
                             cmdB = New SqlClient.SqlCommand(stSQL, cn)
@@ -595,9 +595,9 @@ Partial Public Class frmTimeCard
                     Dim dr As Object
 
                     Select Case DBType
-                        Case enuDBType.SQLite
+                        Case DBTypes.SQLite
                             cn = New SQLiteConnection
-                        Case enuDBType.Access
+                        Case DBTypes.Access
                             cn = New OleDbConnection
                         Case Else
                             cn = New SqlClient.SqlConnection
@@ -606,9 +606,9 @@ Partial Public Class frmTimeCard
                     cn.Open()
 
                     Select Case DBType
-                        Case enuDBType.SQLite
+                        Case DBTypes.SQLite
                             cmd = New SQLiteCommand(stSQL, cn)
-                        Case enuDBType.Access
+                        Case DBTypes.Access
                             cmd = New OleDbCommand(stSQL, cn)
                         Case Else
                             cmd = New SqlClient.SqlCommand(stSQL, cn)

@@ -73,6 +73,28 @@ Module mdlStd
     Public pbl_strgnrSystemName As String
 
     Public DBType As Integer
+    ''' <summary>DBType の値。setup.txt に数値で保存される</summary>
+    Public Enum DBTypes
+        SQLite = 0
+        Access = 1
+        SQLServer = 2
+    End Enum
+    ''' <summary>一覧の先頭に加える項目の種類</summary>
+    Public Enum ToriatukaiCode
+        NasiAri = 0
+        Zentai = 1
+        SlectErr = 2
+        Huka = 3
+    End Enum
+    Public Enum ePassUse
+        NotUse = 0
+        Use = 1
+    End Enum
+    ''' <summary>frmPrintSelectForTimeCard の OutState</summary>
+    Public Enum enmPrintOutType
+        ptoSlip = 1
+        ptoDakoku = 2
+    End Enum
     Public ServerName As String
     Public SQLIP As String
     Public PassWord As String
