@@ -104,9 +104,10 @@ Partial Public Class frmMasterBySection
 
             rs = cmdDB.ExecuteReader
 
+            lblSecondDay.Text = ""
             If rs.read Then
                 If Not IsDBNull(rs.item("cntCloseDay")) Then
-                    ' With a count of 0 the label is not written, so it keeps its earlier text.
+                    ' The label is cleared above, so a count of 0 leaves it empty.
                     If CInt(rs.item("cntCloseDay")) > 0 Then
                         lblSecondDay.Text = "別途" & rs.item("cntCloseDay") & "回の締め日"
                     End If

@@ -126,6 +126,12 @@ Partial Public Class frmMstStaff
 
     End Function
 
+    Private Sub btnAddStaff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddStaff.Click
+        ' addItem returns 0 when the dialog is cancelled, and then the list is left as it is.
+        Dim newID As Integer = addItem(0)
+        If newID <> 0 Then listSet(lstStaff, "mst_Staff", "StaffName", "StaffID", True, False, 0, "SectionID = " & cmbSection.SelectedItem.itemdata.ToString, newID)
+    End Sub
+
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         If lstStaff.SelectedIndex < 0 Then Exit Sub

@@ -200,15 +200,23 @@ Partial Public Class frmMstStaff
         FileOpen(1, saveDlg.FileName, OpenMode.Append)
 
 
-        ' The export always reads through SqlConnection, whatever DBType is.
-        Dim s_db_conn As SqlConnection = New SqlConnection
+        Dim s_db_conn As Object
+        Select Case DBType
+            Case DBTypes.SQLite : s_db_conn = New SQLiteConnection
+            Case DBTypes.Access : s_db_conn = New OleDb.OleDbConnection
+            Case Else : s_db_conn = New SqlConnection
+        End Select
         s_db_conn.ConnectionString = pbl_strConnectionString
         s_db_conn.Open()
 
-        Dim s_rc As SqlDataReader
-        Dim s_db_cmd As SqlCommand
+        Dim s_rc As Object
+        Dim s_db_cmd As Object
 
-        s_db_cmd = New SqlCommand(strSQL, s_db_conn)
+        Select Case DBType
+            Case DBTypes.SQLite : s_db_cmd = New SQLiteCommand(strSQL, s_db_conn)
+            Case DBTypes.Access : s_db_cmd = New OleDb.OleDbCommand(strSQL, s_db_conn)
+            Case Else : s_db_cmd = New SqlCommand(strSQL, s_db_conn)
+        End Select
         s_rc = s_db_cmd.ExecuteReader
 
         Do While s_rc.Read
