@@ -1,0 +1,11 @@
+#!/bin/bash
+# Sets this host up as the Japanese Windows the program was written for, for the start and the
+# tests: the ja_JP.SJIS locale (culture ja-JP, Shift_JIS as the default encoding) and the printer
+# stand-in, cups with a cups-pdf queue named PDF as the default (PDFs land in ~/PDF).
+locale -a 2>/dev/null | grep -qi '^ja_JP.sjis$' || localedef -f SHIFT_JIS -i ja_JP ja_JP.SJIS --no-warnings=ascii
+if command -v cupsd >/dev/null; then
+  pgrep -x cupsd >/dev/null || cupsd
+  for i in 1 2 3 4 5; do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 1; done
+  lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null || true
+  lpstat -d 2>/dev/null | grep -q 'PDF' || lpadmin -d PDF 2>/dev/null || true
+fi
