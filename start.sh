@@ -22,6 +22,11 @@ for f in tax2012.csv tax2013.csv; do
 done
 cp "$UPBIN/UpDate.exe" "$C\\Update.exe"
 cp "$UPBIN/UpDate.exe.config" "$C\\Update.exe.config"
+# Shell(custumFolder & "\Update.exe") checks the flat name, then Mono's launcher turns \ into /
+chmod +x "$C\\Update.exe"
+mkdir -p 'c:/PriveDexNet' && ln -sf "../../$C\\Update.exe" 'c:/PriveDexNet/Update.exe'
+# the updater reads upInfo.ini from its own folder, the working folder
+[ -f upInfo.ini ] || cp "$ROOT/002_UpDate/src/upInfo.ini" upInfo.ini
 export LANG=ja_JP.SJIS LC_ALL=ja_JP.SJIS
 if [ -n "$DISPLAY" ]; then exec mono PriveDex.exe "$@"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono PriveDex.exe "$@"

@@ -72,7 +72,7 @@ Public Class clsLog
         Dim objStream As StreamWriter
         Try
             'ファイルを書き込み用に開く
-            objStream = New StreamWriter(m_sOutputPath & "\" & m_sFileName, True, System.Text.Encoding.GetEncoding("shift-jis"))
+            objStream = New StreamWriter(Path.Combine(m_sOutputPath, m_sFileName), True, System.Text.Encoding.GetEncoding("shift-jis"))
 
             'ログの書き込み
 

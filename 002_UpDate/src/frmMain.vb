@@ -43,7 +43,7 @@ Public Class frmMain
 
             ShowInfo("メインファイルをダウンロード中...")
 
-            If DownloadFile(LzhAddr, pbl_strAppPath & "\temp.zip") < 0 Then
+            If DownloadFile(LzhAddr, Path.Combine(pbl_strAppPath, "temp.zip")) < 0 Then
                 Throw New Exception("メインファイルのダウンロードに失敗しました。")
             End If
 
@@ -53,7 +53,7 @@ Public Class frmMain
             'ZIP解凍
             Dim localFile As String
             '実行ファイル名は変えないようにする。
-            localFile = pbl_strAppPath & "\" & pbl_strQrEventFileName
+            localFile = Path.Combine(pbl_strAppPath, pbl_strQrEventFileName)
 
             If File.Exists(localFile & ".BAK") Then
                 File.Delete(localFile & ".BAK")
@@ -61,7 +61,7 @@ Public Class frmMain
 
             Rename(localFile, localFile & ".BAK")
 
-            If LhaExtractArchive(pbl_strAppPath & "\temp.zip", pbl_strAppPath) <> 0 Then
+            If LhaExtractArchive(Path.Combine(pbl_strAppPath, "temp.zip"), pbl_strAppPath) <> 0 Then
                 Rename(localFile & ".BAK", localFile)
                 Throw New Exception("ファイルの展開に失敗しました。正しくダウンロードできていない可能性があります。")
             End If
@@ -79,9 +79,9 @@ Public Class frmMain
                     'アドレス
                     RemoteFile = dldFolder & prv_clsRdf.pbl_strAdditionalFilesLink(intI)
                     'ディレクトリパス
-                    dirPath = pbl_strAppPath & "\" & prv_clsRdf.pbl_strAdditionalFilesLocal(intI)
+                    dirPath = Path.Combine(pbl_strAppPath, prv_clsRdf.pbl_strAdditionalFilesLocal(intI))
                     'ファイルパス
-                    localAdditionalFile = dirPath & "\" & prv_clsRdf.pbl_strAdditionalFilesLink(intI)
+                    localAdditionalFile = Path.Combine(dirPath, prv_clsRdf.pbl_strAdditionalFilesLink(intI))
 
                     If IsInsideFolder(pbl_strAppPath, dirPath) = False OrElse IsInsideFolder(pbl_strAppPath, localAdditionalFile) = False Then
                         Throw New Exception("追加ファイル" & (intI + 1).ToString & "の保存先が不正です。")

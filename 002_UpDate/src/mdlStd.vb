@@ -18,7 +18,7 @@ Module mdlStd
     Public pbl_strQrEventFilePath As String
     Public pbl_strQrEventAppPath As String
 
-    Public pbl_strInfoIniFilePath As String = pbl_strAppPath & "\upInfo.ini"
+    Public pbl_strInfoIniFilePath As String = Path.Combine(pbl_strAppPath, "upInfo.ini")
     Public pbl_strInfoHost As String
     Public pbl_strInfoXmlFileName As String
     Public dldFolder As String
@@ -49,6 +49,29 @@ Module mdlStd
         Catch excp As Exception
             MessageBox.Show(excp.Message, pbl_clsErr.MessageError, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Process.GetProcessesByName. Under Mono another managed program is named after the runtime
+    ''' (mono-sgen), not after its .exe, so there the runtime's processes that loaded that .exe are
+    ''' added.
+    ''' </summary>
+    Public Function GetProcessesByName(ByVal val_strName As String) As Process()
+        Dim a_lstProc As New List(Of Process)(Process.GetProcessesByName(val_strName))
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            For Each a_Proc As Process In Process.GetProcessesByName(Path.GetFileNameWithoutExtension(Process.GetCurrentProcess.MainModule.FileName))
+                Try
+                    For Each a_Module As ProcessModule In a_Proc.Modules
+                        If String.Compare(a_Module.ModuleName, val_strName & ".exe", True) = 0 Then
+                            a_lstProc.Add(a_Proc)
+                            Exit For
+                        End If
+                    Next
+                Catch excp As Exception
+                End Try
+            Next
+        End If
+        Return a_lstProc.ToArray
     End Function
 
     ''' <summary>
