@@ -135,7 +135,7 @@ Partial Public Class Main
 
         '**
         sql = "SELECT holyday FROM data_Holyday WHERE SectionID = " & importSectionID.ToString()
-        sql += " AND holyday >= '" & judgeDay.ToString("yyyyMMdd") & "'"
+        sql += " AND holyday >= '" & judgeDay.ToString("yyyy/MM/dd") & "'"
         Select Case DBType
             Case DBTypes.SQLite
                 cmd = New SQLiteDataAdapter(sql, pbl_strConnectionString)
@@ -184,7 +184,7 @@ Partial Public Class Main
 
                 sr = New StreamReader(drFile(i)("ファイル名").ToString, System.Text.Encoding.GetEncoding(932))
 
-                strSplit = Split(drFile(i)("ファイル名").ToString, "\")
+                strSplit = Split(drFile(i)("ファイル名").ToString, IO.Path.DirectorySeparatorChar)
                 strSplit = Split(strSplit(UBound(strSplit)), ".")
                 strTable = strSplit(0)
                 'zmst_Classify
@@ -245,13 +245,13 @@ Partial Public Class Main
                         End Select
                         cmd.ExecuteNonQuery()
                     Case "data_RecordTime"
-                        'すべて消す
+                        'judgeDay以降を消す
                         strSQL = "DELETE FROM data_RecordTime WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString() & ")"
                         Select Case DBType
                             Case DBTypes.SQLServer
-                                sql += " AND recordTime >= '" & judgeDay.ToString() & "'"
+                                strSQL += " AND recordTime >= '" & judgeDay.ToString() & "'"
                             Case Else
-                                sql += " AND recordTime >=" & judgeDay.ToOADate.ToString()
+                                strSQL += " AND recordTime >=" & judgeDay.ToOADate.ToString()
                         End Select
                         Select Case DBType
                             Case DBTypes.SQLite
@@ -263,13 +263,13 @@ Partial Public Class Main
                         End Select
                         cmd.ExecuteNonQuery()
                     Case "data_Schedule"
-                        'すべて消す
+                        'judgeDay以降を消す
                         strSQL = "DELETE FROM data_Schedule WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString() & ")"
                         Select Case DBType
                             Case DBTypes.SQLServer
-                                sql += " AND entryDate >= '" & judgeDay.ToString() & "'"
+                                strSQL += " AND entryDate >= '" & judgeDay.ToString() & "'"
                             Case Else
-                                sql += " AND entryDate >=" & judgeDay.ToOADate.ToString()
+                                strSQL += " AND entryDate >=" & judgeDay.ToOADate.ToString()
                         End Select
                         Select Case DBType
                             Case DBTypes.SQLite
@@ -909,7 +909,7 @@ Partial Public Class Main
                                 cmd.ExecuteNonQuery()
                             End If
                         Case "data_RecordTime"
-                            'すべて消したものを入れる
+                            'judgeDay以降を消したところに入れる
                             '親の採番コードで子の採番コードを捜してセット
                             drWork = dtStaff.Tables(0).Select("InChildID = " & dtIndata.Rows(j)("StaffID") & _
                                                               " AND SectionID = " & importSectionID.ToString)
@@ -944,7 +944,7 @@ Partial Public Class Main
                             End If
 
                         Case "data_Schedule"
-                            'すべて消したものを入れる
+                            'judgeDay以降を消したところに入れる
                             '親の採番コードで子の採番コードを捜してセット
                             drWork = dtStaff.Tables(0).Select("InChildID = " & dtIndata.Rows(j)("StaffID") & _
                                                               " AND SectionID = " & importSectionID.ToString)
@@ -1008,7 +1008,7 @@ Partial Public Class Main
 
             For saf = 0 To dtHoliday.Tables(0).Rows.Count - 1
                 If IsDBNull(dtHoliday.Tables(0).Rows(saf)("あり")) = True Then
-                    strSQL = "DELETE FROM data_Holyday WHERE holyday = '" & dtHoliday.Tables(0).Rows(saf)("holyday") & "'"
+                    strSQL = "DELETE FROM data_Holyday WHERE holyday = '" & dtHoliday.Tables(0).Rows(saf)("holyday") & "' AND SectionID = " & importSectionID.ToString()
                     Select Case DBType
                         Case DBTypes.SQLite
                             cmd = New SQLiteCommand(strSQL, CType(cn, SQLiteConnection))

@@ -194,10 +194,10 @@ Partial Public Class Main
 
         'HOLIDAY
         strSQL = "SELECT holyday FROM data_Holyday WHERE SectionID = " & importSectionID.ToString
-        ' The holiday filter compares text in yyyyMMdd form. That form is fixed-width with the
-        ' year first, so text order matches date order. Holidays before judgeDay are never loaded
-        ' and so never deleted below.
-        strSQL = strSQL & " AND holyday >= '" & judgeDay.ToString("yyyyMMdd") & "'"
+        ' The holiday filter compares text in yyyy/MM/dd form, as the calendar stores it. That form
+        ' is fixed-width with the year first, so text order matches date order. Holidays before
+        ' judgeDay are never loaded and so never deleted below.
+        strSQL = strSQL & " AND holyday >= '" & judgeDay.ToString("yyyy/MM/dd") & "'"
         Select Case DBType
             Case 0
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
@@ -264,7 +264,7 @@ Partial Public Class Main
 
                 ' The table name is the file name without folder and extension. Everything after
                 ' the first dot is dropped.
-                Dim splt() As String = Split(drFile(k)("ファイル名").ToString, "\")
+                Dim splt() As String = Split(drFile(k)("ファイル名").ToString, IO.Path.DirectorySeparatorChar)
                 Dim str() As String = Split(splt(UBound(splt)), ".")
                 Dim tableStr As String = str(0)
 
@@ -335,9 +335,9 @@ Partial Public Class Main
                         sql = "DELETE FROM data_RecordTime WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString & ")"
                         Select Case DBType
                             Case 2
-                                strSQL = strSQL & " AND recordTime >= '" & judgeDay.ToString & "'"
+                                sql = sql & " AND recordTime >= '" & judgeDay.ToString & "'"
                             Case Else
-                                strSQL = strSQL & " AND recordTime >=" & judgeDay.ToOADate.ToString
+                                sql = sql & " AND recordTime >=" & judgeDay.ToOADate.ToString
                         End Select
                         Select Case DBType
                             Case 0
@@ -352,9 +352,9 @@ Partial Public Class Main
                         sql = "DELETE FROM data_Schedule WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString & ")"
                         Select Case DBType
                             Case 2
-                                strSQL = strSQL & " AND entryDate >= '" & judgeDay.ToString & "'"
+                                sql = sql & " AND entryDate >= '" & judgeDay.ToString & "'"
                             Case Else
-                                strSQL = strSQL & " AND entryDate >=" & judgeDay.ToOADate.ToString
+                                sql = sql & " AND entryDate >=" & judgeDay.ToOADate.ToString
                         End Select
                         Select Case DBType
                             Case 0

@@ -11,11 +11,21 @@ Partial Public Class Main
 
 
     Private Sub linkChildDownlod_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkChildDownlod.LinkClicked
-        System.Diagnostics.Process.Start("http://files.vendor.example/PriveDexChild/PriveDexChildSetUp.zip")
+        ' Mono's shell execute does not reach the desktop's opener, so on Unix xdg-open takes the address.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", "http://files.vendor.example/PriveDexChild/PriveDexChildSetUp.zip")
+        Else
+            System.Diagnostics.Process.Start("http://files.vendor.example/PriveDexChild/PriveDexChildSetUp.zip")
+        End If
     End Sub
 
     Private Sub linkHowTo_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkHowTo.LinkClicked
-        System.Diagnostics.Process.Start("http://www.vendor.example/kn_net.htm")
+        ' Mono's shell execute does not reach the desktop's opener, so on Unix xdg-open takes the address.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", "http://www.vendor.example/kn_net.htm")
+        Else
+            System.Diagnostics.Process.Start("http://www.vendor.example/kn_net.htm")
+        End If
     End Sub
 
 
@@ -39,7 +49,8 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub Main_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Main_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize, Me.Load
+        ' Mono maximizes the form before the font scaling moves the panels, so Load places them again.
         ' Pins the menu 20 pixels inside the right edge.
         pnlMenu.Left = Me.Width - pnlMenu.Width - 20
 

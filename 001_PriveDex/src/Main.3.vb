@@ -358,13 +358,13 @@ Partial Public Class Main
                 frm.Refresh()
 
                 Dim strFilePath As String
-                strFilePath = stytoku.HyoujiItem(0).SyutokuVale & "\bssift.bak"
+                strFilePath = IO.Path.Combine(stytoku.HyoujiItem(0).SyutokuVale, "bssift.bak")
                 ' File.Copy without overwrite throws if the target exists, hence the delete.
                 If System.IO.File.Exists(strFilePath) Then
                     System.IO.File.Delete(strFilePath)
                 End If
 
-                System.IO.File.Copy(pbl_strAppPath & "\" & "bssift.db", strFilePath)
+                System.IO.File.Copy(IO.Path.Combine(pbl_strAppPath, "bssift.db"), strFilePath)
 
                 frm.Close()
 

@@ -243,6 +243,8 @@ Partial Public Class Main
         End With
 
         frm.ShowDialog()
+        ' Disposed here: under Mono a login form left to the finalizer can throw there and end the program.
+        frm.Dispose()
         If frm.loginCancel = True Then Exit Sub
 
         Dim frm2 As New frmChkTimeCard

@@ -44,17 +44,17 @@ Partial Public Class Main
                 Dim objCmd
                 Dim objDa
 
-                If Not Directory.Exists(custumFolder & "\bcup") Then
-                    Directory.CreateDirectory(custumFolder & "\bcup")
+                If Not Directory.Exists(IO.Path.Combine(custumFolder, "bcup")) Then
+                    Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup"))
                 End If
 
                 ' The csv folder is emptied on every run, so the ZIP holds only files from this
                 ' export.
-                If Directory.Exists(custumFolder & "\bcup\csv") Then
-                    Directory.Delete(custumFolder & "\bcup\csv", True)
+                If Directory.Exists(IO.Path.Combine(custumFolder, "bcup", "csv")) Then
+                    Directory.Delete(IO.Path.Combine(custumFolder, "bcup", "csv"), True)
                 End If
 
-                Directory.CreateDirectory(custumFolder & "\bcup\csv")
+                Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup", "csv"))
 
                 Dim idx2 As Integer = 0
                 Dim flgExport As Boolean = False
@@ -204,7 +204,7 @@ Partial Public Class Main
 
                 ' zzzz.csv holds the cutoff date and the section ID, so the importing side knows
                 ' which section and period the files cover.
-                FileOpen(1, custumFolder & "\bcup\csv\zzzz.csv", OpenMode.Output)
+                FileOpen(1, IO.Path.Combine(custumFolder, "bcup", "csv", "zzzz.csv"), OpenMode.Output)
 
                 Dim dtAppDate As Date
                 ' Turning the date into a short date string and back drops the time of day, so the
@@ -268,9 +268,9 @@ Partial Public Class Main
 
                         strSQL = "SELECT data_Holyday.* FROM " & tbl(i)
                         strSQL = strSQL & " WHERE SectionID = " & intSectionID.ToString
-                        ' holyday is compared as fixed-width yyyyMMdd text. Text order matches
-                        ' date order only because every value has the same length.
-                        strSQL = strSQL & " AND holyday >= '" & dtAppDate.ToString("yyyyMMdd") & "'"
+                        ' holyday is compared as fixed-width yyyy/MM/dd text, as the calendar stores
+                        ' it. Text order matches date order only because every value has the same length.
+                        strSQL = strSQL & " AND holyday >= '" & dtAppDate.ToString("yyyy/MM/dd") & "'"
 
                     ElseIf tbl(i) = "data_RecordTime" Then
 
@@ -346,9 +346,9 @@ Partial Public Class Main
                     If tbl(i) = "mst_Classify" Then
                         ' mst_Classify is written as zmst_Classify.csv, so its file name differs
                         ' from its table name.
-                        FileOpen(1, custumFolder & "\bcup\csv\" & "z" & tbl(i) & ".csv", OpenMode.Output)
+                        FileOpen(1, IO.Path.Combine(custumFolder, "bcup", "csv", "z" & tbl(i) & ".csv"), OpenMode.Output)
                     Else
-                        FileOpen(1, custumFolder & "\bcup\csv\" & tbl(i) & ".csv", OpenMode.Output)
+                        FileOpen(1, IO.Path.Combine(custumFolder, "bcup", "csv", tbl(i) & ".csv"), OpenMode.Output)
                     End If
 
                     ' RT is still empty here. Opening for Output creates or truncates the file
@@ -356,10 +356,12 @@ Partial Public Class Main
                     Print(1, RT)
                     FileClose(1)
 
+                    ' The rows are appended in Shift_JIS (code page 932), as the import reads them.
+                    Dim sw As StreamWriter
                     If tbl(i) = "mst_Classify" Then
-                        FileOpen(1, custumFolder & "\bcup\csv\" & "z" & tbl(i) & ".csv", OpenMode.Append)
+                        sw = New StreamWriter(IO.Path.Combine(custumFolder, "bcup", "csv", "z" & tbl(i) & ".csv"), True, System.Text.Encoding.GetEncoding(932))
                     Else
-                        FileOpen(1, custumFolder & "\bcup\csv\" & tbl(i) & ".csv", OpenMode.Append)
+                        sw = New StreamWriter(IO.Path.Combine(custumFolder, "bcup", "csv", tbl(i) & ".csv"), True, System.Text.Encoding.GetEncoding(932))
                     End If
 
                     For ColNum = 0 To ds.Tables(0).Columns.Count - 1
@@ -371,7 +373,7 @@ Partial Public Class Main
 
                     RT = RT + vbNewLine
 
-                    Print(1, RT)
+                    sw.Write(RT)
                     RT = ""
 
                     frmProgress.ProgressBar2.Maximum = ds.Tables(0).Rows.Count
@@ -394,11 +396,11 @@ Partial Public Class Main
                         Next
 
                         RT = RT + vbNewLine
-                        Print(1, RT)
+                        sw.Write(RT)
                         RT = ""
                     Next
 
-                    FileClose(1)
+                    sw.Close()
 
                 Next
 
@@ -409,7 +411,7 @@ Partial Public Class Main
                 'ZIPファイルの作成
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-                Dim strTargetFolder As String = custumFolder & "\bcup\csv"
+                Dim strTargetFolder As String = IO.Path.Combine(custumFolder, "bcup", "csv")
                 Dim blnRecurse As Boolean = True
                 ' FastZip packs the csv folder and its subfolders with no file filter, and an
                 ' existing file at the chosen path is overwritten.

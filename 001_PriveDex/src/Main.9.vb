@@ -51,16 +51,16 @@ Partial Public Class Main
             Try
 
                 '対象ディレクトリ(PriveDexフォルダの中の)にダミーのbcupフォルダを作る
-                If Directory.Exists(custumFolder & "\bcup") = False Then
-                    Directory.CreateDirectory(custumFolder & "\bcup")
+                If Directory.Exists(IO.Path.Combine(custumFolder, "bcup")) = False Then
+                    Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup"))
                 End If
                 ' The csv folder is wiped and recreated, so the zip holds only the files from this
                 ' export. The import uses and wipes the same folder.
-                If Directory.Exists(custumFolder & "\bcup\csv") Then
-                    Directory.Delete(custumFolder & "\bcup\csv", True)
+                If Directory.Exists(IO.Path.Combine(custumFolder, "bcup", "csv")) Then
+                    Directory.Delete(IO.Path.Combine(custumFolder, "bcup", "csv"), True)
                 End If
 
-                Directory.CreateDirectory(custumFolder & "\bcup\csv")
+                Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup", "csv"))
                 'お知らせは親に送らない
                 Dim i As Integer = 0
                 Dim sql As String
@@ -191,14 +191,16 @@ Partial Public Class Main
 
                 ' The header goes in zzzz.csv so that it sorts first when the import lists the
                 ' files by name in descending order. The import reads only files(0) for this line.
-                FileOpen(1, custumFolder & "\bcup\csv\" & "zzzz.csv", OpenMode.Output)
+                ' The header and the tables are written in Shift_JIS (code page 932), as the import
+                ' reads them.
+                Dim sw As New StreamWriter(IO.Path.Combine(custumFolder, "bcup", "csv", "zzzz.csv"), False, System.Text.Encoding.GetEncoding(932))
                 ' The cutoff is six months before today. Going through ToShortDateString drops the
                 ' time of day, so the cutoff falls at midnight.
                 Dim d As Date = Now.AddMonths(-6).ToShortDateString
                 ' Header fields: token 0 "fromParent", 1 section name, 2 output type, 3 cutoff
                 ' date as yyyy/MM/dd. The import reads tokens 0, 1 and 3 in this layout.
-                Print(1, "fromParent," & strSectionName & "," & f.outPutType.ToString() & "," & d.ToString("yyyy/MM/dd"))
-                FileClose(1)
+                sw.Write("fromParent," & strSectionName & "," & f.outPutType.ToString() & "," & d.ToString("yyyy/MM/dd"))
+                sw.Close()
 
                 For i = 0 To cnt - 1
                     f3.ProgressBar3.Value += 1
@@ -223,9 +225,9 @@ Partial Public Class Main
                             sql = sql & " AND StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & intSectionID.ToString & ")"
 
                         Case "data_Holyday"    'sectionIDを直接持っていないので条件が違ってくる
-                            ' holyday is compared as a yyyyMMdd string. This ordering only works
-                            ' because that format sorts the same way as the dates.
-                            sql = sql & " WHERE holyday >= '" & d.ToString("yyyyMMdd") & "'"
+                            ' holyday is compared as a yyyy/MM/dd string, as the calendar stores it. This
+                            ' ordering only works because that format sorts the same way as the dates.
+                            sql = sql & " WHERE holyday >= '" & d.ToString("yyyy/MM/dd") & "'"
                             sql = sql & " AND SectionID = " & intSectionID.ToString
 
                         Case "data_RecordTime"   'sectionIDを直接持っていないので条件が違ってくる
@@ -290,9 +292,9 @@ Partial Public Class Main
                     If strTableNames(i) = "mst_Classify" Then
                         ' mst_Classify is written as zmst_Classify.csv. In descending name order
                         ' it then comes right after zzzz.csv and before every other table file.
-                        FileOpen(1, custumFolder & "\bcup\csv\z" & strTableNames(i) & ".csv", OpenMode.Output)
+                        FileOpen(1, IO.Path.Combine(custumFolder, "bcup", "csv", "z" & strTableNames(i) & ".csv"), OpenMode.Output)
                     Else
-                        FileOpen(1, custumFolder & "\bcup\csv\" & strTableNames(i) & ".csv", OpenMode.Output)
+                        FileOpen(1, IO.Path.Combine(custumFolder, "bcup", "csv", strTableNames(i) & ".csv"), OpenMode.Output)
                     End If
 
                     ' Print adds no line break, so this empty write only creates or truncates the
@@ -302,9 +304,9 @@ Partial Public Class Main
 
                     'データをCSVに書く
                     If strTableNames(i) = "mst_Classify" Then
-                        FileOpen(1, custumFolder & "\bcup\csv\z" & strTableNames(i) & ".csv", OpenMode.Append)
+                        sw = New StreamWriter(IO.Path.Combine(custumFolder, "bcup", "csv", "z" & strTableNames(i) & ".csv"), True, System.Text.Encoding.GetEncoding(932))
                     Else
-                        FileOpen(1, custumFolder & "\bcup\csv\" & strTableNames(i) & ".csv", OpenMode.Append)
+                        sw = New StreamWriter(IO.Path.Combine(custumFolder, "bcup", "csv", strTableNames(i) & ".csv"), True, System.Text.Encoding.GetEncoding(932))
                     End If
                     For c = 0 To ds.Tables(0).Columns.Count - 1
                         ' The dbname_ prefix is stripped from column captions, so the header holds
@@ -312,7 +314,7 @@ Partial Public Class Main
                         t = t & """" & ds.Tables(0).Columns(c).Caption.Replace("dbname_", "") & ""","
                     Next
                     t = t & vbCrLf
-                    Print(1, t)
+                    sw.Write(t)
                     t = ""
 
                     f3.ProgressBar2.Maximum = ds.Tables(0).Rows.Count
@@ -332,19 +334,19 @@ Partial Public Class Main
                             ' including the last one.
                             t = t & """" & ds.Tables(0).Rows(r)(c).ToString().Replace(vbCrLf, "<br>") & ""","
                         Next
-                        ' The CRLF is added by hand because Print writes none.
+                        ' The CRLF is added by hand because Write writes none.
                         t = t & vbCrLf
-                        Print(1, t)
+                        sw.Write(t)
                         t = ""
                     Next
-                    FileClose(1)
+                    sw.Close()
 
                 Next
 
                 f3.Close()
 
 
-                Dim fileOrFolder As String = custumFolder & "\bcup\csv"
+                Dim fileOrFolder As String = IO.Path.Combine(custumFolder, "bcup", "csv")
                 'フォルダ下すべてをzipするのでOK
                 Dim recurse As Boolean = True
 
@@ -398,16 +400,16 @@ Partial Public Class Main
             End If
 
             Dim flgRet As Boolean = False
-            If Directory.Exists(custumFolder & "\bcup") = False Then
-                Directory.CreateDirectory(custumFolder & "\bcup")
+            If Directory.Exists(IO.Path.Combine(custumFolder, "bcup")) = False Then
+                Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup"))
             End If
-            If Directory.Exists(custumFolder & "\bcup\csv") Then
-                Directory.Delete(custumFolder & "\bcup\csv", True)
+            If Directory.Exists(IO.Path.Combine(custumFolder, "bcup", "csv")) Then
+                Directory.Delete(IO.Path.Combine(custumFolder, "bcup", "csv"), True)
             End If
 
-            Directory.CreateDirectory(custumFolder & "\bcup\csv")
+            Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup", "csv"))
 
-            Dim zipName As String = custumFolder & "\bcup\csv"
+            Dim zipName As String = IO.Path.Combine(custumFolder, "bcup", "csv")
             Dim fileSpec As String = ""
             Dim fz As New ICSharpCode.SharpZipLib.Zip.FastZip
 
@@ -428,11 +430,11 @@ Partial Public Class Main
 
             ' Only top-level .csv files are read. The folder was recreated above, so they all come
             ' from the chosen package.
-            For Each fileName In My.Computer.FileSystem.GetFiles(custumFolder & "\bcup\csv", FileIO.SearchOption.SearchTopLevelOnly, "*.csv")
+            For Each fileName In My.Computer.FileSystem.GetFiles(IO.Path.Combine(custumFolder, "bcup", "csv"), FileIO.SearchOption.SearchTopLevelOnly, "*.csv")
                 fileName = System.IO.Path.GetFileName(fileName)
                 row = dtukeList.NewRow
-                row("ファイル名") = custumFolder & "\bcup\csv\" & fileName
-                row("ファイル保存日時") = FileDateTime(custumFolder & "\bcup\csv\" & fileName)
+                row("ファイル名") = IO.Path.Combine(custumFolder, "bcup", "csv", fileName)
+                row("ファイル保存日時") = FileDateTime(IO.Path.Combine(custumFolder, "bcup", "csv", fileName))
                 dtukeList.Rows.Add(row)
             Next
 

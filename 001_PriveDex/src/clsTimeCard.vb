@@ -1273,6 +1273,7 @@ Public Class clsTimeCard
             ' This loop runs after the break deduction, so base pay, zone premiums and day-type
             ' premiums are all figured on hours net of the automatic break. Day figures join the
             ' period totals only here.
+            Dim dayPaid As Boolean = False
             For index = 0 To zoneTimeSuu - 1
 
                 zoneTime(index).ZoneTime = zoneTime(index).ZoneTime + tmpZoneTime(index).ZoneTime
@@ -1282,13 +1283,13 @@ Public Class clsTimeCard
 
                 If tmpZoneTime(index).ZoneTime > 0 Then
                     ' SaralyType 0 multiplies cuurentSalaly by the zone's hours. SaralyType 1 adds
-                    ' cuurentSalaly once for each zone that has hours on the day, so a day spread
-                    ' over two zones adds it twice.
+                    ' cuurentSalaly once a day, to the first zone that has hours on the day.
                     Select Case SaralyType
                         Case 0
                             zoneTime(index).baseSaraly = zoneTime(index).baseSaraly + cuurentSalaly * tmpZoneTime(index).ZoneTime
                         Case 1
-                            zoneTime(index).baseSaraly = zoneTime(index).baseSaraly + cuurentSalaly
+                            If Not dayPaid Then zoneTime(index).baseSaraly = zoneTime(index).baseSaraly + cuurentSalaly
+                            dayPaid = True
 
                         Case 2
                             ' SaralyType 2 overwrites totalBaseSaraly with the day's salary, so
@@ -1985,6 +1986,7 @@ Public Class clsTimeCard
             Next
 
             ' Pay figures here use the scheduled hours left after the break.
+            Dim dayPaid As Boolean = False
             For index = 0 To zoneTimeSuu - 1
 
                 zoneTime(index).ZoneTime = zoneTime(index).ZoneTime + tmpZoneTime(index).ZoneTime
@@ -1996,7 +1998,8 @@ Public Class clsTimeCard
                         Case 0
                             zoneTime(index).baseSaraly = zoneTime(index).baseSaraly + cuurentSalaly * tmpZoneTime(index).ZoneTime
                         Case 1
-                            zoneTime(index).baseSaraly = zoneTime(index).baseSaraly + cuurentSalaly
+                            If Not dayPaid Then zoneTime(index).baseSaraly = zoneTime(index).baseSaraly + cuurentSalaly
+                            dayPaid = True
 
                         Case 2
                             totalBaseSaraly = cuurentSalaly

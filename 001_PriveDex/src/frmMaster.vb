@@ -490,7 +490,7 @@ Public Class frmMaster
                 column.HeaderText = HyoujiItem(Humei).HjName
                 column.CellTemplate.Style.Alignment = HyoujiItem(Humei).Align
                 column.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                column.Width = HyoujiItem(Humei).Haba
+                column.Width = Math.Max(HyoujiItem(Humei).Haba, column.MinimumWidth)
                 column.ReadOnly = HyoujiItem(Humei).ReadOn
                 column.Visible = HyoujiItem(Humei).Hyouji
                 ' Header-click sorting is off because the move buttons treat the neighbouring grid

@@ -175,20 +175,15 @@ Partial Public Class frmMasterBySection
     End Sub
 
     ''' <summary>
-    ''' 選択中の項目を確認後に削除し、削除したらTrueを返す。部署のときはその部署の従業形態・
-    ''' 勤務パターン・追加締め日も消す。
+    ''' 選択中の項目を確認後に削除し、削除したらTrueを返す。
     ''' </summary>
     Private Function deleteItem(ByVal targetList As System.Windows.Forms.ListBox, ByVal TblID As String) As Boolean
         If targetList.SelectedIndex < 0 Then Return False
         If MsgBox("本当に削除しますか?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return False
 
-        Dim tbls() As String = {"mst_" & TblID}
-        If TblID = "Section" Then tbls = New String() {"mst_Section", "mst_Classify", "mst_WorkPat", "data_SectionDate"}
         Dim prms As New List(Of Object)
         Dim cn As Object = openDB()
-        For Each tbl As String In tbls
-            newCmd("DELETE FROM " & tbl & " WHERE " & TblID & "ID = " & bindValue(prms, CInt(targetList.SelectedItem.itemdata)) & ";", cn, prms).ExecuteNonQuery()
-        Next
+        newCmd("DELETE FROM mst_" & TblID & " WHERE " & TblID & "ID = " & bindValue(prms, CInt(targetList.SelectedItem.itemdata)) & ";", cn, prms).ExecuteNonQuery()
         cn.Close()
         Return True
     End Function

@@ -578,7 +578,7 @@ Partial Public Class frmMstStaff
                 dgc.HeaderText = HyoujiItem(i).HjName
                 dgc.CellTemplate.Style.Alignment = HyoujiItem(i).Align
                 dgc.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                dgc.Width = HyoujiItem(i).Haba
+                dgc.Width = Math.Max(HyoujiItem(i).Haba, dgc.MinimumWidth)
                 dgc.ReadOnly = HyoujiItem(i).ReadOn
                 dgc.Visible = HyoujiItem(i).Hyouji
                 ' With sorting off, rows stay in the query's ORDER BY order, which the cursor
@@ -612,7 +612,7 @@ Partial Public Class frmMstStaff
 
         comboColumn.Name = motoFld
         comboColumn.HeaderText = HeadTxt
-        comboColumn.Width = HWid
+        comboColumn.Width = Math.Max(HWid, comboColumn.MinimumWidth)
         comboColumn.Visible = Hyouji
         Return comboColumn
     End Function

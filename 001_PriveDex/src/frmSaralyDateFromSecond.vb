@@ -8,6 +8,7 @@ Public Class frmSaralyDateFromSecond
     Dim HyoujiItem() As St_InCode
     Dim HyoujiItemSuu As Integer
     Dim strWhere As String
+    Dim editCloseDay As String
     ''' <summary>
     ''' Holds one entry per grid column. SetupGrid uses Name as both the bound field and the column
     ''' name. CellFormatting and CurrentCellChanged find entries by header text, so each HjName must
@@ -482,10 +483,10 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
         If strCloum <> "" Then
 
-            ' The WHERE clause takes CloseDay from the current grid row and SectionID from this
-            ' form, so only that section's record is touched.
+            ' The WHERE clause takes the CloseDay the row had before the edit (CellBeginEdit) and
+            ' SectionID from this form, so only that section's record is touched.
             strCode = "UPDATE data_SectionDate SET " & strCloum & " = '" & strValue1 & "'"
-            strCode = strCode & " WHERE CloseDay = " & DataGridView1.Item("CloseDay", DataGridView1.SelectedCells(0).RowIndex).Value.ToString
+            strCode = strCode & " WHERE CloseDay = " & editCloseDay
             strCode = strCode & " AND SectionID = " & selectedSectionID.ToString
 
 
@@ -521,6 +522,10 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
         End If
 
+    End Sub
+    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
+        ' Kept for CellValueChanged, which finds the record by this closing day.
+        editCloseDay = DataGridView1.Item("CloseDay", e.RowIndex).Value.ToString
     End Sub
     Private Sub DataGridView1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellChanged
 

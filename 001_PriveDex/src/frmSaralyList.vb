@@ -1306,6 +1306,7 @@ Public Class frmSaralyList
         Dim i As Integer
         Dim im As Integer
         Dim wSum As Double
+        Dim sectionUpNomalDayWithHoliday As Integer = upNomalDayWithHoliday
         For i = 0 To dtsSalaly.Tables(0).Rows.Count - 1
             SuuSi = 0
             ' For all sections, every mst_Staff row with this StaffCode is collected. The first
@@ -1400,9 +1401,12 @@ Public Class frmSaralyList
                 TCD.zoneTimeSuu = TCD.zoneTimeSuu + 1
             Loop
             DB_Reader.close()
-            ' Staff with their own time bands use their own addUsualUpWithHoliday.
+            ' Staff with their own time bands use their own addUsualUpWithHoliday; everyone else
+            ' uses the section's, which is put back after the loop.
             If flgUseSectionTimeZone = True Then
                 upNomalDayWithHoliday = dtsSalaly.Tables(0).Rows(i).Item("addUsualUpWithHoliday")
+            Else
+                upNomalDayWithHoliday = sectionUpNomalDayWithHoliday
             End If
             ' These are zeroed before accumulating, since the added columns start as DBNull.
             dtsSalaly.Tables(0).Rows(i).Item("労働日数") = 0
@@ -1461,6 +1465,7 @@ Public Class frmSaralyList
             Next
 
         Next
+        upNomalDayWithHoliday = sectionUpNomalDayWithHoliday
         DBcon.close()
 
         ' HyoujiItem now holds the 9-column unconfirmed layout, which indicateSaralyTable replaces

@@ -591,7 +591,7 @@ Partial Public Class frmSchedule
             SyokaiSumType = True
 
             'DataGridView設定
-            grdEachTime.Columns.Clear()
+            grdSumType.Columns.Clear()
             SetupGrid(grdSumType, bindingSourceSumType)
 
         End If

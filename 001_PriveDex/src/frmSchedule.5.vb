@@ -230,7 +230,7 @@ Partial Public Class frmSchedule
                 col.HeaderText = HyoujiItem(i).HjName   '列に表示される表題
                 col.CellTemplate.Style.Alignment = HyoujiItem(i).align                  '文字列のセルに対する書式
                 col.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                col.Width = HyoujiItem(i).Haba       '列表示幅
+                col.Width = Math.Max(HyoujiItem(i).Haba, col.MinimumWidth)       '列表示幅
                 col.ReadOnly = HyoujiItem(i).ReadOn   '編集不可
                 col.Visible = HyoujiItem(i).Hyouji                         '列の表示/非表示を設定
                 col.SortMode = DataGridViewColumnSortMode.NotSortable       'ソート指定

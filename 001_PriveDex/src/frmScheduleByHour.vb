@@ -206,6 +206,8 @@ Public Class frmScheduleByHour
             MidnightHour = DR.item("MidNightHour")
         End If
         DR.close()
+        ' The hour columns start at MidnightHour, so they are built again for the section.
+        Syokai = False
 
         SQL = "SELECT StaffID, SundayPat, MondayPat, TuesdayPat, WednesdayPat, ThirthdayPat, FridayPat, SaturdayPat"
         SQL = SQL & " FROM mst_Staff "
@@ -416,7 +418,9 @@ Public Class frmScheduleByHour
                                 endTime = CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & (ci - 1 + MidnightHour).ToString & ":00:00")
                             End If
 
-                            If dRow1.Length > ScheduleID Then
+                            ' A stored record that starts at or after the run's end (a later run's
+                            ' record, or the next day's beyond the grid's hours) is not paired.
+                            If dRow1.Length > ScheduleID AndAlso dRow1(ScheduleID).Item("startTime") < IIf(DBType = 2, endTime, endTime.ToOADate) Then
                                 Select Case DBType
                                     Case 2
                                         ' In these comparisons entryDate holds the stored record's
@@ -478,7 +482,7 @@ Public Class frmScheduleByHour
                 ' next day at 8 + MidnightHour, e.g. 13:00 when MidnightHour is 5.
                 endTime = CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (32 - (24 - MidnightHour)).ToString & ":00:00")
 
-                If dRow1.Length > ScheduleID Then
+                If dRow1.Length > ScheduleID AndAlso dRow1(ScheduleID).Item("startTime") < IIf(DBType = 2, endTime, endTime.ToOADate) Then
                     Select Case DBType
                         Case 2
                             startDate = dRow1(ScheduleID).Item("startTime")
@@ -488,7 +492,8 @@ Public Class frmScheduleByHour
                             entryDate = Date.FromOADate(Val(dRow1(ScheduleID).Item("endTime")))
                     End Select
 
-                    If startDate = startTime And entryDate = endTime Then
+                    ' A record running past the window end is unchanged when its start is.
+                    If startDate = startTime And entryDate >= endTime Then
                     Else
                         outSQL = outSQL & "UPDATE data_Schedule SET WorkPatID = 0"
                         Select Case DBType
@@ -760,8 +765,8 @@ Public Class frmScheduleByHour
         HyoujiItem(HyoujiItemSuu - 1).Hyouji = False
 
         GetData(SQL, bindingSourceShift)
-        ' Columns are created only on the first load. Later calls just rebind the new data to the
-        ' existing columns by their H names.
+        ' Columns are created on the first load and for each section. Later calls just rebind the
+        ' new data to the existing columns by their H names.
         If Syokai = False Then
             Syokai = True
             grdShift.Columns.Clear()
@@ -1044,7 +1049,7 @@ Public Class frmScheduleByHour
                 tmpCell.CellTemplate.Style.Alignment = HyoujiItem(i).Align
                 tmpCell.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
-                tmpCell.Width = HyoujiItem(i).Haba
+                tmpCell.Width = Math.Max(HyoujiItem(i).Haba, tmpCell.MinimumWidth)
                 tmpCell.ReadOnly = HyoujiItem(i).ReadOn
                 tmpCell.Visible = HyoujiItem(i).Hyouji
                 tmpCell.SortMode = DataGridViewColumnSortMode.NotSortable

@@ -227,6 +227,7 @@ Partial Public Class frmTimeCard
                 .doKyukeiEveryRound = CBool(rd.item("everyRound"))
                 .useDetailUpPat = CBool(rd.item("useDetailUpPat"))
                 .upNomalDayWithHoliday = CInt(rd.item("addUsualUpWithHoliday"))
+                .sectionUpNomalDayWithHoliday = .upNomalDayWithHoliday
                 .holydayUpPatSec = CInt(rd.item("holydayUpPat"))
                 .saturdayUpPatSec = CInt(rd.item("SaturdayUpPat"))
                 .holydayUpValueSec = CType(rd.item("holydayUpValue"), Double)

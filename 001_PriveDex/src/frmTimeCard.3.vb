@@ -55,10 +55,12 @@ Partial Public Class frmTimeCard
             SinkokuType = dr.item("SinkokuType")
             FuyouSuu = dr.item("FuyouSuu")
             UseStaffTimeZone = dr.item("UseStaffTimeZone")
-            ' upNomalDayWithHoliday is read only for staff-specific time bands. For other staff it
-            ' keeps whatever value it already had.
+            ' Staff with their own time bands use their own addUsualUpWithHoliday; everyone else
+            ' uses the section's.
             If UseStaffTimeZone Then
                 upNomalDayWithHoliday = dr.item("addUsualUpWithHoliday")
+            Else
+                upNomalDayWithHoliday = sectionUpNomalDayWithHoliday
             End If
             NoZoneUp = dr.item("NoZoneUp")
             NoHolydayUp = dr.item("NoHolydayUp")
@@ -236,7 +238,7 @@ Partial Public Class frmTimeCard
                     grdTimeCard.Columns(i).HeaderText = "実労"
             End Select
         Next
-        grdTimeCard.Columns(cls_timeCard.columnCount + 1).Width = 0
+        grdTimeCard.Columns(cls_timeCard.columnCount + 1).Width = grdTimeCard.Columns(cls_timeCard.columnCount + 1).MinimumWidth
         grdTimeCard.Columns(cls_timeCard.columnCount + 1).Visible = False
 
         Dim iDay As Date

@@ -141,7 +141,7 @@ Partial Public Class frmTimeCard
 
             '以前金額表示チェック
             strsql = "SELECT SUM(totalTeateForTax) AS 以前課税手当て"
-            strsql = strsql & ", SUM(totalTeateForTax) AS 以前課税免除控除"
+            strsql = strsql & ", SUM(totalKoujoForTax) AS 以前課税免除控除"
             strsql = strsql & ", SUM(BaseSaraly) AS 以前基本給"
             strsql = strsql & ", SUM(ZoneUpSaraly) AS 以前時間帯割増"
             strsql = strsql & ", SUM(HolydayUpSaraly) AS 以前休日割増"
@@ -331,7 +331,7 @@ Partial Public Class frmTimeCard
                 col.HeaderText = HyoujiItem(i).HjName
                 col.CellTemplate.Style.Alignment = HyoujiItem(i).Align
                 col.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                col.Width = HyoujiItem(i).Haba
+                col.Width = Math.Max(HyoujiItem(i).Haba, col.MinimumWidth)
                 col.ReadOnly = HyoujiItem(i).ReadOn
                 col.Visible = HyoujiItem(i).Hyouji
                 col.SortMode = DataGridViewColumnSortMode.NotSortable

@@ -266,20 +266,20 @@ Partial Public Class frmTimeCard
     End Sub
 
     Private Sub grdTimeCard_CurrentCellChanged1(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdTimeCard.CurrentCellChanged
-        If grdTimeCard.SelectedCells.Count > 0 Then
-            If grdTimeCard.SelectedCells(0).ColumnIndex > 0 Then
+        If grdTimeCard.CurrentCell IsNot Nothing Then
+            If grdTimeCard.CurrentCell.ColumnIndex > 0 Then
 
                 ' cellProperty is indexed one column to the left of the grid, so grid column 0 has
                 ' no entry and is skipped. Delete is enabled only when the cell holds a saved
                 ' record.
-                If cls_timeCard.cellProperty(grdTimeCard.SelectedCells(0).RowIndex, grdTimeCard.SelectedCells(0).ColumnIndex - 1).recID > 0 Then
+                If cls_timeCard.cellProperty(grdTimeCard.CurrentCell.RowIndex, grdTimeCard.CurrentCell.ColumnIndex - 1).recID > 0 Then
                     btnDeleteRecTime.Enabled = True
                 Else
                     btnDeleteRecTime.Enabled = False
                 End If
                 ' selectedRecID is set here for the current cell, and the edit handler reads it to
                 ' choose between update, delete and insert for the cell being edited.
-                selectedRecID = cls_timeCard.cellProperty(grdTimeCard.SelectedCells(0).RowIndex, grdTimeCard.SelectedCells(0).ColumnIndex - 1).recID
+                selectedRecID = cls_timeCard.cellProperty(grdTimeCard.CurrentCell.RowIndex, grdTimeCard.CurrentCell.ColumnIndex - 1).recID
             End If
         End If
     End Sub

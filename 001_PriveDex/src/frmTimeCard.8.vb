@@ -671,11 +671,9 @@ Partial Public Class frmTimeCard
                             Next
                             sOut = sOut & vbNewLine
                         Next
-                        ' Output mode creates the file or overwrites an existing one. File number
-                        ' 1 is fixed, and Print writes sOut as it is, with its own line breaks.
-                        FileOpen(1, .FileName, OpenMode.Output)
-                        Print(1, sOut)
-                        FileClose(1)
+                        ' The file is created or overwritten and sOut is written as it is, in the
+                        ' system code page as FileOpen does on Windows (Mono's FileOpen writes UTF-8).
+                        IO.File.WriteAllText(.FileName, sOut, System.Text.Encoding.Default)
                         Cursor = Cursors.Default
                         MsgBox("ファイルを作成しました")
                     End With

@@ -44,6 +44,7 @@ Partial Public Class frmTimeCard
     '新メニューの休日割増
     Dim useDetailUpPat As Boolean '詳細割増するか
     Dim upNomalDayWithHoliday As Integer '休日割増対象の基本日数
+    Dim sectionUpNomalDayWithHoliday As Integer
     Dim holydayUpPatSec As Integer '単独休日
     Dim holydayUpValueSec As Double
 

@@ -822,13 +822,13 @@ Module mdlStd
 
             ' The work folder bcup\csv is deleted and made again so the zip holds only the tables
             ' of this run.
-            If Not System.IO.Directory.Exists(custumFolder & "\bcup") Then
-                System.IO.Directory.CreateDirectory(custumFolder & "\bcup")
+            If Not System.IO.Directory.Exists(IO.Path.Combine(custumFolder, "bcup")) Then
+                System.IO.Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup"))
             End If
-            If System.IO.Directory.Exists(custumFolder & "\bcup\csv") Then
-                System.IO.Directory.Delete(custumFolder & "\bcup\csv", True)
+            If System.IO.Directory.Exists(IO.Path.Combine(custumFolder, "bcup", "csv")) Then
+                System.IO.Directory.Delete(IO.Path.Combine(custumFolder, "bcup", "csv"), True)
             End If
-            System.IO.Directory.CreateDirectory(custumFolder & "\bcup\csv")
+            System.IO.Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup", "csv"))
 
             Dim i As Integer, j As Integer, k As Integer
 
@@ -967,11 +967,12 @@ Module mdlStd
 
                 ' Opening for Output and closing at once creates or empties the file; the rows are
                 ' then appended.
-                FileOpen(1, custumFolder & "\bcup\csv\" & tblNm(i) & ".csv", OpenMode.Output)
+                FileOpen(1, IO.Path.Combine(custumFolder, "bcup", "csv", tblNm(i) & ".csv"), OpenMode.Output)
                 Print(1, str)
                 FileClose(1)
 
-                FileOpen(1, custumFolder & "\bcup\csv\" & tblNm(i) & ".csv", OpenMode.Append)
+                ' The rows are appended in Shift_JIS (code page 932), which CSVtoDB reads.
+                Dim sw As New StreamWriter(IO.Path.Combine(custumFolder, "bcup", "csv", tblNm(i) & ".csv"), True, System.Text.Encoding.GetEncoding(932))
 
 
                 For j = 0 To ds.Tables(0).Columns.Count - 1
@@ -979,9 +980,9 @@ Module mdlStd
                     ' dbname_ prefix is dropped here, and CSVtoDB adds it back for Access.
                     str = str & """" & ds.Tables(0).Columns(j).Caption.Replace("dbname_", "") & ""","
                 Next
-                ' Print writes no line end of its own, so CRLF is added explicitly.
+                ' Write writes no line end of its own, so CRLF is added explicitly.
                 str = str & vbCrLf
-                Print(1, str)
+                sw.Write(str)
                 str = ""
 
                 frmProg.ProgressBar2.Maximum = ds.Tables(0).Rows.Count
@@ -1003,19 +1004,19 @@ Module mdlStd
                         str = str & """" & ds.Tables(0).Rows(j).Item(k).ToString.Replace(vbCrLf, "<br>") & ""","
                     Next
                     str = str & vbCrLf
-                    Print(1, str)
+                    sw.Write(str)
                     str = ""
 
 
                 Next
 
-                FileClose(1)
+                sw.Close()
             Next
 
 
             frmProg.Close()
 
-            Dim zipPath As String = custumFolder & "\bcup\csv"
+            Dim zipPath As String = IO.Path.Combine(custumFolder, "bcup", "csv")
             ' CreateZip recurses into bcup\csv with no filter, so the CSV files sit at the top
             ' level of the archive.
             Dim fast As New ICSharpCode.SharpZipLib.Zip.FastZip
@@ -1103,15 +1104,15 @@ Module mdlStd
 
         Try
 
-            If Not System.IO.Directory.Exists(custumFolder & "\bcup") Then
-                System.IO.Directory.CreateDirectory(custumFolder & "\bcup")
+            If Not System.IO.Directory.Exists(IO.Path.Combine(custumFolder, "bcup")) Then
+                System.IO.Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup"))
             End If
-            If System.IO.Directory.Exists(custumFolder & "\bcup\csv") Then
-                System.IO.Directory.Delete(custumFolder & "\bcup\csv", True)
+            If System.IO.Directory.Exists(IO.Path.Combine(custumFolder, "bcup", "csv")) Then
+                System.IO.Directory.Delete(IO.Path.Combine(custumFolder, "bcup", "csv"), True)
             End If
-            System.IO.Directory.CreateDirectory(custumFolder & "\bcup\csv")
+            System.IO.Directory.CreateDirectory(IO.Path.Combine(custumFolder, "bcup", "csv"))
 
-            Dim zipPath As String = custumFolder & "\bcup\csv"
+            Dim zipPath As String = IO.Path.Combine(custumFolder, "bcup", "csv")
             Dim filePassword As String = ""
 
             Dim fast As New ICSharpCode.SharpZipLib.Zip.FastZip
@@ -1123,7 +1124,7 @@ Module mdlStd
 
             Dim files() As String
             ' Every file in the folder is taken as one table.
-            files = System.IO.Directory.GetFiles(custumFolder & "\bcup\csv", "*.*")
+            files = System.IO.Directory.GetFiles(IO.Path.Combine(custumFolder, "bcup", "csv"), "*.*")
 
             Dim CMD As Object
 
@@ -1151,7 +1152,7 @@ Module mdlStd
                 frmProg.Label1.Text = (i + 1) & "件目処理中 (全" & (UBound(files) + 1).ToString & "件)"
                 frmProg.Refresh()
                 Reader = New StreamReader(files(i), System.Text.Encoding.GetEncoding(932))
-                itemPro = Strings.Split(files(i), "\")
+                itemPro = Strings.Split(files(i), IO.Path.DirectorySeparatorChar)
 
 
                 ' The table name is the file name up to its first dot, e.g. mst_顧客.csv gives

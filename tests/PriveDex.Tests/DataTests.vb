@@ -1,0 +1,212 @@
+''' <summary>
+''' Data operations from the Main window: backup (バックアップ), recovery (リカバリー), the data for
+''' the child terminal (子機用データ書き出し) and its import (子機からのデータ取り込み).
+''' </summary>
+<Collection("program")>
+Public Class DataTests
+
+    ' 本店 with two staff; 山田 has a clock-in and a clock-out yesterday. The holiday falls just after
+    ' the six-month cut-off of the export, in the cut-off's own year.
+    Private Shared Sub Seed(ByVal t As TestFolder)
+        t.Execute("INSERT INTO mst_Section (SectionID, SectionName, closingDate, sortOrder) VALUES (1,'本店',20,1)")
+        t.Execute("INSERT INTO mst_Classify (ClassifyID, SectionID, ClassifyName, abbreviation, sortOrder) VALUES (1,1,'パート','パ',1)")
+        t.Execute("INSERT INTO mst_Staff (StaffID, SectionID, ClassifyID, StaffName, sortOrder) VALUES (1,1,1,'山田花子',1),(2,1,1,'佐藤次郎',2)")
+        Dim d = Now.Date.AddDays(-1)
+        t.Execute("INSERT INTO data_RecordTime (StaffID, SectionID, recordTime, recordType, recordDate) VALUES (1,1," &
+                  d.AddHours(9).ToOADate.ToString & ",0," & d.ToOADate.ToString & "),(1,1," & d.AddHours(18).ToOADate.ToString & ",1," & d.ToOADate.ToString & ")")
+        t.Execute("INSERT INTO data_Holyday (SectionID, holyday, holydayName) VALUES (1,'" & CutOff().AddDays(1).ToString("yyyy/MM/dd") & "','休日')")
+        Directory.CreateDirectory(custumFolder)
+    End Sub
+
+    ' The export's cut-off: midnight six months ago.
+    Private Shared Function CutOff() As Date
+        Return Now.Date.AddMonths(-6)
+    End Function
+
+    ' Every row of every table the backup covers, in a fixed order.
+    Private Shared Function Dump(ByVal t As TestFolder) As String
+        Dim sb As New Text.StringBuilder
+        Using cn As New SQLite.SQLiteConnection(pbl_strConnectionString)
+            cn.Open()
+            Dim names As New List(Of String)
+            Using r = New SQLite.SQLiteCommand("SELECT name FROM sqlite_master WHERE type='table' ORDER BY name", cn).ExecuteReader()
+                While r.Read()
+                    Dim n = r.GetString(0)
+                    If n.StartsWith("base") Or n.StartsWith("mst_") Or n.StartsWith("data") Then names.Add(n)
+                End While
+            End Using
+            For Each n In names
+                Dim rows As New List(Of String)
+                Using r = New SQLite.SQLiteCommand("SELECT * FROM " & n, cn).ExecuteReader()
+                    While r.Read()
+                        rows.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) r.GetValue(i).ToString)))
+                    End While
+                End Using
+                rows.Sort()
+                sb.AppendLine("== " & n).AppendLine(String.Join(vbLf, rows))
+            Next
+        End Using
+        Return sb.ToString
+    End Function
+
+    ' Calls Main's private click handler, as the button's event would.
+    Private Shared Sub Raise(ByVal target As Object, ByVal handler As String)
+        target.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+
+    ' Answers the modal windows that open next, in order, from a timer on this thread: each answer
+    ' takes the topmost new window if it is of its kind, and is given again if the window is still
+    ' on top a second later (Mono's file dialog may put up a warning over it when its remembered
+    ' folder is gone). Any other window is cancelled, so a wrong path fails instead of hanging.
+    Private Shared Function Answer(ByVal ParamArray steps() As Func(Of Form, Boolean)) As Timer
+        Dim q As New Queue(Of Func(Of Form, Boolean))(steps)
+        Dim answered As New Dictionary(Of Form, Func(Of Form, Boolean))
+        Dim waited As Integer
+        Dim tm As New Timer With {.Interval = 300}
+        AddHandler tm.Tick, Sub()
+                                Dim fm = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
+                                If fm Is Nothing Then Return
+                                If answered.ContainsKey(fm) Then
+                                    waited += 1
+                                    If waited Mod 4 = 0 AndAlso answered(fm) IsNot Nothing Then answered(fm)(fm)
+                                    Return
+                                End If
+                                waited = 0
+                                If q.Count > 0 AndAlso q.Peek()(fm) Then
+                                    answered(fm) = q.Dequeue()
+                                Else
+                                    answered(fm) = Nothing
+                                    fm.DialogResult = DialogResult.Cancel
+                                End If
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
+    Private Shared Function Box(ByVal result As DialogResult) As Func(Of Form, Boolean)
+        Return Function(fm)
+                   If fm.GetType().Name <> "MessageBoxForm" Then Return False
+                   fm.DialogResult = result
+                   Return True
+               End Function
+    End Function
+
+    Private Shared ReadOnly Ok As Func(Of Form, Boolean) = Box(DialogResult.OK)
+    Private Shared ReadOnly Yes As Func(Of Form, Boolean) = Box(DialogResult.Yes)
+
+    ' Does something on a window of the program and clicks one of its buttons.
+    Private Shared Function Click(Of T As Form)(ByVal b As Func(Of T, Button), Optional ByVal first As Action(Of T) = Nothing) As Func(Of Form, Boolean)
+        Return Function(fm)
+                   If Not TypeOf fm Is T Then Return False
+                   If first IsNot Nothing Then first(DirectCast(fm, T))
+                   fm.BeginInvoke(New MethodInvoker(Sub() b(DirectCast(fm, T)).PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    ' Types a path into a file dialog's file-name box and accepts it (Mono's dialog is a form).
+    Private Shared Function FileName(ByVal p As String) As Func(Of Form, Boolean)
+        Return Function(fm)
+                   Dim all As New List(Of Control)
+                   Dim walk As Action(Of Control) = Sub(c)
+                                                        For Each x As Control In c.Controls
+                                                            all.Add(x)
+                                                            walk(x)
+                                                        Next
+                                                    End Sub
+                   walk(fm)
+                   Dim nameBox = all.OfType(Of ComboBox)().FirstOrDefault(Function(cb) cb.GetType() Is GetType(ComboBox) AndAlso cb.DropDownStyle = ComboBoxStyle.DropDown)
+                   If nameBox Is Nothing OrElse fm.AcceptButton Is Nothing Then Return False
+                   nameBox.Text = p
+                   fm.BeginInvoke(New MethodInvoker(Sub() fm.AcceptButton.PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    ' 子機用データ書き出し → 子機データとして書き出す (masters included), then 子機からのデータ取り込み
+    ' into a new section; the name in the file is offered for it.
+    Private Shared Function ExportAndImportAsNewSection(ByVal m As Main, ByVal zip As String) As String
+        Dim offered As String = Nothing
+        Using Answer(Click(Of frmSelectOutput)(Function(f) f.btnOutAsSection), FileName(zip),
+                     Click(Of frmSelectOutputType)(Function(f) f.btnOK), Ok)
+            Raise(m, "btnMkDataForChild_Click")
+        End Using
+        Using Answer(Yes, FileName(zip), Click(Of frmSelectInputSection)(Function(f) f.btnGetAsNewSection),
+                     Click(Of frmJPInput)(Function(f) f.btnOK, Sub(f) offered = f.txtMain.Text), Ok)
+            Raise(m, "btnGetFromChild_Click")
+        End Using
+        Return offered
+    End Function
+
+    <Fact>
+    Public Sub BackupThenRecoveryGivesTheBackedUpRowsBack()
+        Using t As New TestFolder()
+            Seed(t)
+            Dim zip = Path.Combine(t.Path, "backup.zip")
+            Dim before = Dump(t)
+            Using m As New Main
+                Using Answer(FileName(zip), Ok)
+                    Raise(m, "Button12_Click")
+                End Using
+                ' one Shift_JIS CSV per table at the top of the zip
+                Using z As New ICSharpCode.SharpZipLib.Zip.ZipFile(zip)
+                    Assert.Equal(CLng(t.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type='table' AND (name LIKE 'base%' OR name LIKE 'mst!_%' ESCAPE '!' OR name LIKE 'data%')")), z.Count)
+                    Using s = z.GetInputStream(z.GetEntry("mst_Section.csv")), r As New StreamReader(s, Text.Encoding.GetEncoding(932))
+                        Assert.Contains("""本店""", r.ReadToEnd())
+                    End Using
+                End Using
+
+                t.Execute("UPDATE mst_Staff SET StaffName = '変更' WHERE StaffID = 1")
+                t.Execute("DELETE FROM data_RecordTime")
+                t.Execute("INSERT INTO mst_Section (SectionID, SectionName) VALUES (2,'支店')")
+                Using Answer(Yes, Yes, FileName(zip), Ok)
+                    Raise(m, "Button13_Click")
+                End Using
+            End Using
+            Assert.Equal(before, Dump(t))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataForTheChildImportedAsANewSectionGivesTheSectionsRows()
+        Using t As New TestFolder()
+            Seed(t)
+            Using m As New Main
+                Assert.Equal("本店", ExportAndImportAsNewSection(m, Path.Combine(t.Path, "child.zip")))
+            End Using
+            Assert.Equal("本店", t.Scalar("SELECT SectionName FROM mst_Section WHERE SectionID = 2"))
+            Assert.Equal("山田花子,佐藤次郎", t.Scalar("SELECT group_concat(StaffName) FROM (SELECT StaffName FROM mst_Staff WHERE SectionID = 2 ORDER BY InChildID)"))
+            Assert.Equal(t.Scalar("SELECT group_concat(recordTime || ':' || recordType) FROM (SELECT * FROM data_RecordTime WHERE StaffID = 1 ORDER BY recordTime)"),
+                         t.Scalar("SELECT group_concat(r.recordTime || ':' || r.recordType) FROM (SELECT * FROM data_RecordTime ORDER BY recordTime) r JOIN mst_Staff s ON s.StaffID = r.StaffID WHERE s.SectionID = 2 AND s.InChildID = 1"))
+            Assert.Equal(t.Scalar("SELECT holyday FROM data_Holyday WHERE SectionID = 1"), t.Scalar("SELECT group_concat(holyday) FROM data_Holyday WHERE SectionID = 2"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportIntoAnExistingSectionReplacesOnlyFromTheCutOffAndLeavesOtherSections()
+        Using t As New TestFolder()
+            Seed(t)
+            Dim zip = Path.Combine(t.Path, "child.zip")
+            Using m As New Main
+                ExportAndImportAsNewSection(m, zip)
+                Dim staff = CLng(t.Scalar("SELECT StaffID FROM mst_Staff WHERE SectionID = 2 AND InChildID = 1"))
+                ' a clock-in before the file's months, and a holiday the file does not hold in both sections
+                t.Execute("INSERT INTO data_RecordTime (StaffID, SectionID, recordTime, recordType, recordDate) VALUES (" & staff & ",2," &
+                          CutOff().AddMonths(-2).AddHours(9).ToOADate.ToString & ",0," & CutOff().AddMonths(-2).ToOADate.ToString & ")")
+                Dim later = Now.Date.AddDays(10).ToString("yyyy/MM/dd")
+                t.Execute("INSERT INTO data_Holyday (SectionID, holyday, holydayName) VALUES (1,'" & later & "','休日'),(2,'" & later & "','休日')")
+
+                Using Answer(Yes, FileName(zip),
+                             Click(Of frmSelectInputSection)(Function(f) f.btnGetForSelectedSection,
+                                                             Sub(f) f.lstSection.SelectedItem = f.lstSection.Items.Cast(Of Object).First(Function(it) it.itemdata = 2)), Ok)
+                    Raise(m, "btnGetFromChild_Click")
+                End Using
+                Assert.Equal(3L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = " & staff))
+                Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = " & staff & " AND recordTime < " & CutOff().ToOADate.ToString))
+            End Using
+            Assert.Equal(CutOff().AddDays(1).ToString("yyyy/MM/dd"), t.Scalar("SELECT group_concat(holyday) FROM data_Holyday WHERE SectionID = 2"))
+            Assert.Equal(2L, t.Scalar("SELECT COUNT(*) FROM data_Holyday WHERE SectionID = 1"))
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,349 @@
+''' <summary>
+''' The time card (frmTimeCard with clsTimeCard and clsCalcTax): punches, pay, closing a period,
+''' printing; then the calculation rules the card rests on.
+''' Section 本店 closes at month end, pays on the 25th, bands 08:00 (0%) and 22:00 (+25%), a 60-minute
+''' break above 8 hours, overtime +25% above 8 hours, holiday +35%. Staff 1 is paid 1,000 an hour
+''' (甲), staff 2 8,000 a day with a 1,000 base for premiums (乙). Punches are on days 1-3 of this
+''' month; day 3 is a holiday.
+''' </summary>
+<Collection("program")>
+Public Class TimeCardTests
+
+    Private ReadOnly month1 As Date = New Date(Now.Year, Now.Month, 1)
+    Private ReadOnly lastDay As Date = month1.AddMonths(1).AddDays(-1)
+
+    Private Sub Seed(ByVal t As TestFolder)
+        t.Execute("INSERT INTO mst_Section (SectionID,SectionName,closingDate,salaryDate,baseHowtoCalcSalary,cutInTime,cutOutTime,zangyouUpPat,zangyouJudgeTime,zangyouUpValue,holydayUpPat,holydayUpValue,SaturdayUpPat,SaturdayUpValue,doCalcTax,MidNightHour,everyRound,sortOrder) VALUES (1,'本店',31,25,1,'2000/01/01 00:00:00','2000/01/01 00:00:00',0,480,25,0,35,0,0,1,0,1,1)")
+        t.Execute("INSERT INTO data_TimeBand (SectionID,startTime,TimeZoneName,upPat,upValue) VALUES (1,480,'日中',0,0)")
+        t.Execute("INSERT INTO data_TimeBand (SectionID,startTime,TimeZoneName,upPat,upValue) VALUES (1,1320,'深夜',0,25)")
+        t.Execute("INSERT INTO data_AutoBalance (SectionID,judgeMinute,balanceMinute) VALUES (1,480,60)")
+        t.Execute("INSERT INTO mst_Staff (SectionID,StaffID,StaffName,sortOrder,SaralyType,SinkokuType,baseJikyuu) VALUES (1,1,'時給',1,0,1,0)")
+        t.Execute("INSERT INTO mst_Staff (SectionID,StaffID,StaffName,sortOrder,SaralyType,SinkokuType,baseJikyuu) VALUES (1,2,'日給',2,1,0,1000)")
+        t.Execute("INSERT INTO data_Salary (StaffID,appDate,salary) VALUES (1,0,1000)")
+        t.Execute("INSERT INTO data_Salary (StaffID,appDate,salary) VALUES (2,0,8000)")
+        t.Execute("INSERT INTO mst_SalaryItem (SalaryItemID,SalaryItemName,forKoujo,forTax,forAnyTime,forTrafic,sortOrder) VALUES (6,'役職手当',0,1,0,0,6)")
+        For Each it As Integer() In {New Integer() {1, 1, 500}, New Integer() {1, 2, 5000}, New Integer() {1, 3, 9000}, New Integer() {1, 6, 150000},
+                                     New Integer() {2, 1, 500}, New Integer() {2, 6, 100000}}
+            t.Execute("INSERT INTO data_SalaryForItem (StaffID,SalaryItemID,salary,forBaseFlg,appDate) VALUES (" & it(0) & "," & it(1) & "," & it(2) & ",1,0)")
+        Next
+        t.Execute("INSERT INTO data_Holyday (SectionID,holyday,holydayName) VALUES (1,'" & month1.AddDays(2).ToString("yyyy/MM/dd") & "','休日')")
+        Punch(t, 1, 0, "09:00", "19:00")
+        Punch(t, 1, 1, "17:00", "23:30")
+        Punch(t, 1, 2, "09:00", "13:00")
+        Punch(t, 2, 1, "17:00", "23:30")
+        Punch(t, 2, 2, "09:00", "13:00")
+        CopyTaxTables()
+    End Sub
+
+    ''' <summary>A clock-in and a clock-out on day (1 + dayOffset) of this month, stored as the punch screen stores them.</summary>
+    Private Sub Punch(ByVal t As TestFolder, ByVal staff As Integer, ByVal dayOffset As Integer, ByVal inTime As String, ByVal outTime As String)
+        Dim d As Date = month1.AddDays(dayOffset)
+        For Each p In {Tuple.Create(0, inTime), Tuple.Create(1, outTime)}
+            t.Execute("INSERT INTO data_RecordTime (StaffID,recordType,recordTime,recordDate) VALUES (" & staff & "," & p.Item1 & "," &
+                      CDate(d.ToString("yyyy/MM/dd") & " " & p.Item2).ToOADate.ToString & "," & d.ToOADate.ToString & ")")
+        Next
+    End Sub
+
+    ''' <summary>The shipped 乙 tables, laid out in the working folder as the installer does.</summary>
+    Private Sub CopyTaxTables()
+        For Each f In {"tax2012.csv", "tax2013.csv"}
+            File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "001_PriveDex", "src", f), custumFolder & "\" & f, True)
+        Next
+    End Sub
+
+    ''' <summary>As the main window's button opens it.</summary>
+    Private Function OpenCard() As frmTimeCard
+        flgHJ = True
+        Dim f As New frmTimeCard
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' Runs act while a timer answers the modal dialogs it opens: answer gets each dialog in turn
+    ''' (MsgBox included) and closes it.
+    ''' </summary>
+    Private Sub WithDialogs(ByVal act As Action, ByVal answer As Action(Of Form))
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                For Each frm As Form In Application.OpenForms
+                                    If frm.Modal Then
+                                        tm.Stop()
+                                        answer(frm)
+                                        tm.Start()
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            act()
+        Finally
+            tm.Stop()
+            tm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Clicks the first button of a message box: OK or Yes.</summary>
+    Private Sub FirstButton(ByVal frm As Form)
+        Dim b = AllControls(frm).OfType(Of Button)().OrderBy(Function(x) x.Left).First()
+        b.PerformClick()
+    End Sub
+
+    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    Private Function Yen(ByVal box As TextBox) As Integer
+        Return CInt(Val(box.Text.Replace("\", "").Replace(",", "")))
+    End Function
+
+    <Fact>
+    Public Sub PickingStaffShowsHoursPremiumsTaxAndNetPay()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                Assert.Equal(month1.ToString("yyyy/MM/dd") & "～" & lastDay.ToString("yyyy/MM/dd"), f.lblIndicateDate.Text)
+                ' hourly: 9 (10 less the break) + 5 + 1.5 night + 4 holiday hours
+                Assert.Equal("3", f.txtRoudouDays.Text)
+                Assert.Equal("19.50", f.txtRoudouHours.Text)
+                Assert.Equal(19500, Yen(f.txtBaseSaraly))
+                Assert.Equal(375, Yen(f.txtZoneUp))
+                Assert.Equal(1400, Yen(f.txtHoldayUp))
+                Assert.Equal(250, Yen(f.txtZangyou))
+                Assert.Equal(151500, Yen(f.txtTotalTeate))
+                Assert.Equal(14000, Yen(f.txtKoujoKazei))
+                Assert.Equal(157525, Yen(f.txtKazeitaisyou))
+                Assert.Equal(3250, Yen(f.txtSyotokuZei))
+                Assert.Equal(155775, Yen(f.txtSousikyuu))
+                ' daily: one day rate a day, also for the shift across 22:00; 乙 from the table
+                f.lstStaff.SelectedIndex = 1
+                Assert.Equal(16000, Yen(f.txtBaseSaraly))
+                Assert.Equal(117775, Yen(f.txtKazeitaisyou))
+                Assert.Equal(4300, Yen(f.txtSyotokuZei))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreviousAndNextCloseMoveThePeriod()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                f.btnPre.PerformClick()
+                Assert.Equal(month1.AddMonths(-1).ToString("yyyy/MM/dd") & "～" & month1.AddDays(-1).ToString("yyyy/MM/dd"), f.lblIndicateDate.Text)
+                Assert.Equal("0", f.txtRoudouDays.Text)
+                f.btnNext.PerformClick()
+                Assert.Equal(month1.ToString("yyyy/MM/dd") & "～" & lastDay.ToString("yyyy/MM/dd"), f.lblIndicateDate.Text)
+                Assert.Equal("3", f.txtRoudouDays.Text)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditingAPunchInTheGridUpdatesItAndRecalcShowsIt()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                ' day 2, clock-out 23:30 -> 23:00
+                f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(1).Cells(2)
+                f.grdTimeCard.Rows(1).Cells(2).Value = "23:00"
+                Assert.Equal(6L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1"))
+                Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1 AND flgRevision = 1 AND recordTime = " &
+                                          CDate(month1.AddDays(1).ToString("yyyy/MM/dd") & " 23:00").ToOADate.ToString))
+                f.btnReCalc.PerformClick()
+                Assert.Equal("19.00", f.txtRoudouHours.Text)
+                Assert.Equal(250, Yen(f.txtZoneUp))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddingAPunchStoresItAsRevised()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                WithDialogs(Sub() f.btnAddRecTime.PerformClick(),
+                            Sub(d)
+                                Dim a = DirectCast(d, frmAddRecordTime)
+                                a.dtpDate.Value = month1.AddDays(4)
+                                a.nudSttHour.Value = 9
+                                a.nudSttMinute.Value = 15
+                                a.btnRecordStart.PerformClick()
+                            End Sub)
+                Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1 AND recordType = 0 AND flgRevision = 1 AND recordTime = " &
+                                          CDate(month1.AddDays(4).ToString("yyyy/MM/dd") & " 09:15").ToOADate.ToString &
+                                          " AND recordDate = " & month1.AddDays(4).ToOADate.ToString))
+                Assert.Equal("09:15", f.grdTimeCard.Rows(4).Cells(1).Value)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingTheSelectedPunchFlagsIt()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(0).Cells(2)
+                WithDialogs(Sub() f.btnDeleteRecTime.PerformClick(), AddressOf FirstButton)
+                Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1 AND flgDelete = 1 AND recordType = 1 AND recordDate = " & month1.ToOADate.ToString))
+                Assert.Null(f.grdTimeCard.Rows(0).Cells(2).Value)
+                Assert.True(f.lblCardError.Visible)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TakingTheScheduleInAddsItsPunches()
+        Using t As New TestFolder
+            Seed(t)
+            Dim d As Date = month1.AddDays(4)
+            t.Execute("INSERT INTO data_Schedule (StaffID,SectionID,entryDate,startTime,endTime) VALUES (1,1," & d.ToOADate.ToString & "," &
+                      d.AddHours(10).ToOADate.ToString & "," & d.AddHours(15).ToOADate.ToString & ")")
+            Using f = OpenCard()
+                WithDialogs(Sub() f.btnGetYotei.PerformClick(), AddressOf FirstButton)
+                Assert.Equal(8L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1"))
+                Assert.Equal("5.00", f.grdTimeCard.Rows(4).Cells(3).Value)
+                Assert.Equal("4", f.txtRoudouDays.Text)
+                ' a second take adds nothing
+                WithDialogs(Sub() f.btnGetYotei.PerformClick(), AddressOf FirstButton)
+                Assert.Equal(8L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1"))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditingAnAllowanceUpdatesTotalsAndResetTakesTheMasterAgain()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                ' 交通費 500 a day -> 600 a day, for 3 days
+                f.gridTeate.CurrentCell = f.gridTeate.Rows(0).Cells("salary")
+                f.gridTeate.Rows(0).Cells("salary").Value = "600"
+                Assert.Equal(600.0, t.Scalar("SELECT salary FROM data_SalaryForItem WHERE StaffID = 1 AND SalaryItemID = 1 AND forBaseFlg = 0"))
+                Assert.Equal(151800, Yen(f.txtTotalTeate))
+                Assert.Equal(1800, Yen(f.txtTraffic))
+                f.gridKoujo.CurrentCell = f.gridKoujo.Rows(1).Cells("salary")
+                f.gridKoujo.Rows(1).Cells("salary").Value = "10000"
+                Assert.Equal(15000, Yen(f.txtKoujoKazei))
+                Assert.Equal(156525, Yen(f.txtKazeitaisyou))
+                WithDialogs(Sub() f.btnReGetTeate.PerformClick(), AddressOf FirstButton)
+                Assert.Equal(500.0, t.Scalar("SELECT salary FROM data_SalaryForItem WHERE StaffID = 1 AND SalaryItemID = 1 AND forBaseFlg = 0"))
+                Assert.Equal(151500, Yen(f.txtTotalTeate))
+                Assert.Equal(14000, Yen(f.txtKoujoKazei))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangingTaxTypeDependantsAndBaseRateIsSavedAndRecalculated()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                f.nudFuyou.Value = 2
+                Assert.Equal(2L, t.Scalar("SELECT FuyouSuu FROM mst_Staff WHERE StaffID = 1"))
+                f.btnReCalc.PerformClick()
+                Assert.Equal(10, Yen(f.txtSyotokuZei))          ' 甲, 2 dependants
+                f.rdoTaxType1.Checked = True                    ' 乙
+                Assert.Equal(0L, t.Scalar("SELECT SinkokuType FROM mst_Staff WHERE StaffID = 1"))
+                f.btnReCalc.PerformClick()
+                Assert.Equal(9900, Yen(f.txtSyotokuZei))        ' 乙, 157,000 row
+                f.lstStaff.SelectedIndex = 1
+                f.nudBaseJikyuu.Value = 1200
+                Assert.Equal(1200L, t.Scalar("SELECT baseJikyuu FROM mst_Staff WHERE StaffID = 2"))
+                f.btnReCalc.PerformClick()
+                Assert.Equal(450, Yen(f.txtZoneUp))
+                Assert.Equal(1680, Yen(f.txtHoldayUp))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClosingThePeriodStoresThePayAndShowsItNextTime()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                f.btnKakutei.PerformClick()
+                f.btnKakutei.PerformClick()
+            End Using
+            Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_ReciptSaraly"))
+            Assert.Equal("1|19500|375|1400|250|157525|3250|151500|150000|14000|14000|1500|3|19.5|1",
+                         t.Scalar("SELECT StaffID||'|'||BaseSaraly||'|'||ZoneUpSaraly||'|'||HolydayUpSaraly||'|'||ZangyouSaraly||'|'||Kazeigaku||'|'||SyotokuTax||'|'||totalTeateAll||'|'||totalTeateForTax||'|'||totalKoujoAll||'|'||totalKoujoForTax||'|'||totalKoutuuHi||'|'||totalDays||'|'||totalHours||'|'||totalKyukei FROM data_ReciptSaraly WHERE SaralyCloseDate = " & lastDay.ToOADate.ToString).ToString.Replace(".0|", "|").Replace(".0", ""))
+            t.Execute("UPDATE data_Salary SET salary = 2000 WHERE StaffID = 1")
+            Using f = OpenCard()
+                Assert.Equal("給料の確定データから表示しています。", f.lblIndicateType.Text)
+                Assert.Equal(19500, Yen(f.txtBaseSaraly))
+                Assert.Equal(3250, Yen(f.txtSyotokuZei))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingLeftOverClosesKeepsThePeriodsOwn()
+        Using t As New TestFolder
+            Seed(t)
+            t.Execute("INSERT INTO data_ReciptSaraly (StaffID,SaralyCloseDate,BaseSaraly) VALUES (1," & month1.AddDays(14).ToOADate.ToString & ",9999)")
+            t.Execute("INSERT INTO data_ReciptSaraly (StaffID,SaralyCloseDate,BaseSaraly) VALUES (1," & lastDay.ToOADate.ToString & ",9999)")
+            Using f = OpenCard()
+                Assert.Equal(9999, Yen(f.txtBaseSaraly))
+                WithDialogs(Sub() f.btnDelteOutClose.PerformClick(), AddressOf FirstButton)
+                Assert.Equal(lastDay.ToOADate, t.Scalar("SELECT SaralyCloseDate FROM data_ReciptSaraly"))
+                Assert.Equal(19500, Yen(f.txtBaseSaraly))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddingAClosingDaySplitsTheMonth()
+        Using t As New TestFolder
+            Seed(t)
+            flgHJ = True
+            Using m As New frmSaralyDateFromSecond With {.selectedSectionID = 1}
+                m.Show()
+                WithDialogs(Sub() m.btnAdd.PerformClick(),
+                            Sub(d)
+                                Dim a = DirectCast(d, frmAddCloseDate)
+                                a.nudCloseDate.Value = 15
+                                a.nudSalaryDate.Value = 28
+                                a.Button1.PerformClick()
+                            End Sub)
+            End Using
+            Assert.Equal(28L, t.Scalar("SELECT SaralyDay FROM data_SectionDate WHERE SectionID = 1 AND CloseDay = 15"))
+            Using f = OpenCard()
+                If Now.Day <= 15 Then
+                    Assert.Equal(month1.ToString("yyyy/MM/dd") & "～" & month1.AddDays(14).ToString("yyyy/MM/dd"), f.lblIndicateDate.Text)
+                Else
+                    Assert.Equal(month1.AddDays(15).ToString("yyyy/MM/dd") & "～" & lastDay.ToString("yyyy/MM/dd"), f.lblIndicateDate.Text)
+                End If
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportingTheCardWritesACsvInTheSystemCodePage()
+        Using t As New TestFolder
+            Seed(t)
+            Dim csv As String = IO.Path.Combine(t.Path, "card.csv")
+            Using f = OpenCard()
+                WithDialogs(Sub() f.btnPrint.PerformClick(),
+                            Sub(d)
+                                If TypeOf d Is frmPrintSelectForTimeCard Then
+                                    DirectCast(d, frmPrintSelectForTimeCard).btnCSVTimeCard.PerformClick()
+                                ElseIf d.Text = "Save As" Then
+                                    ' Mono's save dialog: type the name and press Save
+                                    AllControls(d).OfType(Of ComboBox)().First(Function(c) c.Text = "" AndAlso c.GetType Is GetType(ComboBox)).Text = csv
+                                    AllControls(d).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                                Else
+                                    FirstButton(d)
+                                End If
+                            End Sub)
+            End Using
+            Dim lines = File.ReadAllLines(csv, Text.Encoding.GetEncoding(932))
+            Assert.Equal("""日"",""出勤"",""退勤"",""実労"",""出勤"",", lines(0))
+            Assert.Equal("""1"",""09:00"",""19:00"",""10.00"",""" & month1.ToShortDateString & """,", lines(1))
+            Assert.Equal(1 + lastDay.Day, lines.Length)
+        End Using
+    End Sub
+
+End Class
