@@ -105,7 +105,10 @@ Public Class DataTests
     End Function
 
     ' Types a path into a file dialog's file-name box and accepts it (Mono's dialog is a form).
+    ' When the folder the dialog remembers is gone, it falls back to the desktop folder and
+    ' refuses to save while that does not exist, as on a machine without a desktop.
     Private Shared Function FileName(ByVal p As String) As Func(Of Form, Boolean)
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Return Function(fm)
                    Dim all As New List(Of Control)
                    Dim walk As Action(Of Control) = Sub(c)
@@ -151,8 +154,9 @@ Public Class DataTests
                 ' one Shift_JIS CSV per table at the top of the zip
                 Using z As New ICSharpCode.SharpZipLib.Zip.ZipFile(zip)
                     Assert.Equal(CLng(t.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type='table' AND (name LIKE 'base%' OR name LIKE 'mst!_%' ESCAPE '!' OR name LIKE 'data%')")), z.Count)
-                    Using s = z.GetInputStream(z.GetEntry("mst_Section.csv")), r As New StreamReader(s, Text.Encoding.GetEncoding(932))
-                        Assert.Contains("""本店""", r.ReadToEnd())
+                    Using s = z.GetInputStream(z.GetEntry("mst_Section.csv")), ms As New MemoryStream
+                        s.CopyTo(ms)
+                        Assert.Contains("""本店""", Text.Encoding.GetEncoding(932).GetString(ms.ToArray()))
                     End Using
                 End Using
 
