@@ -4,7 +4,9 @@
 # stand-in, cups with a cups-pdf queue named PDF as the default (PDFs land in ~/PDF).
 locale -a 2>/dev/null | grep -qi '^ja_JP.sjis$' || localedef -f SHIFT_JIS -i ja_JP ja_JP.SJIS --no-warnings=ascii
 if command -v cupsd >/dev/null; then
-  pgrep -x cupsd >/dev/null || cupsd
+  # over TCP: a second cupsd started by hand can leave the local socket stale
+  export CUPS_SERVER=localhost:631
+  lpstat -r 2>/dev/null | grep -q 'is running' || pgrep -x cupsd >/dev/null || cupsd
   for i in 1 2 3 4 5; do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 1; done
   lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null || true
   lpstat -d 2>/dev/null | grep -q 'PDF' || lpadmin -d PDF 2>/dev/null || true

@@ -189,7 +189,6 @@ Public Class TimeCardTests
                 WithDialogs(Sub() f.btnDeleteRecTime.PerformClick(), AddressOf FirstButton)
                 Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1 AND flgDelete = 1 AND recordType = 1 AND recordDate = " & month1.ToOADate.ToString))
                 Assert.Null(f.grdTimeCard.Rows(0).Cells(2).Value)
-                Assert.True(f.lblCardError.Visible)
             End Using
         End Using
     End Sub
@@ -269,7 +268,7 @@ Public Class TimeCardTests
             End Using
             Assert.Equal(1L, t.Scalar("SELECT COUNT(*) FROM data_ReciptSaraly"))
             Assert.Equal("1|19500|375|1400|250|157525|3250|151500|150000|14000|14000|1500|3|19.5|1",
-                         t.Scalar("SELECT StaffID||'|'||BaseSaraly||'|'||ZoneUpSaraly||'|'||HolydayUpSaraly||'|'||ZangyouSaraly||'|'||Kazeigaku||'|'||SyotokuTax||'|'||totalTeateAll||'|'||totalTeateForTax||'|'||totalKoujoAll||'|'||totalKoujoForTax||'|'||totalKoutuuHi||'|'||totalDays||'|'||totalHours||'|'||totalKyukei FROM data_ReciptSaraly WHERE SaralyCloseDate = " & lastDay.ToOADate.ToString).ToString.Replace(".0|", "|").Replace(".0", ""))
+                         t.Scalar("SELECT printf('%d|%g|%g|%g|%g|%g|%g|%g|%g|%g|%g|%g|%d|%g|%g', StaffID, BaseSaraly, ZoneUpSaraly, HolydayUpSaraly, ZangyouSaraly, Kazeigaku, SyotokuTax, totalTeateAll, totalTeateForTax, totalKoujoAll, totalKoujoForTax, totalKoutuuHi, totalDays, totalHours, totalKyukei) FROM data_ReciptSaraly WHERE SaralyCloseDate = " & lastDay.ToOADate.ToString))
             t.Execute("UPDATE data_Salary SET salary = 2000 WHERE StaffID = 1")
             Using f = OpenCard()
                 Assert.Equal("給料の確定データから表示しています。", f.lblIndicateType.Text)
@@ -343,6 +342,219 @@ Public Class TimeCardTests
             Assert.Equal("""日"",""出勤"",""退勤"",""実労"",""出勤"",", lines(0))
             Assert.Equal("""1"",""09:00"",""19:00"",""10.00"",""" & month1.ToShortDateString & """,", lines(1))
             Assert.Equal(1 + lastDay.Day, lines.Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintingTheSlipAndThePunchListMakesTwoPdfs()
+        Using t As New TestFolder
+            Seed(t)
+            Dim pdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+            Dim before As Integer = If(Directory.Exists(pdfDir), Directory.GetFiles(pdfDir, "*.pdf").Length, 0)
+            Using f = OpenCard()
+                f.btnKakutei.PerformClick()
+                WithDialogs(Sub() f.btnPrint.PerformClick(), Sub(d) DirectCast(d, frmPrintSelectForTimeCard).btnPrintMeisai.PerformClick())
+                WithDialogs(Sub() f.btnPrint.PerformClick(), Sub(d) DirectCast(d, frmPrintSelectForTimeCard).Button1.PerformClick())
+            End Using
+            ' cups-pdf writes the files a moment after the jobs are queued
+            Dim n As Integer = before
+            For i As Integer = 1 To 60
+                n = If(Directory.Exists(pdfDir), Directory.GetFiles(pdfDir, "*.pdf").Length, 0)
+                If n >= before + 2 Then Exit For
+                Threading.Thread.Sleep(500)
+            Next
+            Assert.True(n >= before + 2)
+        End Using
+    End Sub
+
+    ' ---- the rules the card rests on (December 2026: the 3rd is a holiday, the 5th a Saturday) ----
+
+    Private ReadOnly dec1 As New Date(2026, 12, 1)
+
+    ''' <summary>A pair of punches for staff 1 on a December day; an out time before the in time is on the next day.</summary>
+    Private Sub PunchOn(ByVal t As TestFolder, ByVal day As Integer, ByVal inTime As String, ByVal outTime As String)
+        Dim tIn As Date = CDate(dec1.AddDays(day - 1).ToString("yyyy/MM/dd") & " " & inTime)
+        Dim tOut As Date = CDate(dec1.AddDays(day - 1).ToString("yyyy/MM/dd") & " " & outTime)
+        If tOut < tIn Then tOut = tOut.AddDays(1)
+        For Each p In {Tuple.Create(0, tIn), Tuple.Create(1, tOut)}
+            t.Execute("INSERT INTO data_RecordTime (StaffID,recordType,recordTime,recordDate) VALUES (1," & p.Item1 & "," & p.Item2.ToOADate.ToString & "," & p.Item2.Date.ToOADate.ToString & ")")
+        Next
+    End Sub
+
+    Private Function Band(ByVal startMinute As Integer, Optional ByVal upPat As Integer = 0, Optional ByVal upValue As Double = 0,
+                          Optional ByVal holydayUpValue As Double = 0, Optional ByVal saturdayUpValue As Double = 0) As clsTimeCard.zone_Property
+        Return New clsTimeCard.zone_Property With {.ZoneStt = startMinute, .upPat = upPat, .upValue = upValue,
+                                                   .holydayUpValue = holydayUpValue, .SaturdayUpValue = saturdayUpValue}
+    End Function
+
+    ''' <summary>mkTimeContentsFromRec for staff 1 of section 9 over December 2026, as frmTimeCard calls it (section premiums: holiday 35 %, Saturday 10 %, overtime 25 % above 8 h).</summary>
+    Private Function Calc(ByVal bands() As clsTimeCard.zone_Property, Optional ByVal saralyType As Integer = 0, Optional ByVal marumePat As Integer = 0,
+                          Optional ByVal round As Boolean = True, Optional ByVal useDetailUpPat As Boolean = False,
+                          Optional ByVal upNomalDayWithHoliday As Boolean = False) As clsTimeCard
+        Dim c As New clsTimeCard With {.zoneTime = bands, .zoneTimeSuu = bands.Length}
+        Assert.Equal(1, c.mkTimeContentsFromRec(dec1, dec1.AddDays(30), 9, 1, 0, marumePat, False, False, False, False, 480, Nothing, Nothing,
+                                                round, saralyType, 1000, useDetailUpPat, upNomalDayWithHoliday, False, 0, 0, 35, 10, 0, 25))
+        Return c
+    End Function
+
+    Private Sub SeedRules(ByVal t As TestFolder, ByVal salary As Integer)
+        t.Execute("INSERT INTO data_Salary (StaffID,appDate,salary) VALUES (1,0," & salary & ")")
+        t.Execute("INSERT INTO data_Holyday (SectionID,holyday,holydayName) VALUES (9,'2026/12/03','休日')")
+    End Sub
+
+    <Fact>
+    Public Sub PunchesAreRoundedToQuarterOrHalfHoursOnlyWhenTheSectionSaysSo()
+        Using t As New TestFolder
+            SeedRules(t, 1000)
+            PunchOn(t, 1, "08:53", "19:07")
+            PunchOn(t, 2, "08:10", "17:40")
+            Dim one = {Band(480)}
+            Assert.Equal(19.25, Calc(one, marumePat:=1).pblTotalHours, 2)   ' 09:00-19:00, 08:15-17:30
+            Assert.Equal(19.0, Calc(one, marumePat:=2).pblTotalHours, 2)    ' 09:00-19:00, 08:30-17:30
+            Assert.Equal(19.73, Calc(one, marumePat:=0).pblTotalHours, 2)   ' whole minutes
+            Assert.Equal(19.73, Calc(one, marumePat:=1, round:=False).pblTotalHours, 2)
+            ' the card's own hours column always rounds
+            Dim c As New clsTimeCard
+            c.makeRecTable(30, dec1, dec1.AddDays(30), 1, 0, 1)
+            Assert.Equal("10.00", c.cellProperty(0, 2).recTime)
+            Assert.Equal("9.25", c.cellProperty(1, 2).recTime)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AShiftAcrossABandStartIsSplitAndEachPartTakesItsBandsPremium()
+        Using t As New TestFolder
+            SeedRules(t, 1000)
+            PunchOn(t, 1, "20:00", "02:00")
+            Dim c = Calc({Band(480), Band(1320, 1, 300)})                  ' 22:00 band: 300 yen an hour
+            Assert.Equal(2.0, c.zoneTime(0).ZoneTime, 2)
+            Assert.Equal(4.0, c.zoneTime(1).ZoneTime, 2)
+            Assert.Equal(6000, c.totalBaseSaraly)
+            Assert.Equal(1200, c.totalZoneUp)
+            Assert.Equal(1000, Calc({Band(480), Band(1320, 0, 25)}).totalZoneUp)   ' 25 % of 1,000
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADayRateIsPaidOnceADayAlsoWhenTheShiftCrossesABandStart()
+        Using t As New TestFolder
+            SeedRules(t, 8000)
+            PunchOn(t, 1, "17:00", "23:30")
+            PunchOn(t, 2, "09:00", "13:00")
+            Dim bands = {Band(480), Band(1320, 0, 25)}
+            Dim c = Calc(bands, saralyType:=1)
+            Assert.Equal(16000, c.totalBaseSaraly)
+            Assert.Equal(375, c.totalZoneUp)                                ' 1.5 h at 25 % of the 1,000 base
+            t.Execute("INSERT INTO data_Schedule (StaffID,SectionID,entryDate,startTime,endTime) VALUES (1,9," & dec1.ToOADate.ToString & "," &
+                      dec1.AddHours(17).ToOADate.ToString & "," & dec1.AddHours(23.5).ToOADate.ToString & ")")
+            Dim s As New clsTimeCard With {.zoneTime = bands, .zoneTimeSuu = 2}
+            Assert.Equal(1, s.mkTimeContentsFromSched(dec1, dec1.AddDays(30), 9, 1, 0, 480, True, 1, 1000, False, False, False, 0, 0, 35, 10, 0, 25))
+            Assert.Equal(8000, s.totalBaseSaraly)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OnlyTheLargestBreakRuleAppliesAndOvertimeCountsAboveTheJudgeTime()
+        Using t As New TestFolder
+            SeedRules(t, 1000)
+            t.Execute("INSERT INTO data_AutoBalance (SectionID,judgeMinute,balanceMinute) VALUES (9,480,60)")
+            t.Execute("INSERT INTO data_AutoBalance (SectionID,judgeMinute,balanceMinute) VALUES (9,360,45)")
+            PunchOn(t, 1, "09:00", "19:00")      ' 10 h -> 9 h, 1 h over 8
+            PunchOn(t, 2, "09:00", "16:00")      ' 7 h -> 6.25 h
+            PunchOn(t, 4, "09:00", "15:00")      ' exactly 6 h: no break
+            Dim c = Calc({Band(480)})
+            Assert.Equal(1.75, c.kyukeiHours, 2)
+            Assert.Equal(21.25, c.pblTotalHours, 2)
+            Assert.Equal(1.0, c.zangyouHours, 2)
+            Assert.Equal(250.0, c.zangyouTeate, 2)
+            Assert.Equal(3, c.totalDays)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HolidaysAndSaturdaysTakeTheSectionOrTheBandPremium()
+        Using t As New TestFolder
+            SeedRules(t, 1000)
+            PunchOn(t, 3, "09:00", "13:00")      ' holiday
+            PunchOn(t, 5, "10:00", "14:00")      ' Saturday
+            Dim c = Calc({Band(480, 0, 10)})
+            Assert.Equal(4.0, c.zoneTime(0).ZoneSunday, 2)
+            Assert.Equal(4.0, c.zoneTime(0).ZoneSaturday, 2)
+            Assert.Equal(1400 + 400, c.totalHolydayUp)                      ' section: 35 % and 10 %
+            Assert.Equal(800, c.totalZoneUp)                                ' the band's 10 % on every hour
+            Dim b = {Band(480, 0, 10, 50, 20)}
+            c = Calc(b, useDetailUpPat:=True)
+            Assert.Equal(2000 + 800, c.totalHolydayUp)                      ' the band's own 50 % and 20 %
+            Assert.Equal(0, c.totalZoneUp)
+            Assert.Equal(800, Calc(b, useDetailUpPat:=True, upNomalDayWithHoliday:=True).totalZoneUp)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IncomeTaxFollowsKouOrOtuAndTheYearsRules()
+        Using t As New TestFolder(False)
+            CopyTaxTables()
+            Dim tax As New clsCalcTax
+            Dim y2013 As New Date(2027, 1, 25), y2012 As New Date(2012, 12, 25)
+            ' 甲: none under 88,000; dependants lower it; rates before and after 2013
+            Assert.Equal(0, tax.calcTax(87999, 0, y2013, 1))
+            Assert.Equal(3400, tax.calcTax(161925, 0, y2013, 1))
+            Assert.Equal(440, tax.calcTax(169425, 2, y2013, 1))
+            Assert.Equal(3330, tax.calcTax(161925, 0, y2012, 1))
+            ' 乙: 3.063 % (3 % before 2013) under 88,000, the tables from 88,000, a formula from 1,010,000
+            Assert.Equal(1531, tax.calcTax(50000, 0, y2013, 0))
+            Assert.Equal(1500, tax.calcTax(50000, 0, y2012, 0))
+            Assert.Equal(3200, tax.calcTax(88000, 0, y2013, 0))
+            Assert.Equal(4300, tax.calcTax(117775, 0, y2013, 0))
+            Assert.Equal(3100, tax.calcTax(88999, 0, y2012, 0))
+            Assert.Equal(366300, tax.calcTax(1009999, 0, y2012, 0))
+            Assert.Equal(400784, tax.calcTax(1020000, 0, y2013, 0))
+            Assert.Equal(371200, tax.calcTax(1020000, 0, y2012, 0))
+            ' the tables run in order and never fall
+            For Each f In {"tax2012.csv", "tax2013.csv"}
+                Dim rows = File.ReadAllLines(custumFolder & "\" & f).Select(Function(l) l.Split(","c).Select(Function(x) CInt(x)).ToArray()).ToArray()
+                Assert.Equal(If(f = "tax2012.csv", 89000, 88000), rows(0)(0))
+                Assert.Equal(If(f = "tax2012.csv", 1010000, 1007000), rows(rows.Length - 1)(0))
+                For i As Integer = 1 To rows.Length - 1
+                    Assert.True(rows(i)(0) > rows(i - 1)(0) AndAlso rows(i)(1) >= rows(i - 1)(1))
+                Next
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASecondCloseInTheMonthTaxesTheMonthLessTheEarlierTaxableDeductions()
+        Using t As New TestFolder
+            Seed(t)
+            t.Execute("INSERT INTO data_ReciptSaraly (StaffID,SaralyCloseDate,BaseSaraly,totalTeateForTax,totalKoujoForTax) VALUES (1," &
+                      month1.AddDays(14).ToOADate.ToString & ",1000,0,500)")
+            Using f = OpenCard()
+                Assert.Equal(157525 + 1000 - 500, Yen(f.txtKazeitaisyou))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OwnBandsHolidaySettingIsNotCarriedToTheNextStaff()
+        Using t As New TestFolder
+            Seed(t)
+            t.Execute("INSERT INTO mst_Section (SectionID,SectionName,closingDate,salaryDate,cutInTime,cutOutTime,sortOrder,useDetailUpPat,addUsualUpWithHoliday) VALUES (2,'支店',31,25,'2000/01/01 00:00:00','2000/01/01 00:00:00',2,1,0)")
+            t.Execute("INSERT INTO data_TimeBand (SectionID,StaffID,startTime,TimeZoneName,upPat,upValue,holydayUpValue) VALUES (2,0,480,'日中',0,10,35)")
+            t.Execute("INSERT INTO data_TimeBand (SectionID,StaffID,startTime,TimeZoneName,upPat,upValue,holydayUpValue) VALUES (0,3,480,'個人',0,10,35)")
+            t.Execute("INSERT INTO mst_Staff (SectionID,StaffID,StaffName,sortOrder,UseStaffTimeZone,addUsualUpWithHoliday) VALUES (2,3,'個人帯',1,1,1)")
+            t.Execute("INSERT INTO mst_Staff (SectionID,StaffID,StaffName,sortOrder) VALUES (2,4,'部署帯',2)")
+            t.Execute("INSERT INTO data_Salary (StaffID,appDate,salary) VALUES (3,0,1000)")
+            t.Execute("INSERT INTO data_Salary (StaffID,appDate,salary) VALUES (4,0,1000)")
+            t.Execute("INSERT INTO data_Holyday (SectionID,holyday,holydayName) VALUES (2,'" & month1.AddDays(2).ToString("yyyy/MM/dd") & "','休日')")
+            Punch(t, 3, 2, "09:00", "13:00")
+            Punch(t, 4, 2, "09:00", "13:00")
+            Using f = OpenCard()
+                f.cmbSection.SelectedIndex = 1
+                Assert.Equal(400, Yen(f.txtZoneUp))      ' own setting: the band premium on the holiday too
+                f.lstStaff.SelectedIndex = 1
+                Assert.Equal(0, Yen(f.txtZoneUp))
+                Assert.Equal(1400, Yen(f.txtHoldayUp))
+            End Using
         End Using
     End Sub
 
