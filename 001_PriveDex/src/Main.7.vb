@@ -443,6 +443,8 @@ Partial Public Class Main
         flgHJ = True
         Dim frm As New frmTodayTimeCard
         frm.ShowDialog()
+        ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+        frm.Dispose()
 
     End Sub
 
