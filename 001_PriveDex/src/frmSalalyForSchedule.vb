@@ -99,6 +99,9 @@ Public Class frmSalalyForSchedule
             syokai = True
             DataGridView1.Columns.Clear()
             SetupGrid(Me.DataGridView1, Me.dtsSalaly.Tables(0))
+        Else
+            ' The schedule hands over a new table when its section or class changes.
+            DataGridView1.DataSource = Me.dtsSalaly.Tables(0)
         End If
         DataGridView1.ScrollBars = ScrollBars.Both
     End Sub

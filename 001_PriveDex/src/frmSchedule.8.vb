@@ -67,6 +67,7 @@ Partial Public Class frmSchedule
         Dim cm2 As Object
         Dim useStaffZone As Boolean
         Dim workSuu As Integer
+        Dim sectionUpNomalDayWithHoliday As Integer = upNomalDayWithHoliday
 
 
         ' A staffID of 0 recomputes every row of the salary table. Any other value recomputes only
@@ -117,11 +118,12 @@ Partial Public Class frmSchedule
                 ' least.
                 rs2.close()
 
-                ' This form-level value is overwritten only for staff who use their own time
-                ' bands. For everyone else, the value it already holds is passed on, which may be
-                ' the one set for an earlier row in this loop.
+                ' Staff with their own time bands use their own value; everyone else uses the
+                ' section's, which is put back after the recalculation.
                 If useStaffZone = True Then
                     upNomalDayWithHoliday = dtsSalaly.Tables(0).Rows(workSuu).Item("addUsualUpWithHoliday")
+                Else
+                    upNomalDayWithHoliday = sectionUpNomalDayWithHoliday
                 End If
 
                 ' The results are written back only when the call returns 1. Otherwise the row
@@ -236,6 +238,7 @@ Partial Public Class frmSchedule
             End If
         End If
 
+        upNomalDayWithHoliday = sectionUpNomalDayWithHoliday
         Cn.Close()
 
         Dim x As Integer

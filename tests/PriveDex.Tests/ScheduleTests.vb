@@ -240,6 +240,32 @@ Public Class ScheduleTests
                 Assert.Equal(2100D, CDec(grd.Rows(2).Cells("割増").Value))
                 Assert.Equal(New Decimal() {7000, 0, 11700}, grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDec(r.Cells("salaly").Value)).ToArray())
                 Assert.False(f.btnSlalySched.Enabled)
+                ' a class chosen on the schedule: the detail follows
+                f.cmbClass.SelectedIndex = 1
+                Assert.Equal(New Decimal() {7000, 0}, grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDec(r.Cells("salaly").Value)).ToArray())
+            Finally
+                c.btnClose.PerformClick()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StaffWithoutOwnBandsKeepTheSectionsHolidayRuleAfterOneWithThem()
+        Using t As New TestFolder()
+            Seed(t)
+            Dim d1 As New Date(Now.Year, Now.Month, 1)
+            ' a holiday and a 10% day band; 山田 has her own band and adds it on holidays, the section does not
+            t.Execute("UPDATE mst_Section SET useDetailUpPat = 1 WHERE SectionID = 1")
+            t.Execute("UPDATE data_TimeBand SET upPat = 2, upValue = 10 WHERE SectionID = 1 AND startTime = 300")
+            t.Execute("UPDATE mst_Staff SET UseStaffTimeZone = 1, addUsualUpWithHoliday = 1 WHERE StaffID = 1")
+            t.Execute("INSERT INTO data_TimeBand (SectionID, StaffID, startTime, TimeZoneName, upPat, upValue) VALUES (0,1,0,'own',2,10)")
+            t.Execute("INSERT INTO data_Holyday (SectionID, holyday, holydayName) VALUES (1,'" & d1.ToString("yyyy/MM/dd") & "','祝')")
+            AddShift(t, 1, d1, 0, 9, 17)
+            AddShift(t, 2, d1, 0, 9, 17)
+            Dim c = OpenSchedule()
+            Try
+                ' 山田 8h × 1000 + 10%, 佐藤 8h × 1100 and nothing added
+                Assert.Equal("\17,600", Schedule().lblTotalSalaly.Text)
             Finally
                 c.btnClose.PerformClick()
             End Try

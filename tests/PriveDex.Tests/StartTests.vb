@@ -56,6 +56,7 @@ Public Class StartTests
             Assert.Equal(2013, pbl_YearSpanFrom)
             Assert.Equal(CInt(DBTypes.Access), DBType)
             DBType = DBTypes.SQLite
+            PassWord = "" : passUse = 0 : pbl_printerName = ""
         End Using
     End Sub
 
