@@ -1622,13 +1622,10 @@ Public Class frmSaralyList
                 End If
             Next
             CR = CR & vbCrLf
-            ' Output mode empties an existing file, which is then reopened in Append mode for the
-            ' data rows. File number 1 is fixed.
-            FileOpen(1, sfd.FileName, OpenMode.Output)
-            ' Print adds no line end; the vbCrLf in CR ends each line.
-            Print(1, CR)
-            FileClose(1)
-            FileOpen(1, sfd.FileName, OpenMode.Append)
+            ' The header empties an existing file and the data rows are appended to it, in the
+            ' system code page as FileOpen does on Windows (Mono's FileOpen writes UTF-8). The
+            ' vbCrLf in CR ends each line.
+            IO.File.WriteAllText(sfd.FileName, CR, System.Text.Encoding.Default)
 
             Select Case (mdlStd.DBType)
                 Case 0
@@ -1668,10 +1665,9 @@ Public Class frmSaralyList
                     End If
                 Next
                 CR = CR & vbCrLf
-                Print(1, CR)
+                IO.File.AppendAllText(sfd.FileName, CR, System.Text.Encoding.Default)
             Loop
 
-            FileClose(1)
             DBReader.Close()
             DBcon.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default

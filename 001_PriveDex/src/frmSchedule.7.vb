@@ -503,17 +503,18 @@ Partial Public Class frmSchedule
                         Next
                         sCsvLine = sCsvLine & """他"","
 
-                        ' Print adds no line break of its own, so each record ends with vbCrLf
+                        ' Write adds no line break of its own, so each record ends with vbCrLf
                         ' here.
                         sCsvLine = sCsvLine & vbCrLf
 
                         ' Output mode creates or empties the file for the header, and the body is
-                        ' then appended. File number 1 must not already be open elsewhere.
+                        ' then appended in Shift_JIS (code page 932), as FileOpen writes on Japanese
+                        ' Windows. File number 1 must not already be open elsewhere.
                         FileOpen(1, sfd.FileName, OpenMode.Output)
-                        Print(1, sCsvLine)
                         FileClose(1)
 
-                        FileOpen(1, sfd.FileName, OpenMode.Append)
+                        Dim sw As New System.IO.StreamWriter(sfd.FileName, True, System.Text.Encoding.GetEncoding(932))
+                        sw.Write(sCsvLine)
 
                         'Recordsetオブジェクトと
                         '    Commandオブジェクトの作成
@@ -590,10 +591,10 @@ Partial Public Class frmSchedule
 
                             sCsvLine = sCsvLine & vbCrLf
 
-                            Print(1, sCsvLine)
+                            sw.Write(sCsvLine)
                         Loop
                         ' The file is closed before the reader and the connection.
-                        FileClose(1)
+                        sw.Close()
 
                         dt.Close()
                         cn.Close()

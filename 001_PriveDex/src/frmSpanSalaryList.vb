@@ -1172,12 +1172,9 @@ Public Class frmSpanSalaryList
             Next
             prnText = prnText & vbNewLine
 
-            'まず新規作成
-            FileOpen(1, sa.FileName, OpenMode.Output)
-            Print(1, prnText)
-            FileClose(1)
-            '追記モードに切り替え
-            FileOpen(1, sa.FileName, OpenMode.Append)
+            'まず新規作成、データ部は追記 (in the system code page as FileOpen does on Windows;
+            ' Mono's FileOpen writes UTF-8)
+            IO.File.WriteAllText(sa.FileName, prnText, System.Text.Encoding.Default)
 
             'データ部を作る
             For i = 0 To grdMain.Rows.Count - 1
@@ -1191,10 +1188,9 @@ Public Class frmSpanSalaryList
                     End If
                 Next
                 prnText = prnText & vbNewLine
-                Print(1, prnText)
+                IO.File.AppendAllText(sa.FileName, prnText, System.Text.Encoding.Default)
             Next
 
-            FileClose(1)
             Me.Cursor = Cursors.Default
             MsgBox("ファイルを作成しました")
         Catch ex As Exception

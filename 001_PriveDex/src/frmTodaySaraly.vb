@@ -639,13 +639,10 @@ Public Class frmTodaySaraly
         Next
         CSVDataWork &= vbCrLf
 
-        ' Output mode creates or truncates the file for the header. The file is then reopened in
-        ' Append mode for the data rows.
-        FileOpen(1, sfd.FileName, OpenMode.Output)
-        Print(1, CSVDataWork)
-        FileClose(1)
+        ' The header creates or truncates the file and the data rows are appended to it, in the
+        ' system code page as FileOpen does on Windows (Mono's FileOpen writes UTF-8).
+        IO.File.WriteAllText(sfd.FileName, CSVDataWork, System.Text.Encoding.Default)
 
-        FileOpen(1, sfd.FileName, OpenMode.Append)
         CSVDataWork = ""
 
         For ii = 0 To grdMain.Rows.Count - 1
@@ -659,12 +656,11 @@ Public Class frmTodaySaraly
                 End If
             Next
 
-            ' Print adds no line break of its own here, so CRLF is appended by hand.
+            ' No line break is added when writing, so CRLF is appended by hand.
             CSVDataWork &= vbCrLf
-            Print(1, CSVDataWork)
+            IO.File.AppendAllText(sfd.FileName, CSVDataWork, System.Text.Encoding.Default)
             CSVDataWork = ""
         Next ii
-        FileClose(1)
         Me.Cursor = Cursors.Default
         MsgBox("ファイルを作成しました")
     End Sub

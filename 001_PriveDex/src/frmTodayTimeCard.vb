@@ -353,12 +353,13 @@ Continue_i:
             Next
             strLine = strLine & vbCrLf
             ' Output mode creates or truncates the file for the header; rows are then added in
-            ' Append mode. Print adds no newline, so vbCrLf is added by hand.
+            ' Append mode in Shift_JIS (code page 932), as FileOpen writes on Japanese Windows.
+            ' Write adds no newline, so vbCrLf is added by hand.
             FileOpen(1, sfd.FileName, OpenMode.Output)
-            Print(1, strLine)
             FileClose(1)
 
-            FileOpen(1, sfd.FileName, OpenMode.Append)
+            Dim sw As New System.IO.StreamWriter(sfd.FileName, True, System.Text.Encoding.GetEncoding(932))
+            sw.Write(strLine)
 
             strLine = ""
 
@@ -371,11 +372,11 @@ Continue_i:
                     End If
                 Next
                 strLine = strLine & vbCrLf
-                Print(1, strLine)
+                sw.Write(strLine)
                 strLine = ""
             Next
 
-            FileClose(1)
+            sw.Close()
 
             Me.Cursor = System.Windows.Forms.Cursors.Default
 

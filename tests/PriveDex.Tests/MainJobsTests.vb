@@ -234,7 +234,7 @@ Public Class MainJobsTests
             Assert.Equal("ファイルを作成しました", seen.Last)
             ' Mono's FileOpen writes UTF-8
             Assert.Equal({"""従業員名"",""出勤1"",""退勤1"",""実労1"",", """山田太郎"",""09:07"",""17:52"",""8.50"",", """鈴木花子"","""","""","""","},
-                         File.ReadAllLines(csv, Text.Encoding.UTF8))
+                         File.ReadAllLines(csv, Text.Encoding.GetEncoding(932)))
         End Using
     End Sub
 

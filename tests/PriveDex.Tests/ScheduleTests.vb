@@ -317,7 +317,7 @@ Public Class ScheduleTests
             Finally
                 c.btnClose.PerformClick()
             End Try
-            Dim lines = File.ReadAllLines(csv)
+            Dim lines = File.ReadAllLines(csv, Text.Encoding.GetEncoding(932))
             Dim days = Date.DaysInMonth(Now.Year, Now.Month)
             Assert.Equal(4, lines.Length)
             Assert.Equal("""従業員名"",""01"",""02""", String.Join(",", lines(0).Split(","c).Take(3)))
