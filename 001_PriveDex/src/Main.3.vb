@@ -409,6 +409,8 @@ Partial Public Class Main
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim optDlg As New SetUp
         optDlg.ShowDialog()
+        ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+        optDlg.Dispose()
         ' Reloads after setup so changed sections appear, keeping selectedSectionID selected when
         ' it still exists.
         ComboSET(cmbSection, "mst_Section", "SectionName", "SectionID", True, False, 0, "", selectedSectionID)
@@ -422,6 +424,7 @@ Partial Public Class Main
         flgHJ = True
         Dim optDlg As New frmMasterBySection
         optDlg.ShowDialog()
+        optDlg.Dispose()
         ComboSET(cmbSection, "mst_Section", "SectionName", "SectionID", True, False, 0, "", selectedSectionID)
 
         If cmbSection.Items.Count > 0 And cmbSection.SelectedIndex < 0 Then
@@ -433,6 +436,7 @@ Partial Public Class Main
         flgHJ = True
         Dim optDlg As New frmMstStaff
         optDlg.ShowDialog()
+        optDlg.Dispose()
 
         If cmbSection.SelectedIndex >= 0 Then
 
@@ -452,12 +456,14 @@ Partial Public Class Main
         flgHJ = True
         Dim optDlg As New frmMaster
         optDlg.ShowDialog()
+        optDlg.Dispose()
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         flgHJ = True
         Dim optDlg As New frmMstCalc
         optDlg.ShowDialog()
+        optDlg.Dispose()
     End Sub
 
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
@@ -493,6 +499,7 @@ Partial Public Class Main
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Dim frm As New frmCalendar
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub cmbSection_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSection.SelectedIndexChanged

@@ -184,7 +184,7 @@ Partial Class SetUp
         Me.lblDayChange.Name = "lblDayChange"
         Me.lblDayChange.Size = New System.Drawing.Size(50, 22)
         Me.lblDayChange.TabIndex = 1
-        Me.lblDayChange.Text = "Label27"
+        Me.lblDayChange.Text = "0"
         Me.lblDayChange.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'tbDayChange

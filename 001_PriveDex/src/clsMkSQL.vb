@@ -2447,15 +2447,12 @@ Public Class clsMkSQL
                         Dim bff As String
                         Dim aaa() As String
 
-                        ' The first ReadLine happens before the loop, and its line is never
-                        ' inserted. Each pass then reads the next line and inserts it. At end of
-                        ' file, ReadLine returns Nothing: Split then yields a single empty field,
-                        ' which fails the length test, and the loop stops because VB compares
-                        ' Nothing equal to "". A blank line in the file also ends the import at
-                        ' that point.
+                        ' The first ReadLine happens before the loop, and each pass inserts the
+                        ' line it holds, then reads the next. At end of file, ReadLine returns
+                        ' Nothing, and the loop stops because VB compares Nothing equal to "". A
+                        ' blank line in the file also ends the import at that point.
                         bff = reader.ReadLine
                         Do While bff <> ""
-                            bff = reader.ReadLine
                             aaa = Split(bff, ",")
                             ' Lines that split into fewer than eight fields are skipped without
                             ' error. Fields after index 8 are not stored, so FLG1 to FLG6 keep
@@ -2481,6 +2478,7 @@ Public Class clsMkSQL
                                 cmd.Parameters.AddWithValue("@p8", aaa(8).Replace("""", ""))
                                 cmd.ExecuteNonQuery()
                             End If
+                            bff = reader.ReadLine
                         Loop
                     End Using
                     ' Committed only after the whole file is read. PostCode is True only on this
@@ -2518,7 +2516,6 @@ Public Class clsMkSQL
 
                         bff = reader.ReadLine
                         Do While bff <> ""
-                            bff = reader.ReadLine
                             aaa = Split(bff, ",")
                             ' Same rule as SQLite: lines with fewer than eight fields are skipped.
                             If aaa.Length >= 8 Then
@@ -2544,6 +2541,7 @@ Public Class clsMkSQL
                                 cmd.Parameters.AddWithValue("@p8", aaa(8).Replace("""", ""))
                                 cmd.ExecuteNonQuery()
                             End If
+                            bff = reader.ReadLine
                         Loop
                     End Using
                     ' The delete and all the inserts become visible together here.
@@ -2640,7 +2638,7 @@ Public Class clsMkSQL
             Dim aaa() As String
 
             bff = reader.ReadLine
-            ' Unlike the SQLite and Access imports, the first line is read before the loop and
+            ' As in the SQLite and Access imports, the first line is read before the loop and
             ' added on the first pass. The load stops at end of file or at the first blank line.
             Do While bff <> ""
                 row = dt.NewRow

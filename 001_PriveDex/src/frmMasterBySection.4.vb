@@ -289,6 +289,8 @@ Partial Public Class frmMasterBySection
             ' The section ID is handed over as a string.
             frmSecondDay.selectedSectionID = lstSection.SelectedItem.itemdata.ToString
             frmSecondDay.ShowDialog()
+            ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+            frmSecondDay.Dispose()
 
             Dim cn As Object
             Select Case DBType

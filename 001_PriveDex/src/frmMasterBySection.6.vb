@@ -11,6 +11,9 @@ Partial Public Class frmMasterBySection
         dlg.Text = strKind & "の追加"
         dlg.lblTitle.Text = "追加する" & strKind & "の名前をご入力ください。"
         dlg.ShowDialog()
+        ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+        Dim strName As String = dlg.txtMain.Text
+        dlg.Dispose()
         If dlg.Yameta = True Then Return 0
 
         Dim TblID As String = New String() {"Section", "Classify", "WorkPat"}(cmdNo)
@@ -33,7 +36,7 @@ Partial Public Class frmMasterBySection
         '時刻は表示時にCDateで読むので空にしない
         Dim tm As String = "2000/01/01 00:00:00"
         Dim cols As String = TblID & "Name,sortOrder"
-        Dim vals As String = bindValue(prms, dlg.txtMain.Text) & "," & bindValue(prms, sortOrder + 1)
+        Dim vals As String = bindValue(prms, strName) & "," & bindValue(prms, sortOrder + 1)
         If cmdNo = 0 Then
             cols &= ",cutInTime,cutOutTime"
             vals &= "," & bindValue(prms, tm) & "," & bindValue(prms, tm)

@@ -648,7 +648,7 @@ Public Class frmMstCalc
                 newCol.HeaderText = HyoujiItem(i).HjName
                 newCol.CellTemplate.Style.Alignment = HyoujiItem(i).Align
                 newCol.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                newCol.Width = HyoujiItem(i).Haba
+                newCol.Width = Math.Max(HyoujiItem(i).Haba, newCol.MinimumWidth)
                 newCol.ReadOnly = HyoujiItem(i).ReadOn
                 newCol.Visible = HyoujiItem(i).Hyouji
                 ' Header clicks do not re-sort, so rows keep the ORDER BY of the query.
@@ -681,7 +681,7 @@ Public Class frmMstCalc
         column.Frozen = Frozen
         column.Name = motoFld
         column.HeaderText = HeadTxt
-        column.Width = HWid
+        column.Width = Math.Max(HWid, column.MinimumWidth)
         column.Visible = Hyouji
         Return column
     End Function
@@ -821,6 +821,8 @@ Public Class frmMstCalc
             indicateHolydayTable()
 
         End If
+        ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+        form.Dispose()
     End Sub
 
     Private Sub btnDeleteTimeZone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteTimeZone.Click
@@ -913,6 +915,7 @@ Public Class frmMstCalc
                 indicateTimeZone()
 
             End If
+            form.Dispose()
         End If
     End Sub
 
@@ -1149,6 +1152,7 @@ Public Class frmMstCalc
             indicateAutoBalance()
 
         End If
+        form.Dispose()
     End Sub
 
     Private Sub gridAutoBalance_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridAutoBalance.CellContentClick
@@ -1200,6 +1204,7 @@ Public Class frmMstCalc
                 indicateAutoBalance()
 
             End If
+            form.Dispose()
         End If
 
     End Sub

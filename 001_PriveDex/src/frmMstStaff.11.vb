@@ -25,7 +25,7 @@ Partial Public Class frmMstStaff
         cmd.Parameters.AddWithValue("@StaffID", lstStaff.SelectedItem.itemdata)
         dr = cmd.ExecuteReader
         If dr.Read Then
-            ' MyList combos are selected by itemdata. An ID not in the list leaves the combo
+            ' MyList combos are selected by itemdata. An ID not in the list leaves cmbClassify
             ' unselected, as ComboSET does; ClassifyID 0 is saved from an unselected cmbClassify.
             Dim cmbs() As ComboBox = {cmbClassify, cmbSunday, cmbMonday, cmbTuesday, cmbWednesday, cmbThursday, cmbFriday, cmbSaturday}
             Dim flds() As String = {"ClassifyID", "SundayPat", "MondayPat", "TuesdayPat", "WednesdayPat", "ThirthdayPat", "FridayPat", "SaturdayPat"}
@@ -34,6 +34,9 @@ Partial Public Class frmMstStaff
                 For j = 0 To cmbs(i).Items.Count - 1
                     If cmbs(i).Items(j).itemdata = CInt(dr.item(flds(i))) Then cmbs(i).SelectedIndex = j
                 Next
+                ' btnUpdate_Click reads every weekday combo's item, so a deleted pattern shows as
+                ' なし (ID 0, the first item).
+                If i > 0 AndAlso cmbs(i).SelectedIndex < 0 Then cmbs(i).SelectedIndex = 0
             Next
             txtCode.Text = dr.item("StaffCode").ToString
             txtPass.Text = dr.item(If(DBType = DBTypes.Access, "dbname_PassWord", "PassWord")).ToString
@@ -53,8 +56,9 @@ Partial Public Class frmMstStaff
             txtBuilding.Text = dr.item("Building").ToString
             txtTel.Text = dr.item("Tel").ToString
             txtMobile.Text = dr.item("Mobile").ToString
-            ' The dates are saved as ToShortDateString text (datetime on SQL Server).
-            dtpInDate.Value = CDate(dr.item("incomeDate"))
+            ' The dates are saved as ToShortDateString text (datetime on SQL Server). A row made
+            ' without them (SQLite's default '') shows the dates addItem gives a new staff member.
+            dtpInDate.Value = If(IsDate(dr.item("incomeDate")), CDate(dr.item("incomeDate")), Now)
             txtTelPost.Text = dr.item("tellPost").ToString
             txtTellPref.Text = dr.item("tellPref").ToString
             txtTellCity.Text = dr.item("tellCity").ToString
@@ -68,7 +72,7 @@ Partial Public Class frmMstStaff
             txtTellBikou.Text = dr.item("tellMemo").ToString
             txtStation.Text = dr.item("station").ToString
             txtKeiro.Text = dr.item("HowToComeMemo").ToString
-            dtpBirthDay.Value = CDate(dr.item("BirthDay"))
+            dtpBirthDay.Value = If(IsDate(dr.item("BirthDay")), CDate(dr.item("BirthDay")), Now.AddYears(-20))
             If CInt(dr.item("sex")) = 0 Then rdoSex1.Checked = True Else rdoSex2.Checked = True
             cmbEto.SelectedIndex = CInt(dr.item("eto"))
             txtEmail.Text = dr.item("Email").ToString

@@ -15,6 +15,8 @@ Partial Public Class frmMstStaff
         Dim tmpId As Integer = 0
         '>>125
         If dlg.Yameta = True Then
+            ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+            dlg.Dispose()
             Return tmpId
         End If
         '>>125
@@ -121,6 +123,7 @@ Partial Public Class frmMstStaff
                 End Select
         End Select
         myConnection.Close()
+        dlg.Dispose()
         Return tmpId
 
 

@@ -236,7 +236,9 @@ Partial Public Class frmMstStaff
         End If
         frmAS.ShowDialog()
 
-        If frmAS.yameta = True Then Exit Sub
+        ' Disposed on cancel and once its values are read: under Mono a dialog left to the finalizer
+        ' can throw there and end the program.
+        If frmAS.yameta = True Then frmAS.Dispose() : Exit Sub
 
         ' Going through ToShortDateString drops the time of day, so only the date part is compared
         ' and stored. The string is converted back to a Date using the current culture.
@@ -287,6 +289,7 @@ Partial Public Class frmMstStaff
         ' The reader is closed before the connection is used for the INSERT or closed for the
         ' refusal message.
         dr.Close()
+        frmAS.Dispose()
         If strSQL = "" Then
             con.close()
             MsgBox("同じ日付の設定が既に存在しますので、追加できません")

@@ -327,6 +327,8 @@ Partial Public Class frmMstStaff
             indicateTimeZone()
             indicateHolydayTable()
         End If
+        ' Disposed here: under Mono a dialog left to the finalizer can throw there and end the program.
+        childForm.Dispose()
     End Sub
     Private Sub btnDeleteTimeZone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteTimeZone.Click
         If gridTimeZone.SelectedCells.Count > 0 AndAlso MsgBox("選択された時間帯を削除します。よろしいですか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -409,6 +411,7 @@ Partial Public Class frmMstStaff
                 SQLCon.Close()
                 indicateTimeZone()
             End If
+            editForm.Dispose()
         End If
     End Sub
 

@@ -1231,7 +1231,7 @@ Partial Class frmMstStaff
         '
         Me.nudSyoyouMinute.ImeMode = System.Windows.Forms.ImeMode.Disable
         Me.nudSyoyouMinute.Location = New System.Drawing.Point(184, 51)
-        Me.nudSyoyouMinute.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.nudSyoyouMinute.Maximum = New Decimal(New Integer() {59, 0, 0, 0})
         Me.nudSyoyouMinute.Name = "nudSyoyouMinute"
         Me.nudSyoyouMinute.Size = New System.Drawing.Size(58, 21)
         Me.nudSyoyouMinute.TabIndex = 2
