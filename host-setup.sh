@@ -1,7 +1,9 @@
 #!/bin/bash
 # Sets this host up as the Japanese Windows the program was written for, for the start and the
 # tests: the ja_JP.SJIS locale (culture ja-JP, Shift_JIS as the default encoding) and the printer
-# stand-in, cups with a cups-pdf queue named PDF as the default (PDFs land in ~/PDF).
+# stand-in, cups with a cups-pdf queue named PDF as the default (PDFs land in ~/PDF), and IPA's
+# fonts for Windows' MS UI Gothic and ＭＳ ゴシック (fonts.conf), so the forms keep their designed size.
+export FONTCONFIG_FILE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)/fonts.conf"
 locale -a 2>/dev/null | grep -qi '^ja_JP.sjis$' || localedef -f SHIFT_JIS -i ja_JP ja_JP.SJIS --no-warnings=ascii
 if command -v cupsd >/dev/null; then
   # over TCP: a second cupsd started by hand can leave the local socket stale
