@@ -12,4 +12,9 @@ if command -v cupsd >/dev/null; then
   for i in 1 2 3 4 5; do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 1; done
   lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null || true
   lpstat -d 2>/dev/null | grep -q 'PDF' || lpadmin -d PDF 2>/dev/null || true
+  # a real printer has a paper tray, which the print paths pick by index; cups-pdf's PPD lists none
+  if [ -f /etc/cups/ppd/PDF.ppd ] && ! grep -q '^\*OpenUI \*InputSlot' /etc/cups/ppd/PDF.ppd; then
+    sed '/^\*OpenUI \*PageSize/i *OpenUI *InputSlot/Media Source: PickOne\n*OrderDependency: 10 AnySetup *InputSlot\n*DefaultInputSlot: Auto\n*InputSlot Auto/Auto: ""\n*CloseUI: *InputSlot' \
+      /etc/cups/ppd/PDF.ppd > /tmp/PDF.ppd && lpadmin -p PDF -P /tmp/PDF.ppd 2>/dev/null || true
+  fi
 fi

@@ -130,9 +130,12 @@ Public Class ScrollDataGridView
                     End If
                 Next
 
-                ' otherwise just move right
-                If bUsed = False Then
+                ' otherwise just move right; past the last visible column Mono's base move leaves no
+                ' current cell, so there the edit is only committed
+                If bUsed = False And Columns.Cast(Of DataGridViewColumn)().Any(Function(c) c.Visible And c.Index > CurrentCell.ColumnIndex) Then
                     MyBase.ProcessRightKey(keyData)
+                ElseIf bUsed = False Then
+                    EndEdit()
                 End If
             End If
         End If
