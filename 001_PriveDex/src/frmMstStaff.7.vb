@@ -192,12 +192,13 @@ Partial Public Class frmMstStaff
 
 
         ' Output mode empties any existing file before the header is written. The file is then
-        ' reopened in Append mode for the data rows. Both opens use file number 1.
+        ' reopened in Append mode for the data rows, in Shift_JIS (code page 932) as FileOpen
+        ' writes on Japanese Windows.
         FileOpen(1, saveDlg.FileName, OpenMode.Output)
-        Print(1, strline)
         FileClose(1)
 
-        FileOpen(1, saveDlg.FileName, OpenMode.Append)
+        Dim sw As New System.IO.StreamWriter(saveDlg.FileName, True, System.Text.Encoding.GetEncoding(932))
+        sw.Write(strline)
 
 
         Dim s_db_conn As Object
@@ -232,12 +233,12 @@ Partial Public Class frmMstStaff
             Next
             strline = strline + vbCrLf
 
-            ' Print adds no line break of its own; each row ends with the vbCrLf added above.
-            Print(1, strline)
+            ' Write adds no line break of its own; each row ends with the vbCrLf added above.
+            sw.Write(strline)
         Loop
 
 
-        FileClose(1)
+        sw.Close()
         s_rc.Close()
         s_db_conn.Close()
         Me.Cursor = Cursors.Default
