@@ -49,81 +49,14 @@ Public Class DataTests
         Return sb.ToString
     End Function
 
-    ' Calls Main's private click handler, as the button's event would.
-    Private Shared Sub Raise(ByVal target As Object, ByVal handler As String)
-        target.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
-    ' Answers the modal windows that open next, in order, from a timer on this thread: each answer
-    ' takes the topmost new window if it is of its kind, and is given again if the window is still
-    ' on top a second later (Mono's file dialog may put up a warning over it when its remembered
-    ' folder is gone). Any other window is cancelled, so a wrong path fails instead of hanging.
-    Private Shared Function Answer(ByVal ParamArray steps() As Func(Of Form, Boolean)) As Timer
-        Dim q As New Queue(Of Func(Of Form, Boolean))(steps)
-        Dim answered As New Dictionary(Of Form, Func(Of Form, Boolean))
-        Dim waited As Integer
-        Dim tm As New Timer With {.Interval = 300}
-        AddHandler tm.Tick, Sub()
-                                Dim fm = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
-                                If fm Is Nothing Then Return
-                                If answered.ContainsKey(fm) Then
-                                    waited += 1
-                                    If waited Mod 4 = 0 AndAlso answered(fm) IsNot Nothing Then answered(fm)(fm)
-                                    Return
-                                End If
-                                waited = 0
-                                If q.Count > 0 AndAlso q.Peek()(fm) Then
-                                    answered(fm) = q.Dequeue()
-                                Else
-                                    answered(fm) = Nothing
-                                    fm.DialogResult = DialogResult.Cancel
-                                End If
-                            End Sub
-        tm.Start()
-        Return tm
-    End Function
-
-    Private Shared Function Box(ByVal result As DialogResult) As Func(Of Form, Boolean)
-        Return Function(fm)
-                   If fm.GetType().Name <> "MessageBoxForm" Then Return False
-                   fm.DialogResult = result
-                   Return True
-               End Function
-    End Function
-
-    Private Shared ReadOnly Ok As Func(Of Form, Boolean) = Box(DialogResult.OK)
     Private Shared ReadOnly Yes As Func(Of Form, Boolean) = Box(DialogResult.Yes)
 
     ' Does something on a window of the program and clicks one of its buttons.
     Private Shared Function Click(Of T As Form)(ByVal b As Func(Of T, Button), Optional ByVal first As Action(Of T) = Nothing) As Func(Of Form, Boolean)
-        Return Function(fm)
-                   If Not TypeOf fm Is T Then Return False
-                   If first IsNot Nothing Then first(DirectCast(fm, T))
-                   fm.BeginInvoke(New MethodInvoker(Sub() b(DirectCast(fm, T)).PerformClick()))
-                   Return True
-               End Function
-    End Function
-
-    ' Types a path into a file dialog's file-name box and accepts it (Mono's dialog is a form).
-    ' When the folder the dialog remembers is gone, it falls back to the desktop folder and
-    ' refuses to save while that does not exist, as on a machine without a desktop.
-    Private Shared Function FileName(ByVal p As String) As Func(Of Form, Boolean)
-        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
-        Return Function(fm)
-                   Dim all As New List(Of Control)
-                   Dim walk As Action(Of Control) = Sub(c)
-                                                        For Each x As Control In c.Controls
-                                                            all.Add(x)
-                                                            walk(x)
-                                                        Next
-                                                    End Sub
-                   walk(fm)
-                   Dim nameBox = all.OfType(Of ComboBox)().FirstOrDefault(Function(cb) cb.GetType() Is GetType(ComboBox) AndAlso cb.DropDownStyle = ComboBoxStyle.DropDown)
-                   If nameBox Is Nothing OrElse fm.AcceptButton Is Nothing Then Return False
-                   nameBox.Text = p
-                   fm.BeginInvoke(New MethodInvoker(Sub() fm.AcceptButton.PerformClick()))
-                   Return True
-               End Function
+        Return Use(Of T)(Sub(f)
+                             If first IsNot Nothing Then first(f)
+                             b(f).PerformClick()
+                         End Sub)
     End Function
 
     ' 子機用データ書き出し → 子機データとして書き出す (masters included), then 子機からのデータ取り込み

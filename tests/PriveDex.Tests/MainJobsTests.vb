@@ -26,68 +26,6 @@ Public Class MainJobsTests
         Return m
     End Function
 
-    ' Calls a private click handler, as the button's event would.
-    Private Shared Sub Raise(ByVal target As Object, ByVal handler As String)
-        target.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
-    ' Answers the modal windows that open next, in order, from a timer on this thread, and notes each
-    ' one in seen (a message box by its text, a form by its type). A window no step takes is
-    ' cancelled, so a wrong path fails instead of hanging.
-    Private Shared Function Answer(ByVal seen As List(Of String), ByVal ParamArray steps() As Func(Of Form, Boolean)) As Timer
-        Dim q As New Queue(Of Func(Of Form, Boolean))(steps)
-        Dim done As New List(Of Form)
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub()
-                                Dim fm = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
-                                If fm Is Nothing OrElse done.Contains(fm) Then Return
-                                done.Add(fm)
-                                Dim text = fm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                seen.Add(If(text Is Nothing, fm.GetType().Name, CStr(text.GetValue(fm))))
-                                If q.Count > 0 AndAlso q.Peek()(fm) Then q.Dequeue() Else fm.DialogResult = DialogResult.Cancel
-                            End Sub
-        tm.Start()
-        Return tm
-    End Function
-
-    Private Shared Function Box(ByVal result As DialogResult) As Func(Of Form, Boolean)
-        Return Function(fm)
-                   If fm.GetType().Name <> "MessageBoxForm" Then Return False
-                   fm.DialogResult = result
-                   Return True
-               End Function
-    End Function
-
-    Private Shared ReadOnly Ok As Func(Of Form, Boolean) = Box(DialogResult.OK)
-
-    ' Works a window of the program once it is up, as a user would.
-    Private Shared Function Use(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Form, Boolean)
-        Return Function(fm)
-                   If Not TypeOf fm Is T Then Return False
-                   fm.BeginInvoke(New MethodInvoker(Sub() act(DirectCast(fm, T))))
-                   Return True
-               End Function
-    End Function
-
-    ' Types a path into Mono's file dialog (a form) and accepts it.
-    Private Shared Function FileName(ByVal p As String) As Func(Of Form, Boolean)
-        Return Function(fm)
-                   Dim all As New List(Of Control)
-                   Dim walk As Action(Of Control) = Sub(c)
-                                                        For Each x As Control In c.Controls
-                                                            all.Add(x)
-                                                            walk(x)
-                                                        Next
-                                                    End Sub
-                   walk(fm)
-                   Dim nameBox = all.OfType(Of ComboBox)().FirstOrDefault(Function(cb) cb.GetType() Is GetType(ComboBox) AndAlso cb.DropDownStyle = ComboBoxStyle.DropDown)
-                   If nameBox Is Nothing OrElse fm.AcceptButton Is Nothing Then Return False
-                   nameBox.Text = p
-                   fm.BeginInvoke(New MethodInvoker(Sub() fm.AcceptButton.PerformClick()))
-                   Return True
-               End Function
-    End Function
-
     <Fact>
     Public Sub ClockInBeforeTheChangeHourIsBookedOnThePreviousDay()
         Using t As New TestFolder()

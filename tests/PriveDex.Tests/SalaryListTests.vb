@@ -46,51 +46,6 @@ Public Class SalaryListTests
         Next
     End Sub
 
-    ''' <summary>As the main window's buttons open them.</summary>
-    Private Function Open(Of T As {Form, New})() As T
-        flgHJ = True
-        Dim f As New T
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    ''' <summary>Runs act while a timer hands each modal dialog it opens to answer.</summary>
-    Private Sub WithDialogs(ByVal act As Action, ByVal answer As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub()
-                                For Each frm As Form In Application.OpenForms
-                                    If frm.Modal Then
-                                        tm.Stop()
-                                        answer(frm)
-                                        tm.Start()
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-        Try
-            act()
-        Finally
-            tm.Stop()
-            tm.Dispose()
-        End Try
-    End Sub
-
-    ''' <summary>Answers Mono's save dialog with the file name, and any message box with its first button.</summary>
-    Private Sub SaveAs(ByVal d As Form, ByVal fileName As String)
-        If d.Text = "Save As" Then
-            AllControls(d).OfType(Of ComboBox)().First(Function(c) c.Text = "" AndAlso c.GetType Is GetType(ComboBox)).Text = fileName
-            AllControls(d).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-        Else
-            AllControls(d).OfType(Of Button)().OrderBy(Function(x) x.Left).First().PerformClick()
-        End If
-    End Sub
-
-    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
     Private Function Cell(ByVal g As DataGridView, ByVal row As Integer, ByVal col As String) As String
         Return Convert.ToString(g.Rows(row).Cells(col).Value)
     End Function

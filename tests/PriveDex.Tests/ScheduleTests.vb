@@ -39,39 +39,12 @@ Public Class ScheduleTests
 
     ' Opens 勤務表 as Main's button does; the schedule is the default instance shown inside it.
     Private Shared Function OpenSchedule() As frmShiftContainer
-        flgHJ = True
-        Dim c As New frmShiftContainer
-        c.Show()
-        Return c
+        Return Open(Of frmShiftContainer)()
     End Function
 
     Private Shared Function Schedule() As frmSchedule
         Return PriveDex.My.MyProject.Forms.frmSchedule
     End Function
-
-    ' Calls a form's private event handler, as the control's event would.
-    Private Shared Sub Raise(ByVal target As Object, ByVal handler As String, ByVal e As EventArgs)
-        target.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {Nothing, e})
-    End Sub
-
-    ' Answers the modal windows that open next, in order, from a timer on this thread.
-    Private Shared Sub Answer(ByVal ParamArray steps() As Action(Of Form))
-        Dim q As New Queue(Of Action(Of Form))(steps)
-        Dim seen As New List(Of Form)
-        Dim tm As New Timer With {.Interval = 300}
-        AddHandler tm.Tick, Sub()
-                                For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                    If q.Count > 0 AndAlso fm.Modal AndAlso Not seen.Contains(fm) Then
-                                        seen.Add(fm)
-                                        q.Dequeue()(fm)
-                                    End If
-                                Next
-                                If q.Count = 0 Then tm.Stop()
-                            End Sub
-        tm.Start()
-    End Sub
-
-    Private Shared ReadOnly Ok As Action(Of Form) = Sub(fm) fm.DialogResult = DialogResult.OK
 
     ' Waits for a PDF the printer stand-in writes after the given time and returns its page count.
     Private Shared Function NextPdfPages(ByVal since As Date) As Integer
@@ -161,8 +134,9 @@ Public Class ScheduleTests
             Dim c = OpenSchedule()
             Try
                 Dim f = Schedule()
-                Answer(Ok)
-                Raise(f, "grdShift_CellContentClick", New DataGridViewCellEventArgs(f.grdShift.Columns("insBase").Index, 0))
+                Using Answer(Ok)
+                    Raise(f, "grdShift_CellContentClick", New DataGridViewCellEventArgs(f.grdShift.Columns("insBase").Index, 0))
+                End Using
                 ' 早番 on every weekday, two rows a day; the Saturday (出勤不可) keeps what it had
                 Assert.Equal(CLng(weekdays), t.Scalar("SELECT COUNT(*) FROM data_Schedule WHERE StaffID = 1 AND WorkPatID = 1"))
                 Assert.Equal(CLng(weekdays), t.Scalar("SELECT COUNT(*) FROM data_Schedule WHERE StaffID = 1 AND WorkPatID = 0"))
@@ -281,14 +255,16 @@ Public Class ScheduleTests
                 Dim f = Schedule()
                 ' one day: one page
                 Dim since = Now.AddSeconds(-1)
-                Answer(Sub(fm) CType(fm, frmPrintSelectForSchedule).btnPrintByDate.PerformClick())
-                f.btnPrint.PerformClick()
+                Using Answer(Use(Of frmPrintSelectForSchedule)(Sub(p) p.btnPrintByDate.PerformClick()))
+                    f.btnPrint.PerformClick()
+                End Using
                 Assert.Equal(1, NextPdfPages(since))
                 ' two staff with shifts: a page each
                 since = Now.AddSeconds(-1)
-                Answer(Sub(fm) CType(fm, frmPrintSelectForSchedule).btnPrintByStaff.PerformClick(),
-                       Sub(fm) CType(fm, frmSelectStaff).btnOK.PerformClick())
-                f.btnPrint.PerformClick()
+                Using Answer(Use(Of frmPrintSelectForSchedule)(Sub(p) p.btnPrintByStaff.PerformClick()),
+                             Use(Of frmSelectStaff)(Sub(s) s.btnOK.PerformClick()))
+                    f.btnPrint.PerformClick()
+                End Using
                 Assert.Equal(2, NextPdfPages(since))
             Finally
                 c.btnClose.PerformClick()
@@ -304,16 +280,9 @@ Public Class ScheduleTests
             Dim c = OpenSchedule()
             Try
                 Dim f = Schedule()
-                Dim bf = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                Answer(Sub(fm) CType(fm, frmPrintSelectForSchedule).btnCSV.PerformClick(),
-                       Sub(fm)
-                           ' the save dialog: its owner's file name box and Save button
-                           Dim dlg = fm.GetType().GetField("owner", bf).GetValue(fm)
-                           CType(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(dlg), ComboBox).Text = csv
-                           CType(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(dlg), Button).PerformClick()
-                       End Sub,
-                       Ok)
-                f.btnPrint.PerformClick()
+                Using Answer(Use(Of frmPrintSelectForSchedule)(Sub(p) p.btnCSV.PerformClick()), FileName(csv), Ok)
+                    f.btnPrint.PerformClick()
+                End Using
             Finally
                 c.btnClose.PerformClick()
             End Try

@@ -53,46 +53,7 @@ Public Class TimeCardTests
 
     ''' <summary>As the main window's button opens it.</summary>
     Private Function OpenCard() As frmTimeCard
-        flgHJ = True
-        Dim f As New frmTimeCard
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    ''' <summary>
-    ''' Runs act while a timer answers the modal dialogs it opens: answer gets each dialog in turn
-    ''' (MsgBox included) and closes it.
-    ''' </summary>
-    Private Sub WithDialogs(ByVal act As Action, ByVal answer As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub()
-                                For Each frm As Form In Application.OpenForms
-                                    If frm.Modal Then
-                                        tm.Stop()
-                                        answer(frm)
-                                        tm.Start()
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-        Try
-            act()
-        Finally
-            tm.Stop()
-            tm.Dispose()
-        End Try
-    End Sub
-
-    ''' <summary>Clicks the first button of a message box: OK or Yes.</summary>
-    Private Sub FirstButton(ByVal frm As Form)
-        Dim b = AllControls(frm).OfType(Of Button)().OrderBy(Function(x) x.Left).First()
-        b.PerformClick()
-    End Sub
-
-    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+        Return Open(Of frmTimeCard)()
     End Function
 
     Private Function Yen(ByVal box As TextBox) As Integer
@@ -329,12 +290,8 @@ Public Class TimeCardTests
                             Sub(d)
                                 If TypeOf d Is frmPrintSelectForTimeCard Then
                                     DirectCast(d, frmPrintSelectForTimeCard).btnCSVTimeCard.PerformClick()
-                                ElseIf d.Text = "Save As" Then
-                                    ' Mono's save dialog: type the name and press Save
-                                    AllControls(d).OfType(Of ComboBox)().First(Function(c) c.Text = "" AndAlso c.GetType Is GetType(ComboBox)).Text = csv
-                                    AllControls(d).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
                                 Else
-                                    FirstButton(d)
+                                    SaveAs(d, csv)
                                 End If
                             End Sub)
             End Using
