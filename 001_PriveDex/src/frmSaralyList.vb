@@ -1622,10 +1622,10 @@ Public Class frmSaralyList
                 End If
             Next
             CR = CR & vbCrLf
-            ' The header empties an existing file and the data rows are appended to it, in the
-            ' system code page as FileOpen does on Windows (Mono's FileOpen writes UTF-8). The
-            ' vbCrLf in CR ends each line.
-            IO.File.WriteAllText(sfd.FileName, CR, System.Text.Encoding.Default)
+            ' The header empties an existing file and the data rows follow it, in Shift_JIS (code
+            ' page 932) as FileOpen writes on Japanese Windows. The vbCrLf in CR ends each line.
+            Dim sw As New System.IO.StreamWriter(sfd.FileName, False, System.Text.Encoding.GetEncoding(932))
+            sw.Write(CR)
 
             Select Case (mdlStd.DBType)
                 Case 0
@@ -1665,9 +1665,10 @@ Public Class frmSaralyList
                     End If
                 Next
                 CR = CR & vbCrLf
-                IO.File.AppendAllText(sfd.FileName, CR, System.Text.Encoding.Default)
+                sw.Write(CR)
             Loop
 
+            sw.Close()
             DBReader.Close()
             DBcon.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default

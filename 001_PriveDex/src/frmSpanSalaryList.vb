@@ -1172,9 +1172,10 @@ Public Class frmSpanSalaryList
             Next
             prnText = prnText & vbNewLine
 
-            'まず新規作成、データ部は追記 (in the system code page as FileOpen does on Windows;
-            ' Mono's FileOpen writes UTF-8)
-            IO.File.WriteAllText(sa.FileName, prnText, System.Text.Encoding.Default)
+            'まず新規作成、データ部は続けて書く (Shift_JIS, code page 932, as FileOpen writes on
+            ' Japanese Windows)
+            Dim sw As New System.IO.StreamWriter(sa.FileName, False, System.Text.Encoding.GetEncoding(932))
+            sw.Write(prnText)
 
             'データ部を作る
             For i = 0 To grdMain.Rows.Count - 1
@@ -1188,8 +1189,9 @@ Public Class frmSpanSalaryList
                     End If
                 Next
                 prnText = prnText & vbNewLine
-                IO.File.AppendAllText(sa.FileName, prnText, System.Text.Encoding.Default)
+                sw.Write(prnText)
             Next
+            sw.Close()
 
             Me.Cursor = Cursors.Default
             MsgBox("ファイルを作成しました")

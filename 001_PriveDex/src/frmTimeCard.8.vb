@@ -671,9 +671,9 @@ Partial Public Class frmTimeCard
                             Next
                             sOut = sOut & vbNewLine
                         Next
-                        ' The file is created or overwritten and sOut is written as it is, in the
-                        ' system code page as FileOpen does on Windows (Mono's FileOpen writes UTF-8).
-                        IO.File.WriteAllText(.FileName, sOut, System.Text.Encoding.Default)
+                        ' The file is created or overwritten and sOut is written as it is, in
+                        ' Shift_JIS (code page 932) as FileOpen writes on Japanese Windows.
+                        IO.File.WriteAllText(.FileName, sOut, System.Text.Encoding.GetEncoding(932))
                         Cursor = Cursors.Default
                         MsgBox("ファイルを作成しました")
                     End With

@@ -639,9 +639,10 @@ Public Class frmTodaySaraly
         Next
         CSVDataWork &= vbCrLf
 
-        ' The header creates or truncates the file and the data rows are appended to it, in the
-        ' system code page as FileOpen does on Windows (Mono's FileOpen writes UTF-8).
-        IO.File.WriteAllText(sfd.FileName, CSVDataWork, System.Text.Encoding.Default)
+        ' The header creates or truncates the file and the data rows follow it, in Shift_JIS (code
+        ' page 932) as FileOpen writes on Japanese Windows.
+        Dim sw As New System.IO.StreamWriter(sfd.FileName, False, System.Text.Encoding.GetEncoding(932))
+        sw.Write(CSVDataWork)
 
         CSVDataWork = ""
 
@@ -658,9 +659,10 @@ Public Class frmTodaySaraly
 
             ' No line break is added when writing, so CRLF is appended by hand.
             CSVDataWork &= vbCrLf
-            IO.File.AppendAllText(sfd.FileName, CSVDataWork, System.Text.Encoding.Default)
+            sw.Write(CSVDataWork)
             CSVDataWork = ""
         Next ii
+        sw.Close()
         Me.Cursor = Cursors.Default
         MsgBox("ファイルを作成しました")
     End Sub
