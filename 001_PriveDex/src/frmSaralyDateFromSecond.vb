@@ -233,7 +233,7 @@ Start:      Dim strConn As String = pbl_strConnectionString
         Dim intRowsCount As Integer
         Dim Mycmd As Object
         'zoom add
-        Dim myform1 As New frmAddCloseDate
+        Using myform1 As New frmAddCloseDate
 
         myform1.ShowDialog()
         If myform1.yameta = True Then Exit Sub
@@ -321,6 +321,7 @@ Start:      Dim strConn As String = pbl_strConnectionString
         DataGridView1.CurrentCell = DataGridView1.Item(0, DataGridView1.Rows.Count - 1)
         DataGridView1.Focus()
 
+        End Using
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim strSQL As String ''sqlutf

@@ -170,6 +170,7 @@ Module mdlMain
                 If f.loginCancel Then
                     logInStatus = 9
                 End If
+                f.Dispose()
             End If
 
             'システム用文字設定

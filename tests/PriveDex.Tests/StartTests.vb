@@ -73,6 +73,35 @@ Public Class StartTests
         End Using
     End Sub
 
+    ''' <summary>The start's login: a wrong password is refused, the right one enters, and the login window is disposed (Mono's finalizer would end the program).</summary>
+    <Fact>
+    Public Sub StartWithPasswordEntersAfterAWrongOneAndDisposesTheLogin()
+        Using t As New TestFolder(False)
+            LoadIniFile()
+            PassWord = "pw1" : passUse = ePassUse.Use
+            SaveIniFile()
+            File.WriteAllText(pbl_strInfoIniFilePath, "[General]" & vbCrLf & "InformationHost=http://127.0.0.1:1" & vbCrLf)
+            Dim login As frmLogIn = Nothing
+            Dim seen As New List(Of String)
+            Using Answer(seen, Use(Of frmLogIn)(Sub(f)
+                                                    login = f
+                                                    f.txtPass.Text = "xx"
+                                                    f.btnOK.PerformClick()
+                                                    f.txtPass.Text = "pw1"
+                                                    f.btnOK.PerformClick()
+                                                End Sub), Ok)
+                StartUpPg()
+                Assert.True(login.IsDisposed)
+            End Using
+            Assert.Equal({"frmLogIn", "パスワードが違います。"}, seen.Skip(seen.Count - 2))
+            Using m As New Main
+                m.Show()
+                Assert.True(m.grpBasicSetUp.Enabled)
+            End Using
+            PassWord = "" : passUse = 0
+        End Using
+    End Sub
+
     ''' <summary>A cancelled login starts the Main window with the setting groups disabled.</summary>
     <Fact>
     Public Sub CancelledLoginDisablesTheSettingGroups()
