@@ -162,14 +162,15 @@ Partial Public Class frmTimeCard
                     objCommand.ExecuteNonQuery()
                     objConnection.close()
                 Else
-                    ' Cancelling redraws the grid so the cleared cell shows its stored time again.
-                    IndicateTimeCard()
+                    ' Cancelling redraws the grid so the cleared cell shows its stored time again,
+                    ' once the edit has ended (rebuilt inside the commit, Mono's grid breaks).
+                    BeginInvoke(New MethodInvoker(AddressOf IndicateTimeCard))
                 End If
             End If
 
         Else
             ' Only two-digit hour and minute, such as 09:05, is accepted. Any other text redraws
-            ' the grid to undo the edit and then shows the message.
+            ' the grid to undo the edit, once the edit has ended, and then shows the message.
             If System.Text.RegularExpressions.Regex.IsMatch(grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString, "^[0-9]{2}:[0-9]{2}$") = True Then
 
                 Select Case DBType
@@ -259,8 +260,10 @@ Partial Public Class frmTimeCard
                 grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Color.Yellow
 
             Else
-                IndicateTimeCard()
-                MsgBox("00:00の形でご記入ください")
+                BeginInvoke(New MethodInvoker(Sub()
+                                                  IndicateTimeCard()
+                                                  MsgBox("00:00の形でご記入ください")
+                                              End Sub))
             End If
         End If
     End Sub

@@ -120,6 +120,32 @@ Public Class TimeCardTests
         End Using
     End Sub
 
+    ''' <summary>A punch typed in the wrong form gives the message once the edit has ended, and the card shows the stored time again.</summary>
+    <Fact>
+    Public Sub APunchInTheWrongFormIsRefusedAndTheCardShowsTheStoredTime()
+        Using t As New TestFolder
+            Seed(t)
+            Using f = OpenCard()
+                Dim seen As New List(Of String)
+                Using Answer(seen, Ok)
+                    f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(1).Cells(2)
+                    f.grdTimeCard.BeginEdit(True)
+                    f.grdTimeCard.EditingControl.Text = "2300"
+                    f.grdTimeCard.EndEdit()
+                    Dim until = Now.AddSeconds(10)
+                    Do While seen.Count = 0 And Now < until
+                        Application.DoEvents()
+                    Loop
+                End Using
+                Assert.Equal({"00:00の形でご記入ください"}, seen)
+                Assert.Equal("23:30", f.grdTimeCard.Rows(1).Cells(2).Value)
+                Assert.Null(f.grdTimeCard.EditingControl)
+                f.btnReCalc.PerformClick()
+                Assert.Equal("19.50", f.txtRoudouHours.Text)
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AddingAPunchStoresItAsRevised()
         Using t As New TestFolder
