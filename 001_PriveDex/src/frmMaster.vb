@@ -449,6 +449,11 @@ Public Class frmMaster
             ' The invariant culture keeps comparisons and sorting in the table independent of the
             ' machine's locale.
             table.Locale = System.Globalization.CultureInfo.InvariantCulture
+            ' Check-box fields are read as Boolean, the only values Mono's check-box cell shows and
+            ' toggles; CellValueChanged still stores 1 or 0.
+            For Humei As Integer = 0 To HyoujiItemSuu - 1
+                If HyoujiItem(Humei).Type = 1 Then table.Columns.Add(HyoujiItem(Humei).Name, GetType(Boolean))
+            Next
             dataAdapter.Fill(table)
             bindingSource.DataSource = table
         Catch ex As SqlClient.SqlException

@@ -526,6 +526,11 @@ Partial Public Class frmMstStaff
             ' The invariant locale keeps the table's sorting and filtering independent of the
             ' machine's regional settings.
             table.Locale = System.Globalization.CultureInfo.InvariantCulture
+            ' Check-box fields are read as Boolean, the only values Mono's check-box cell shows and
+            ' toggles.
+            For i As Integer = 0 To HyoujiItemSuu - 1
+                If HyoujiItem(i).Type = INDICATE_CHECK Then table.Columns.Add(HyoujiItem(i).Name, GetType(Boolean))
+            Next
             adapter.Fill(table)
 
             src.DataSource = table

@@ -36,7 +36,7 @@ Partial Public Class frmMstStaff
             Case DataGridView1.Columns("notIndicate").Index
                 strColumnsHenkou = "notIndicate"
                 Try
-                    strData = Val(DataGridView1.Item("notIndicate", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = If(CBool(DataGridView1.Item("notIndicate", DataGridView1.SelectedCells(0).RowIndex).Value), 1, 0)
                 Catch ex As Exception
                     strData = ""
                 End Try

@@ -151,6 +151,45 @@ Public Class MasterTests
         End Using
     End Sub
 
+    ' Clicks a check-box cell as the mouse does, then leaves it.
+    Private Shared Sub ClickCheck(ByVal g As DataGridView, ByVal column As String)
+        g.CurrentCell = g(column, 0)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.Columns(column).Index, 0)})
+        g.EndEdit()
+    End Sub
+
+    ''' <summary>The check boxes of 手当・控除マスタ and of the staff list show each stored flag, and a click sets or clears it as 1 or 0.</summary>
+    <Fact>
+    Public Sub CheckBoxFlagsShowTheStoredValueAndAClickSetsOrClearsIt()
+        Using t As New TestFolder()
+            Seed(t)
+            Dim flags = {"forTax", "forAnyTime", "forTrafic"}
+            Dim stored = Function() String.Concat(flags.Select(Function(c) t.Scalar("SELECT " & c & " FROM mst_SalaryItem WHERE SalaryItemName = '交通費'")))
+            Using f As New frmMaster
+                f.Show()
+                Dim g = f.DataGridView1
+                Assert.Equal({False, True, True}, flags.Select(Function(c) g(c, 0).FormattedValue))
+                ClickCheck(g, "forTax")
+                Assert.Equal("111", stored())
+                ClickCheck(g, "forTax")
+                ClickCheck(g, "forTrafic")
+                Assert.Equal("010", stored())
+                Assert.Equal({False, True, False}, flags.Select(Function(c) g(c, 0).FormattedValue))
+            End Using
+            t.Execute("INSERT INTO mst_Staff (StaffID, SectionID, StaffName, sortOrder, notIndicate) VALUES (1,1,'山田',1,1)")
+            Using f As New frmMstStaff
+                f.Show()
+                f.TabControl1.SelectedIndex = 1
+                f.btnDGEdit.PerformClick()
+                Assert.Equal(True, f.DataGridView1("notIndicate", 0).FormattedValue)
+                ClickCheck(f.DataGridView1, "notIndicate")
+                Assert.Equal(0L, t.Scalar("SELECT notIndicate FROM mst_Staff"))
+                ClickCheck(f.DataGridView1, "notIndicate")
+                Assert.Equal(1L, t.Scalar("SELECT notIndicate FROM mst_Staff"))
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PayRulesKeepTimeBandsBreaksAndPremiumsAndRefuseARepeatedStart()
         Using t As New TestFolder()
