@@ -11,20 +11,19 @@ Partial Public Class Main
 
 
     Private Sub linkChildDownlod_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkChildDownlod.LinkClicked
-        ' Mono's shell execute does not reach the desktop's opener, so on Unix xdg-open takes the address.
-        If Environment.OSVersion.Platform = PlatformID.Unix Then
-            System.Diagnostics.Process.Start("xdg-open", "http://files.vendor.example/PriveDexChild/PriveDexChildSetUp.zip")
-        Else
-            System.Diagnostics.Process.Start("http://files.vendor.example/PriveDexChild/PriveDexChildSetUp.zip")
-        End If
+        openLink("http://files.vendor.example/PriveDexChild/PriveDexChildSetUp.zip")
     End Sub
 
     Private Sub linkHowTo_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkHowTo.LinkClicked
-        ' Mono's shell execute does not reach the desktop's opener, so on Unix xdg-open takes the address.
+        openLink("http://www.vendor.example/kn_net.htm")
+    End Sub
+
+    ' Mono's shell execute does not reach the desktop's opener, so on Unix xdg-open takes the address.
+    Private Sub openLink(ByVal url As String)
         If Environment.OSVersion.Platform = PlatformID.Unix Then
-            System.Diagnostics.Process.Start("xdg-open", "http://www.vendor.example/kn_net.htm")
+            System.Diagnostics.Process.Start("xdg-open", url)
         Else
-            System.Diagnostics.Process.Start("http://www.vendor.example/kn_net.htm")
+            System.Diagnostics.Process.Start(url)
         End If
     End Sub
 

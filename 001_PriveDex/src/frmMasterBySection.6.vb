@@ -238,7 +238,7 @@ Partial Public Class frmMasterBySection
     End Function
 
     ''' <summary>
-    ''' DBTypeに合わせたコマンドを作り、bindValueで集めた値を順に渡す（Main.10.vbのapplyValuesと同じ）。
+    ''' DBTypeに合わせたコマンドを作り、bindValueで集めた値をapplyValuesで渡す。
     ''' </summary>
     Private Function newCmd(ByVal strSQL As String, ByVal cn As Object, ByVal prms As List(Of Object)) As Object
         Dim cmd As Object
@@ -250,23 +250,8 @@ Partial Public Class frmMasterBySection
             Case Else
                 cmd = New SqlClient.SqlCommand(strSQL, cn)
         End Select
-        Dim k As Integer
-        For k = 0 To prms.Count - 1
-            cmd.Parameters.AddWithValue("@p" & k.ToString(), prms(k))
-        Next
-        prms.Clear()
+        applyValues(cmd, prms)
         Return cmd
-    End Function
-
-    ''' <summary>
-    ''' 値をprmsに積み、SQLに書く記号を返す。Accessは位置で結び付く「?」、他は@p0, @p1…。
-    ''' </summary>
-    Private Function bindValue(ByVal prms As List(Of Object), ByVal value As Object) As String
-        prms.Add(value)
-        If DBType = DBTypes.Access Then
-            Return "?"
-        End If
-        Return "@p" & (prms.Count - 1).ToString()
     End Function
 
 End Class

@@ -1313,4 +1313,20 @@ Module mdlStd
         Return ret
     End Function
 
+    Friend Function bindValue(ByVal prms As List(Of Object), ByVal value As Object) As String
+        prms.Add(value)
+        If DBType = DBTypes.Access Then
+            Return "?"
+        End If
+        Return "@p" & (prms.Count - 1).ToString()
+    End Function
+
+    Friend Sub applyValues(ByVal cmd As Object, ByVal prms As List(Of Object))
+        Dim k As Integer
+        For k = 0 To prms.Count - 1
+            cmd.Parameters.AddWithValue("@p" & k.ToString(), prms(k))
+        Next
+        prms.Clear()
+    End Sub
+
 End Module
