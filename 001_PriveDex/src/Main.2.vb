@@ -48,7 +48,9 @@ Partial Public Class Main
                 com = New System.Data.SqlClient.SqlCommand(sql, CType(con, System.Data.SqlClient.SqlConnection))
         End Select
 
-        Dim dr As Object = com.ExecuteReader
+        Dim dr As Object = Nothing
+        Try
+        dr = com.ExecuteReader
         ' Cleared only after the query has run, so a failing query leaves the old items in place.
         toLst.Items.Clear()
         ' The leading entry always has ID 0 and index 0; a subeteType outside 0 to 2 adds nothing.
@@ -73,8 +75,10 @@ Partial Public Class Main
                 End If
             Loop
         End If
-        dr.Close()
-        con.Close()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            con.Close()
+        End Try
 
         ' A matchID of 0 leaves nothing selected, not even the leading entry or a row whose ID is
         ' 0.
