@@ -28,6 +28,7 @@ Partial Public Class Main
             End If
         End If
         frm.ShowDialog()
+        frm.Dispose()
         ' frmConfirmTime is shown even when there is no warning, and cancelling it records
         ' nothing.
         If frm.TimeCancel = True Then Exit Sub
@@ -253,12 +254,14 @@ Partial Public Class Main
         ' call fails.
         frm2.selectedSectionID = cmbSection.SelectedItem.itemdata.ToString
         frm2.ShowDialog()
+        frm2.Dispose()
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         flgHJ = True
         Dim frm As New frmTimeCard
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
@@ -266,18 +269,21 @@ Partial Public Class Main
         flgHJ = True
         Dim frm As New frmShiftContainer
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTodayStaff.Click
         flgHJ = True
         Dim frm As New frmTodaySaraly
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaralyList.Click
         flgHJ = True
         Dim frm As New frmSaralyList
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnGetOldData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetOldData.Click
@@ -311,7 +317,7 @@ Partial Public Class Main
 
             If MsgBox("この操作により、現在登録されているすべてのデータがクリアされ、以前のバージョンのBS勤務proまたは無料版のデータを読み込みます。よろしいですか？", CType(MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, MsgBoxStyle)) = MsgBoxResult.Yes Then
 
-                Dim frm As New frmSelectNumber
+                Using frm As New frmSelectNumber
                 frm.lblTitle.Text = "旧データから取り込みタイムカードデータの期間を決めてください。0にするとタイムカードデータだけ取り込みません。"
                 frm.lblUnit.Text = "ヶ月間"
                 frm.ShowDialog()
@@ -321,6 +327,7 @@ Partial Public Class Main
                 ' This is the number of months of timecard history to import. The prompt states
                 ' that 0 skips timecard records.
                 getRecValue = frm.nudMain.Value
+                End Using
 
                 ' getSection must run before getCalcPat, getCloseDay and getClassify, because they
                 ' loop over the SecIDs and SectionNames it fills. getClassify in turn fills
@@ -374,7 +381,7 @@ Partial Public Class Main
         Dim sql As String
         '項目
         sql = "DELETE FROM mst_SalaryItem"
-        Dim cn As New SQLite.SQLiteConnection
+        Using cn As New SQLite.SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Dim cm As New SQLite.SQLiteCommand(sql, cn)
@@ -407,6 +414,8 @@ Partial Public Class Main
         sql = sql & " VALUES (13,'控除4',1,0,0,0,13);"
         cm = New SQLite.SQLiteCommand(sql, cn)
         cm.ExecuteNonQuery()
+        cn.Close()
+        End Using
     End Sub
     Private Sub getSection()
         Dim sql As String
@@ -417,22 +426,22 @@ Partial Public Class Main
         sql = sql & "DELETE FROM data_TimeBand ;"
         sql = sql & "DELETE FROM data_AutoBalance ;"
         sql = sql & "DELETE FROM data_StaffSection2 ;"
-        Dim cn As New SQLite.SQLiteConnection
+        Using cn As New SQLite.SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Dim cm As New SQLite.SQLiteCommand(sql, cn)
         cm.ExecuteNonQuery()
         ' misena.dat is read as Shift-JIS (code page 932). It holds a count line, then a name line
         ' and an ID line per section, so a count of 3 means 7 lines.
-        Dim SRead As New StreamReader("c:\bssift\misena.dat", System.Text.Encoding.GetEncoding(932))
+        Using SRead As New StreamReader("c:\bssift\misena.dat", System.Text.Encoding.GetEncoding(932))
         Dim rs As String
         rs = SRead.ReadLine
         Dim n As Integer = Int(rs)
         Dim intRec As Integer = 1
-        ' ReDim (n) makes n+1 slots, but the loop fills only 0 to n-1, so the last slot keeps ID 0
-        ' and no name. Later loops run to UBound and reach it.
-        ReDim SectionNames(n)
-        ReDim SecIDs(n)
+        ' ReDim (n - 1) makes n slots, which the loop fills from 0 to n-1. Later loops run to
+        ' UBound and reach only these.
+        ReDim SectionNames(n - 1)
+        ReDim SecIDs(n - 1)
         For k As Integer = 0 To n - 1
             rs = SRead.ReadLine
             ' Quotes, apostrophes, commas and semicolons are removed because the name goes inside
@@ -454,14 +463,16 @@ Partial Public Class Main
         Next
         cn.Close()
         SRead.Close()
+        End Using
+        End Using
     End Sub
     Private Sub getCalcPat()
-        Dim cn As New SQLite.SQLiteConnection
+        Using cn As New SQLite.SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         '賃金計算方法
         If IO.File.Exists("c:\bssift\tcdt.dat") = True Then
-            Dim SRead As New StreamReader("c:\bssift\tcdt.dat", System.Text.Encoding.GetEncoding(932))
+            Using SRead As New StreamReader("c:\bssift\tcdt.dat", System.Text.Encoding.GetEncoding(932))
             Dim cm As SQLite.SQLiteCommand
             Dim sql, rs As String
             Dim getSalary As New clsDataSplit
@@ -485,11 +496,13 @@ Partial Public Class Main
                 cm.ExecuteNonQuery()
             Next
             SRead.Close()
+            End Using
         End If
         cn.Close()
+        End Using
     End Sub
     Private Sub getCloseDay()
-        Dim cn As New SQLite.SQLiteConnection
+        Using cn As New SQLite.SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         '賃金計算方法
@@ -498,7 +511,7 @@ Partial Public Class Main
             If IO.File.Exists("c:\bssift\" & SectionNames(n) & "\simebi.dat") = True Then
                 ' Each section's settings are read from a folder named after the section. A
                 ' missing file leaves that setting unchanged.
-                Dim SRead2mon As New StreamReader("c:\bssift\" & SectionNames(n) & "\simebi.dat", System.Text.Encoding.GetEncoding(932))
+                Using SRead2mon As New StreamReader("c:\bssift\" & SectionNames(n) & "\simebi.dat", System.Text.Encoding.GetEncoding(932))
                 Dim SalaryPat2mon As New clsDataSplit
                 Dim rs2, sql2 As String
                 Dim cm3 As SQLite.SQLiteCommand
@@ -513,11 +526,12 @@ Partial Public Class Main
                 cm3.ExecuteNonQuery()
 
                 SRead2mon.Close()
+                End Using
             End If
             '実働1ヶ月の時給計算方法
             If IO.File.Exists("c:\bssift\" & SectionNames(n) & "\kyday.dat") = True Then
 
-                Dim SRead1 As New StreamReader("c:\bssift\" & SectionNames(n) & "\kyday.dat", System.Text.Encoding.GetEncoding(932))
+                Using SRead1 As New StreamReader("c:\bssift\" & SectionNames(n) & "\kyday.dat", System.Text.Encoding.GetEncoding(932))
 
                 Dim rs1, sql1 As String
                 Dim cm2 As SQLite.SQLiteCommand
@@ -533,14 +547,16 @@ Partial Public Class Main
                 cm2.ExecuteNonQuery()
 
                 SRead1.Close()
+                End Using
             End If
         Next
         cn.Close()
+        End Using
     End Sub
     Private Sub getClassify()
         Dim sql As String
         sql = "DELETE FROM mst_Classify ;"
-        Dim cn As New SQLite.SQLiteConnection
+        Using cn As New SQLite.SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Dim cm As New SQLite.SQLiteCommand(sql, cn)
@@ -553,7 +569,7 @@ Partial Public Class Main
 
                 ' jpt.dat holds a count line, then three lines per classification: ID, name and
                 ' abbreviation.
-                Dim SRead2 As New StreamReader("c:\bssift\" & SectionNames(i) & "\jpt.dat", System.Text.Encoding.GetEncoding(932))
+                Using SRead2 As New StreamReader("c:\bssift\" & SectionNames(i) & "\jpt.dat", System.Text.Encoding.GetEncoding(932))
                 Dim SalaryPat2 As New clsDataSplit
                 Dim rs2 As String
                 rs2 = SRead2.ReadLine
@@ -586,10 +602,12 @@ Partial Public Class Main
                     intRec = intRec + 1
                 Next
                 SRead2.Close()
+                End Using
             End If
 
         Next
         cn.Close()
+        End Using
     End Sub
 
 End Class
