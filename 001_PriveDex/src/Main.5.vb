@@ -17,7 +17,7 @@ Partial Public Class Main
         Dim objCommand As SQLiteCommand
         Dim strReadData As String
         Dim strSplitData As String
-        Dim objRead As StreamReader
+        Dim objRead As StreamReader = Nothing
         Dim objSplitData As clsDataSplit
 
         Dim i As Integer
@@ -29,6 +29,7 @@ Partial Public Class Main
         objConnection = New SQLiteConnection()
         objConnection.ConnectionString = pbl_strConnectionString
         objConnection.Open()
+        Try
 
         ' All patterns are cleared before any file is read. If no department has a kinmu.dat, the
         ' table ends up empty.
@@ -108,10 +109,11 @@ Partial Public Class Main
                 ' minute), in the same order as the first section. It can only be read after that
                 ' section is done.
                 For i = 0 To (intMax - 1)
-                    ' Matches on WorkPatID alone, so every row with that ID gets these times,
-                    ' whatever its SectionID.
-                    strCmd = "UPDATE mst_WorkPat SET InTime = @InTime, EndTime = @EndTime WHERE WorkPatID = @WorkPatID"
+                    ' Matches on WorkPatID within this department's SectionID, so only this
+                    ' department's row gets these times.
+                    strCmd = "UPDATE mst_WorkPat SET InTime = @InTime, EndTime = @EndTime WHERE WorkPatID = @WorkPatID AND SectionID = @SectionID"
                     objCommand = New SQLiteCommand(strCmd, objConnection)
+                    objCommand.Parameters.AddWithValue("@SectionID", SecIDs(nCnt))
                     strSplitData = startTime(i).ToString() & ":"
                     strReadData = objRead.ReadLine
                     strSplitData += strReadData
@@ -133,7 +135,10 @@ Partial Public Class Main
             End If
         Next
 
-        objConnection.Close()
+        Finally
+            If objRead IsNot Nothing Then objRead.Close()
+            objConnection.Close()
+        End Try
 
     End Sub
 
@@ -153,7 +158,7 @@ Partial Public Class Main
 
         Dim strForTel As String
         Dim nForTel As Integer
-        Dim objRead As StreamReader
+        Dim objRead As StreamReader = Nothing
         Dim objSplitData As clsDataSplit
 
         Dim dtIn As DateTime
@@ -182,6 +187,7 @@ Partial Public Class Main
         objConnection = New SQLiteConnection()
         objConnection.ConnectionString = pbl_strConnectionString
         objConnection.Open()
+        Try
 
         ' Staff, department links, salaries and per-item salaries are cleared together in one
         ' multi-statement command before any file is read.
@@ -643,7 +649,10 @@ Partial Public Class Main
             End If
         Next
 
-        objConnection.Close()
+        Finally
+            If objRead IsNot Nothing Then objRead.Close()
+            objConnection.Close()
+        End Try
 
     End Sub
 
