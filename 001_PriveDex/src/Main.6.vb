@@ -13,7 +13,7 @@ Partial Public Class Main
         ' This clears the bands for every section first, so a section without a jikan.dat ends up
         ' with no time bands.
         Dim strSQL As String = "DELETE FROM data_TimeBand ;"
-        Dim cn As New SQLiteConnection
+        Using cn As New SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Dim cmd As New SQLiteCommand(strSQL, cn)
@@ -26,7 +26,7 @@ Partial Public Class Main
 
             If File.Exists("c:\bssift\" & SectionNames(imgi) & "\jikan.dat") Then
                 'データを読み込む
-                Dim rd As StreamReader = New StreamReader( _
+                Using rd As StreamReader = New StreamReader( _
                     "c:\bssift\" & SectionNames(imgi) & "\jikan.dat", _
                     System.Text.Encoding.GetEncoding(932))
                 Dim itm As New clsDataSplit
@@ -239,17 +239,19 @@ Partial Public Class Main
                         MsgBox("時間帯の設定で時間が同じものがあった可能性があります。時間帯の名前の取り込みに失敗している可能性がありますので、「給料計算設定」のところで設定を見直して下さい。")
                     End Try
                 Next
+                End Using
             End If
         Next
 
         cn.Close()
+        End Using
     End Sub
 
     '休日カレンダーの取り込み
     Private Sub getCalendar()
         ' This clears holidays for every section, so only months that have a file are restored.
         Dim strSQL As String = "DELETE FROM data_Holyday ;"
-        Dim cn As New SQLiteConnection
+        Using cn As New SQLiteConnection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Dim cmd As New SQLiteCommand(strSQL, cn)
@@ -261,7 +263,7 @@ Partial Public Class Main
                 ' The month in the file name has no leading zero, so month 3 gives "3", not "03".
                 If File.Exists("c:\bssift\" & SectionNames(imgi) & "\mt" & Now.AddMonths(mv).Year.ToString & Now.AddMonths(mv).Month.ToString & ".dat") Then
 
-                    Dim rd As StreamReader = New StreamReader( _
+                    Using rd As StreamReader = New StreamReader( _
                         "c:\bssift\" & SectionNames(imgi) & "\mt" & Now.AddMonths(mv).Year.ToString & Now.AddMonths(mv).Month.ToString & ".dat", _
                         System.Text.Encoding.GetEncoding(932))
                     Dim itm As New clsDataSplit
@@ -287,11 +289,13 @@ Partial Public Class Main
                         End If
                     Next
                     rd.Close()
+                    End Using
 
                 End If
             Next
         Next
 
         cn.Close()
+        End Using
     End Sub
 End Class
