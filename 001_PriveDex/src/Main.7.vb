@@ -13,14 +13,16 @@ Partial Public Class Main
         If getRecValue = 0 Then Exit Sub
         Dim strSQL As String
 
-        ' The table is cleared before any file is read, and rows are inserted without a
-        ' transaction. An exception in any file leaves only the rows written so far. A missing
+        ' The table is cleared before any file is read, and all rows are written in one
+        ' transaction. An exception in any file rolls the whole import back. A missing
         ' file is skipped with no message.
         strSQL = "DELETE FROM data_RecordTime ;"
 
         Dim cDB As New SQLiteConnection
         cDB.ConnectionString = pbl_strConnectionString
         cDB.Open()
+        Dim tr As SQLiteTransaction = cDB.BeginTransaction()
+        Try
 
         Dim cmd As New SQLiteCommand(strSQL, cDB)
         cmd.ExecuteNonQuery()
@@ -38,7 +40,7 @@ Partial Public Class Main
                 If System.IO.File.Exists("c:\bssift\" & SectionNames(i) & "\sif" & Now.AddMonths(j).Year.ToString & Now.AddMonths(j).Month.ToString & ".dat") = True Then
 
                     ' Code page 932 is Shift-JIS.
-                    Dim sr1 As System.IO.StreamReader = New System.IO.StreamReader("c:\bssift\" & SectionNames(i) & "\sif" & Now.AddMonths(j).Year.ToString & Now.AddMonths(j).Month.ToString & ".dat", System.Text.Encoding.GetEncoding(932))
+                    Using sr1 As System.IO.StreamReader = New System.IO.StreamReader("c:\bssift\" & SectionNames(i) & "\sif" & Now.AddMonths(j).Year.ToString & Now.AddMonths(j).Month.ToString & ".dat", System.Text.Encoding.GetEncoding(932))
                     Dim strGetText As String
                     strGetText = sr1.ReadLine
                     Dim intDate As Integer
@@ -426,6 +428,7 @@ Partial Public Class Main
                     Next
 
                     sr1.Close()
+                    End Using
 
                 End If
 
@@ -433,7 +436,11 @@ Partial Public Class Main
             Next
         Next
 
+        tr.Commit()
+        Finally
+        tr.Dispose()
         cDB.Close()
+        End Try
 
     End Sub
 
@@ -455,7 +462,7 @@ Partial Public Class Main
     ''' value does nothing and shows no message.
     ''' </summary>
     Private Sub btnMkDataForChild_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMkDataForChild.Click
-        Dim frm As New frmSelectOutput
+        Using frm As New frmSelectOutput
         frm.ShowDialog()
 
         If frm.flgCancel = True Then Exit Sub
@@ -476,6 +483,7 @@ Partial Public Class Main
                 End If
 
         End Select
+        End Using
 
     End Sub
 
