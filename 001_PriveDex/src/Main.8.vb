@@ -39,8 +39,10 @@ Partial Public Class Main
             '本メソッドのリターン値を何はともあれFalseで初期化
             DBtoChild = False
 
+            Dim frmProgress As frm3Progress = Nothing
+            Dim objCon As Object = Nothing
+
             Try
-                Dim objCon
                 Dim objCmd
                 Dim objDa
 
@@ -193,7 +195,6 @@ Partial Public Class Main
 
                 End If
 
-                Dim frmProgress As frm3Progress
                 frmProgress = New frm3Progress()
                 frmProgress.Show()
                 ' The outer progress bar counts tables. ProgressBar2 counts rows and ProgressBar1
@@ -426,6 +427,10 @@ Partial Public Class Main
                 DBtoChild = True
             Catch ex As Exception
                 ' The exception is shown to the user and the function returns False.
+                If frmProgress IsNot Nothing AndAlso Not frmProgress.IsDisposed Then
+                    frmProgress.Close()
+                End If
+                If objCon IsNot Nothing Then objCon.Close()
                 MsgBox(ex.ToString)
             End Try
         End If
