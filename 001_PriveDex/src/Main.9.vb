@@ -34,20 +34,24 @@ Partial Public Class Main
             '「ファイル名」に選択されたファイル名が表示される
             If sfd.FileName = "" Then
                 MsgBox("処理を中断します")
+                dbCon.Close()
                 Return False
             End If
 
             'フォーマット選択フォーム
             Dim f As New frmSelectOutputType
             f.ShowDialog()
+            f.Dispose()
             ' Backing out of the format dialog returns False with no message.
             If f.yameta Then
+                dbCon.Close()
                 Exit Function
             End If
 
 
             Dim filename As String = sfd.FileName
             Dim ret As Boolean = False
+            Dim f3 As frm3Progress = Nothing
             Try
 
                 '対象ディレクトリ(PriveDexフォルダの中の)にダミーのbcupフォルダを作る
@@ -181,7 +185,7 @@ Partial Public Class Main
                 ' own connection from pbl_strConnectionString.
                 dbCon.Close()
 
-                Dim f3 As New frm3Progress
+                f3 = New frm3Progress
                 f3.Show()
 
                 'ProgressBar  の初期化 
@@ -364,11 +368,14 @@ Partial Public Class Main
             Catch ex As Exception
                 ' Any failure during the export shows the full exception, and the function then
                 ' returns False.
+                If f3 IsNot Nothing AndAlso Not f3.IsDisposed Then f3.Close()
+                dbCon.Close()
                 MsgBox(ex.ToString)
             End Try
             Return ret
         End If
 
+        dbCon.Close()
         Return False
     End Function
 
@@ -459,6 +466,7 @@ Partial Public Class Main
                     Dim f As New frmSelectInputSection
                     f.strSectionName = tok.TokenStr(1)
                     f.ShowDialog()
+                    f.Dispose()
                     ComboSET(cmbSection, "mst_Section", "SectionName", "SectionID", True, False, 0, "", selectedSectionID)
                     ' Cancelling the section choice returns False, so the caller reports the
                     ' import as stopped.
