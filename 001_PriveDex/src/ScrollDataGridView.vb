@@ -104,6 +104,9 @@ Public Class ScrollDataGridView
         If (keyData And Keys.KeyCode) = Keys.Enter Then
 
             ' Really brute force, but let's do this...
+            If CurrentCell Is Nothing Then
+                Return True
+            End If
 
             ' if the current cell is either the last column
             ' or the last edit column and there
@@ -148,6 +151,9 @@ Public Class ScrollDataGridView
         If (keyData And Keys.KeyCode) = Keys.Enter Then
 
             ' brute-force technique again
+            If CurrentCell Is Nothing Then
+                Return True
+            End If
             If CurrentCell.RowIndex = RowCount - 1 And
                 CurrentCell.ColumnIndex + 1 <= ColumnCount - 1 Then
 
