@@ -748,6 +748,8 @@ Public Class SetUp
 
         ' The list order (SQLite, MDB, SQLServer) must match the DBTypes values, because the index
         ' is stored straight into DBType. The type is saved before the connection string is built.
+        Dim oldDBType As Integer = DBType
+        Dim oldConnStr As String = pbl_strConnectionString
         DBType = lstDBNew.SelectedIndex
         lstDBOrigin.SelectedIndex = DBType
         SaveIniFile()
@@ -813,12 +815,19 @@ Public Class SetUp
         '   新データベース側のチェック
         Dim clsDB As clsMkSQL
         clsDB = New clsMkSQL
-        ' An existing reachable database skips creation. Otherwise creation is attempted, and the
-        ' wait and TblCheck still run if creation fails.
+        ' An existing reachable database skips creation. Otherwise creation is attempted, and if
+        ' creation fails the previous database type is restored and the handler stops.
         If clsDB.DBConCheck Then
         Else
             If Not clsDB.mkDataBase Then
+                pbl_frmSplash.Cursor = Cursors.Arrow
+                pbl_frmSplash.Hide()
                 MsgBox("データベース接続エラーです。システム管理者までご連絡ください。もしくは、SQLサーバーがインストールされていません")
+                DBType = oldDBType
+                pbl_strConnectionString = oldConnStr
+                lstDBOrigin.SelectedIndex = DBType
+                SaveIniFile()
+                Exit Sub
             End If
             '   新規作成していた場合には命令を前後で発行しないので、5秒スリープ
             Threading.Thread.Sleep(5000)
