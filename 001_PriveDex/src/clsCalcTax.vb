@@ -28,10 +28,10 @@ Public Class clsCalcTax
     End Function
     Private Function KouTo2012(ByVal Kazeigaku As Integer, ByVal fuyousuu As Integer) As Integer
         'http://www.nta.go.jp/taxanswer/gensen/2791.htm
-        Dim iX As Integer
-        Dim iY As Integer
+        Dim iX As Double
+        Dim iY As Double
         Dim iZ As Integer
-        Dim KouJyosonaigaku As Integer = 0
+        Dim KouJyosonaigaku As Double = 0
 
         ' Taxable amounts under 88000 have no withholding in the Kou table.
         If Kazeigaku < 88000 Then
