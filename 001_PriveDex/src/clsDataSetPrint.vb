@@ -49,6 +49,9 @@ Public Class clsDataSetPrint
             Dim pdi As New PrintDialog
             pdi.Document = pd
             If pdi.ShowDialog = DialogResult.OK Then
+                If printFontName IsNot Nothing Then printFontName.Dispose()
+                If printFontName2 IsNot Nothing Then printFontName2.Dispose()
+                If printFontName3 IsNot Nothing Then printFontName3.Dispose()
                 printFontName = New Font("ＭＳ ゴシック", 10)
                 printFontName2 = New Font("ＭＳ ゴシック", 13)
                 printFontName3 = New Font("ＭＳ ゴシック", 16)
@@ -110,6 +113,7 @@ Public Class clsDataSetPrint
         ' high gives 935 / 40 = 23.375 per line.
         TateIti = 1
         PrintHeader(e)
+        myPen2.Dispose()
         ' k keeps the first row of this page so that, while columns remain to the right, the next
         ' page reprints the same rows with the next band of columns.
         Dim k As Integer = PrintI
@@ -123,7 +127,7 @@ Public Class clsDataSetPrint
                 If flgYokoIreta Then
                     ' More columns remain, so the next page prints the next band for the same
                     ' rows, starting again at k.
-                    PrintJ += PageColSuu
+                    PrintJ += If(PrintJ = 0, PageColSuu, PageColSuu - 1)
                     PrintI = k
                     e.HasMorePages = True
                     Return
@@ -144,7 +148,7 @@ Public Class clsDataSetPrint
             '行数分の縦幅を足して最下部にいったら抜ける
             If TateIti + MaxGyousuu > PrintGSuu Then
                 If flgYokoIreta Then
-                    PrintJ += PageColSuu
+                    PrintJ += If(PrintJ = 0, PageColSuu, PageColSuu - 1)
                     PrintI = k
                     e.HasMorePages = True
                     Return
@@ -251,6 +255,7 @@ Public Class clsDataSetPrint
         ' adding the first row's height of 1 puts the first row directly under the header block,
         ' which is MidasiHeight lines tall.
         TateIti = MidasiHeight - 1
+        myPen2.Dispose()
     End Sub
     Private Function MaxTyousa() As Integer
 
@@ -460,7 +465,7 @@ Public Class clsDataSetPrint
                 GoukeiHyouji = True
                 ' This sets GoukeiHyouji so a totals row follows the last data row; the cell value
                 ' is added to a Double total and must be numeric.
-                GoukeiValue(j) += DtsPrint.Tables(0).Rows(PrintI).Item(HyoujiItem(j).Name)
+                If Not IsDBNull(DtsPrint.Tables(0).Rows(PrintI).Item(HyoujiItem(j).Name)) Then GoukeiValue(j) += DtsPrint.Tables(0).Rows(PrintI).Item(HyoujiItem(j).Name)
             End If
             '変換の対象だった場合
             If TempFlg Then
@@ -497,6 +502,8 @@ Public Class clsDataSetPrint
             End If
         Next
         i2 = MaxGyousuu
+        myPen2.Dispose()
+        myPen3.Dispose()
 
     End Sub
     Private Sub PrintFooter(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -561,6 +568,8 @@ Public Class clsDataSetPrint
                 Exit For
             End If
         Next
+        myPen2.Dispose()
+        myPen3.Dispose()
     End Sub
     Private Function strHenkan(ByVal HenkanPat As Integer, ByVal MotoStr As String) As String
         strHenkan = ""
