@@ -6,7 +6,7 @@ Public Class clsDataSplit
         '戻り値はトークン数（引数が空の場合0）
         TokenSuu = 0
         ReDim TokenStr(0)
-        motoStr.TrimStart()
+        motoStr = motoStr.TrimStart()
         ' The trailing comma makes the last field end like the others; empty input becomes "," and
         ' gives 0 tokens.
         motoStr += ","
@@ -19,6 +19,7 @@ Public Class clsDataSplit
                         TokenStr(TokenSuu) = Mid(motoStr, 2, (InStr(motoStr, """,") - 2))
                         motoStr = Mid(motoStr, InStr(motoStr, """,") + 2)
                     Catch ex As Exception
+                        TokenStr(TokenSuu) = Mid(motoStr, 2)
                         motoStr = ""
                     End Try
 
