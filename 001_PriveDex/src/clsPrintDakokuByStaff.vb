@@ -110,7 +110,7 @@ Public Class clsPrintDakokuByStaff
         End If
 
         '印刷の向き
-        pd.PrinterSettings.DefaultPageSettings.Landscape = YokoMuki
+        pd.DefaultPageSettings.Landscape = YokoMuki
         'DefaultPageSettingsだけではプリンタの設定がまだ反映されていないため、
         'PrinterSettingsにアクセスしてプリンタ設定を有効にする必要がある
         ps = pd.PrinterSettings
@@ -166,6 +166,11 @@ Public Class clsPrintDakokuByStaff
         Catch ex As Exception
             MsgBox(ex.ToString)
             Return False
+        Finally
+            printFontNameNormal.Dispose()
+            printFontNameMiddle.Dispose()
+            printFontNameBig.Dispose()
+            pd.Dispose()
         End Try
         PrintSuccess = True
 
@@ -207,10 +212,16 @@ Public Class clsPrintDakokuByStaff
         ' data row start at slot 2.
         imaTateIti += 1
 
-        ' Every data row goes on this one page. There is no page break at the 36th slot.
+        ' Data rows fill this page up to the 36th slot; the rest continue on the next page.
         For i = PrintI To dtsPrint.Tables(0).Rows.Count - 1
 
             PrintI = i
+
+            If imaTateIti >= printGSuu Then
+                Call printFooter(e)
+                e.HasMorePages = True
+                Return
+            End If
 
             Call printMain(e)
 
@@ -243,7 +254,10 @@ Public Class clsPrintDakokuByStaff
         sf.Alignment = StringAlignment.Far '右寄せ
         sf.LineAlignment = StringAlignment.Center '中央寄せ
         e.Graphics.DrawString(CompanyName & " " & SectionName, printFontNameNormal, Brushes.Black, Rect, sf)
-
+        PenLine.Dispose()
+        PenLineThick.Dispose()
+        PenDotLine.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub printDayHeader(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -283,6 +297,9 @@ Public Class clsPrintDakokuByStaff
             e.Graphics.DrawRectangle(PenLine, Rect.X, Rect.Y, Rect.Width, Rect.Height)
 
         Next
+        PenLine.Dispose()
+        PenLineThick.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub printMain(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -312,6 +329,10 @@ Public Class clsPrintDakokuByStaff
             e.Graphics.DrawRectangle(PenLine, Rect.X, Rect.Y, Rect.Width, Rect.Height)
 
         Next
+        PenLine.Dispose()
+        PenLineThick.Dispose()
+        PenDotLine.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub printFooter(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -324,6 +345,9 @@ Public Class clsPrintDakokuByStaff
 
         Rect = New RectangleF(YohakuLeft * MiliTanX, CType(topRowTop * MiliTanY, Single), Haba - (YohakuLeft + YohakuRight) * MiliTanX, CType(unitRowHight * imaTateIti, Single))
         e.Graphics.DrawRectangle(PenLineThick, Rect.X, Rect.Y, Rect.Width, Rect.Height)
+        PenLine.Dispose()
+        PenLineThick.Dispose()
+        PenDotLine.Dispose()
     End Sub
 
 End Class
