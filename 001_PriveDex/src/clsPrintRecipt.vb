@@ -124,7 +124,7 @@ Public Class clsPrintRecipt
       '各種プリンタ設定
 
       '横向き
-      pd.PrinterSettings.DefaultPageSettings.Landscape = YokoMuki
+      pd.DefaultPageSettings.Landscape = YokoMuki
 
       setPrint = pd.PrinterSettings
       pd.PrinterSettings = setPrint
@@ -167,6 +167,11 @@ Public Class clsPrintRecipt
 
          MsgBox(ex.ToString)
          Return False
+      Finally
+         printFontNameNormal.Dispose()
+         printFontNameMiddle.Dispose()
+         printFontNameBig.Dispose()
+         pd.Dispose()
       End Try
 
       success = True
@@ -268,6 +273,10 @@ Public Class clsPrintRecipt
 		TextFormat.Alignment = StringAlignment.Far
 		TextFormat.LineAlignment = StringAlignment.Center
 		e.Graphics.DrawString(CompanyName & " " & SectionName, printFontNameNormal, System.Drawing.Brushes.Black, r, TextFormat)
+
+		p.Dispose()
+		p1.Dispose()
+		dotPen.Dispose()
 
 
 	End Sub
@@ -573,6 +582,9 @@ Public Class clsPrintRecipt
 		r = New RectangleF(YohakuLeft * MiliTanX, TopPix + (topRowTop * MiliTanY), (Haba) - ((YohakuLeft + YohakuRight) * MiliTanX), unitRowHight * imaTateIti)
 
 		e.Graphics.DrawRectangle(p1, r.X, r.Y, r.Width, r.Height)
+
+		p.Dispose()
+		p1.Dispose()
 
 	End Sub
 End Class
