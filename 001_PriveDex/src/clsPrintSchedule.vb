@@ -98,7 +98,7 @@ Public Class clsPrintSchedule
 
         End If
 
-        pd.PrinterSettings.DefaultPageSettings.Landscape = YokoMuki
+        pd.DefaultPageSettings.Landscape = YokoMuki
         Dim Settings As System.Drawing.Printing.PrinterSettings = pd.PrinterSettings
 
         pd.PrinterSettings = Settings
@@ -140,6 +140,11 @@ Public Class clsPrintSchedule
         Catch ex As Exception
             MsgBox(ex.ToString)
             Return False
+        Finally
+            printFontNameNormal.Dispose()
+            printFontNameMiddle.Dispose()
+            printFontNameBig.Dispose()
+            pd.Dispose()
         End Try
 
         printSlip = True
@@ -192,6 +197,7 @@ Public Class clsPrintSchedule
                 ' A date row needs at least one row under it. If the date row would fall on the
                 ' last row, the page ends and the day starts on the next page.
                 If imaTateIti + 1 >= printGSuu Then
+                    NowDate = "1900/01/01"
                     e.HasMorePages = True
                     Exit Sub
                 Else
@@ -270,6 +276,9 @@ Public Class clsPrintSchedule
         sf.Alignment = Drawing.StringAlignment.Far
         sf.LineAlignment = Drawing.StringAlignment.Center
         e.Graphics.DrawString(CompanyName & " " & SectionName, printFontNameNormal, System.Drawing.Brushes.Black, rect, sf)
+        myPen.Dispose()
+        linePenW.Dispose()
+        dashpen.Dispose()
 
     End Sub
 
@@ -294,6 +303,8 @@ Public Class clsPrintSchedule
 
         '1行目の下線
         e.Graphics.DrawLine(linePenW, rectangle1.Left, rectangle1.Bottom, rectangle1.Right, rectangle1.Bottom)
+        myPen.Dispose()
+        linePenW.Dispose()
 
     End Sub
 
@@ -346,6 +357,9 @@ Public Class clsPrintSchedule
         If colCount < printColSuu - 1 Then   '右に罫線をひく
             e.Graphics.DrawLine(dashpen, rectangle1.Right, rectangle1.Top, rectangle1.Right, rectangle1.Bottom)
         End If
+        myPen.Dispose()
+        linePenW.Dispose()
+        dashpen.Dispose()
 
     End Sub
 
@@ -363,6 +377,8 @@ Public Class clsPrintSchedule
         Else
             e.Graphics.DrawLine(myPen, rect.Left, rect.Bottom, rect.Right, rect.Bottom)
         End If
+        myPen.Dispose()
+        linePenW.Dispose()
 
     End Sub
 
@@ -381,6 +397,9 @@ Public Class clsPrintSchedule
                                              Haba - (YohakuLeft + YohakuRight) * MiliTanX,
                                              unitRowHight * (imaTateIti - firstTateIti + 1))
         e.Graphics.DrawRectangle(linePenW, rect.X, rect.Y, rect.Width, rect.Height)
+        myPen.Dispose()
+        linePenW.Dispose()
+        dashpen.Dispose()
     End Sub
 
 End Class                               'End class clsPrintSchedule
