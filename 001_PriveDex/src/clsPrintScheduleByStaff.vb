@@ -99,7 +99,7 @@ Public Class clsPrintScheduleByStaff
 
         End If
 
-        pd.PrinterSettings.DefaultPageSettings.Landscape = YokoMuki
+        pd.DefaultPageSettings.Landscape = YokoMuki
         Dim Settings As System.Drawing.Printing.PrinterSettings = pd.PrinterSettings
 
         pd.PrinterSettings = Settings
@@ -142,6 +142,9 @@ Public Class clsPrintScheduleByStaff
         Catch ex As Exception
             MsgBox(ex.ToString)
             Return False
+        Finally
+            printFontNameNormal.Dispose() : printFontNameMiddle.Dispose() : printFontNameBig.Dispose()
+            pd.Dispose()
         End Try
 
         printSlip = True
@@ -271,7 +274,7 @@ Public Class clsPrintScheduleByStaff
         sf.Alignment = Drawing.StringAlignment.Far
         sf.LineAlignment = Drawing.StringAlignment.Center
         e.Graphics.DrawString(CompanyName & " " & SectionName, printFontNameNormal, System.Drawing.Brushes.Black, rect, sf)
-
+        myPen.Dispose() : linePenW.Dispose() : dashpen.Dispose()
     End Sub
 
     Private Sub printDayHeader(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -291,7 +294,7 @@ Public Class clsPrintScheduleByStaff
 
         '1行目の下線
         e.Graphics.DrawLine(linePenW, rectangle1.Left, rectangle1.Bottom, rectangle1.Right, rectangle1.Bottom)
-
+        myPen.Dispose() : linePenW.Dispose()
     End Sub
 
     ''' <summary>
@@ -341,7 +344,7 @@ Public Class clsPrintScheduleByStaff
         If colCount < printColSuu - 1 Then   '右に罫線をひく
             e.Graphics.DrawLine(dashpen, rectangle1.Right, rectangle1.Top, rectangle1.Right, rectangle1.Bottom)
         End If
-
+        myPen.Dispose() : linePenW.Dispose() : dashpen.Dispose()
     End Sub
 
     Private Sub printLine(ByVal e As System.Drawing.Printing.PrintPageEventArgs,
@@ -358,7 +361,7 @@ Public Class clsPrintScheduleByStaff
         Else
             e.Graphics.DrawLine(myPen, rect.Left, rect.Bottom, rect.Right, rect.Bottom)
         End If
-
+        myPen.Dispose() : linePenW.Dispose()
     End Sub
 
     ''' <summary>
@@ -376,6 +379,7 @@ Public Class clsPrintScheduleByStaff
                                              Haba - (YohakuLeft + YohakuRight) * MiliTanX,
                                              unitRowHight * (imaTateIti - firstTateIti + 1))
         e.Graphics.DrawRectangle(linePenW, rect.X, rect.Y, rect.Width, rect.Height)
+        myPen.Dispose() : linePenW.Dispose() : dashpen.Dispose()
     End Sub
 
 End Class                               'End class clsPrintScheduleByStaff
