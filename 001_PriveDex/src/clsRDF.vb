@@ -20,7 +20,7 @@ Public Class clsRdf
 
     Public Function GetInformation() As Short
 
-        Dim xmlInfo As XmlTextReader
+        Dim xmlInfo As XmlTextReader = Nothing
         GetInformation = 1
 
         Try
@@ -115,6 +115,8 @@ Public Class clsRdf
             Loop
         Catch ex As Exception
             Return -1
+        Finally
+            If xmlInfo IsNot Nothing Then xmlInfo.Close()
         End Try
 
     End Function
