@@ -74,6 +74,9 @@ Public Class clsStytoku
             retBool = True
         Catch ex As Exception
 
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If cm IsNot Nothing Then cm.Dispose()
         End Try
 
         '切断
