@@ -52,6 +52,7 @@ Public Class frmEditTimeZone
 
         dbCon.ConnectionString = pbl_strConnectionString
 
+        Try
         dbCon.Open()
 
         Select Case DBType
@@ -66,8 +67,10 @@ Public Class frmEditTimeZone
         objRes = dbCmd.ExecuteReader
         ' Only existence matters, so HasRows is read before the reader closes.
         blnHasRows = objRes.hasrows
-        objRes.close()
+        Finally
+        If objRes IsNot Nothing Then objRes.close()
         dbCon.close()
+        End Try
 
         ' A duplicate leaves the dialog open and editCancel unchanged.
         If blnHasRows = True Then
