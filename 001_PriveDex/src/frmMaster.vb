@@ -263,6 +263,7 @@ Public Class frmMaster
         End Select
         myCon.ConnectionString = pbl_strConnectionString
         myCon.Open()
+        Try
         '取得した手当分ループを回す
         Dim myCmd
         Select Case DBType
@@ -273,7 +274,7 @@ Public Class frmMaster
             Case Else
                 myCmd = New SqlClient.SqlCommand(SQL, myCon)
         End Select
-        ' All INSERTs are collected into one string and run as a single batch. Example: 3 staff
+        ' All INSERTs are collected into one string, then run one statement at a time. Example: 3 staff
         ' and 4 items with 2 pairs already present give 10 statements.
         Dim myRdr = myCmd.ExecuteReader()
         SQL = ""
@@ -300,22 +301,28 @@ Public Class frmMaster
                 End If
             Next
         End While
-        ' The reader is closed first because the batch runs on the same connection.
+        ' The reader is closed first because the inserts run on the same connection.
         myRdr.close()
         ' When nobody lacks an item the string stays empty and nothing is executed.
         If SQL <> "" Then
-            Select Case DBType
-                Case 0
-                    myCmd = New SQLite.SQLiteCommand(SQL, myCon)
-                Case 1
-                    myCmd = New OleDb.OleDbCommand(SQL, myCon)
-                Case Else
-                    myCmd = New SqlClient.SqlCommand(SQL, myCon)
-            End Select
-            myCmd.ExecuteNonQuery()
+            For Each stmt As String In SQL.Split(";"c)
+                If stmt <> "" Then
+                    Select Case DBType
+                        Case 0
+                            myCmd = New SQLite.SQLiteCommand(stmt, myCon)
+                        Case 1
+                            myCmd = New OleDb.OleDbCommand(stmt, myCon)
+                        Case Else
+                            myCmd = New SqlClient.SqlCommand(stmt, myCon)
+                    End Select
+                    myCmd.ExecuteNonQuery()
+                End If
+            Next
         End If
 
-        myCon.close()
+        Finally
+            myCon.close()
+        End Try
         Close()
     End Sub
 
@@ -540,6 +547,8 @@ Public Class frmMaster
                 ' new sortOrder exceeds all of them. Example: max 7 gives 8. An empty table gives
                 ' null, so the first item gets 1.
                 SQL = "SELECT MAX(sortOrder) AS 最高値 FROM mst_SalaryItem ;"
+            Case Else
+                Return
         End Select
 
         Dim myConnection
