@@ -166,7 +166,7 @@ Partial Public Class frmMasterBySection
 
     Private Sub btnDownSection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownSection.Click
         ' The last index has no row below it.
-        If lstSection.SelectedIndex < lstSection.Items.Count - 1 Then
+        If lstSection.SelectedIndex >= 0 AndAlso lstSection.SelectedIndex < lstSection.Items.Count - 1 Then
             goUnder(lstSection, "mst_Section", "Section")
             Indicating = True
             listSet(lstSection, "mst_Section", "SectionName", "SectionID", True, False, 0, "", lstSection.SelectedItem.itemdata)
@@ -208,7 +208,7 @@ Partial Public Class frmMasterBySection
     End Sub
 
     Private Sub btnDownClass_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownClass.Click
-        If lstClass.SelectedIndex < lstClass.Items.Count - 1 Then
+        If lstClass.SelectedIndex >= 0 AndAlso lstClass.SelectedIndex < lstClass.Items.Count - 1 Then
             goUnder(lstClass, "mst_Classify", "Classify")
             Indicating = True
             listSet(lstClass, "mst_Classify", "ClassifyName", "ClassifyID", True _
@@ -249,7 +249,7 @@ Partial Public Class frmMasterBySection
     End Sub
 
     Private Sub btnDownPat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownPat.Click
-        If lstPat.SelectedIndex < lstPat.Items.Count - 1 Then
+        If lstPat.SelectedIndex >= 0 AndAlso lstPat.SelectedIndex < lstPat.Items.Count - 1 Then
             goUnder(lstPat, "mst_WorkPat", "WorkPat")
             Indicating = True
             listSet(lstPat, "mst_WorkPat", "WorkPatName", "WorkPatID", True _
