@@ -175,24 +175,28 @@ Public Class frmMstCalc
                 Command = New System.Data.SqlClient.SqlCommand(wrkSQL, Connect)
         End Select
         dtrDataReader = Command.ExecuteReader()
+        Try
         If dtrDataReader.read Then
             Dim wrk As Integer
             wrk = dtrDataReader.item("zangyouJudgeTime")
-            ' Stored minutes are split into hours and minutes, so 510 shows as 8 and 30. Both
-            ' controls accept 0 to 20. A stored value whose hours or leftover minutes exceed 20
-            ' makes the assignment throw.
+            ' Stored minutes are split into hours and minutes, so 510 shows as 8 and 30. The hour
+            ' control accepts 0 to 20 and the minute control 0 to 59. A stored value whose hours
+            ' exceed 20 makes the assignment throw.
             nudZangyouHour.Value = Int(wrk / 60)
             nudZangyouMinute.Value = wrk - (Int(wrk / 60) * 60)
             ' A nonzero pattern checks the yen button. rdoZangyouPat1 then unchecks, and its
             ' handler skips the write because flgHyouji is True.
             rdoZangyouPat2.Checked = dtrDataReader.item("zangyouUpPat")
+            rdoZangyouPat1.Checked = Not rdoZangyouPat2.Checked
             ' Int truncates, so 12.9 shows as 12. The control accepts 0 to 1000, and a value
             ' outside that range makes the assignment throw.
             nudZangyouValue.Value = Int(dtrDataReader.item("zangyouUpValue"))
         End If
+        Finally
         dtrDataReader.close()
         Connect.Close()
         flgHyouji = False
+        End Try
 
     End Sub
 
@@ -446,20 +450,25 @@ Public Class frmMstCalc
                 Command = New System.Data.SqlClient.SqlCommand(wrkSQL, Connect)
         End Select
         dtrDataReader = Command.ExecuteReader()
+        Try
         If dtrDataReader.read Then
             ' A nonzero pattern selects yen. The unchecking of rdoSatUpType1 reaches
             ' updateSection, which exits while flgHyouji is True.
             rdoSatUpType2.Checked = CInt(dtrDataReader.item("SaturdayUpPat")) <> 0
+            rdoSatUpType1.Checked = Not rdoSatUpType2.Checked
             rdoHolyUpType2.Checked = dtrDataReader.item("holydayUpPat")
+            rdoHolyUpType1.Checked = Not rdoHolyUpType2.Checked
             ' Both controls accept 0 to 1000. A stored value outside that range makes the
             ' assignment throw.
             nudSatUpValue.Value = CInt(dtrDataReader.item("SaturdayUpValue"))
             nudHolyUpValue.Value = CInt(dtrDataReader.item("holydayUpValue"))
         End If
+        Finally
         dtrDataReader.close()
         Connect.Close()
 
         flgHyouji = False
+        End Try
 
     End Sub
 
@@ -695,22 +704,22 @@ Public Class frmMstCalc
             Case gridTimeZone.Columns.Item("TimeZoneName").Index
                 fldName = "TimeZoneName"
                 Try
-                    ' The row is taken from the first selected cell, not from e.RowIndex.
-                    strWork = gridTimeZone.Item("TimeZoneName", gridTimeZone.SelectedCells(0).RowIndex).Value
+                    ' The row is taken from e.RowIndex, the row whose cell was edited.
+                    strWork = gridTimeZone.Item("TimeZoneName", e.RowIndex).Value
                 Catch ex As Exception
                     strWork = ""
                 End Try
             Case gridTimeZone.Columns.Item("upPat").Index
                 fldName = "upPat"
                 Try
-                    strWork = Val(gridTimeZone.Item("upPat", gridTimeZone.SelectedCells(0).RowIndex).Value)
+                    strWork = Val(gridTimeZone.Item("upPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strWork = "0"
                 End Try
             Case gridTimeZone.Columns.Item("upValue").Index
                 fldName = "upValue"
                 Try
-                    strWork = Val(gridTimeZone.Item("upValue", gridTimeZone.SelectedCells(0).RowIndex).Value)
+                    strWork = Val(gridTimeZone.Item("upValue", e.RowIndex).Value)
                 Catch ex As Exception
                     strWork = "0"
                 End Try
@@ -721,7 +730,7 @@ Public Class frmMstCalc
             strSQL = "UPDATE data_TimeBand SET " & fldName & " = '" & Replace(strWork, "'", "''") & "'"
             ' A band is identified by startTime together with SectionID. All rows of a section
             ' that share the same start time are changed together.
-            strSQL = strSQL & " WHERE startTime = " & gridTimeZone.Item("startTime", gridTimeZone.SelectedCells(0).RowIndex).Value.ToString
+            strSQL = strSQL & " WHERE startTime = " & gridTimeZone.Item("startTime", e.RowIndex).Value.ToString
             strSQL = strSQL & " AND SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
             Dim Connect, Command As Object
@@ -871,7 +880,7 @@ Public Class frmMstCalc
     ''' </summary>
     Private Sub gridTimeZone_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridTimeZone.CellContentClick
 
-        If e.ColumnIndex = gridTimeZone.Columns("timeEdit").Index Then
+        If e.ColumnIndex = gridTimeZone.Columns("timeEdit").Index AndAlso e.RowIndex >= 0 AndAlso Not gridTimeZone.Rows(e.RowIndex).IsNewRow Then
             Dim form As New frmEditTimeZone
             form.selectedSectionID = lstSection.SelectedItem.itemdata
             Dim sttTime As Integer = gridTimeZone.Item("startTime", e.RowIndex).Value.ToString
@@ -1039,7 +1048,7 @@ Public Class frmMstCalc
                     fldName = "holydayUpPat"
                 End If
                 Try
-                    strWork = Val(gridHolyday.Item("upPat", gridHolyday.SelectedCells(0).RowIndex).Value)
+                    strWork = Val(gridHolyday.Item("upPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strWork = "0"
                 End Try
@@ -1050,7 +1059,7 @@ Public Class frmMstCalc
                     fldName = "holydayUpValue"
                 End If
                 Try
-                    strWork = Val(gridHolyday.Item("upValue", gridHolyday.SelectedCells(0).RowIndex).Value)
+                    strWork = Val(gridHolyday.Item("upValue", e.RowIndex).Value)
                 Catch ex As Exception
                     strWork = "0"
                 End Try
@@ -1059,7 +1068,7 @@ Public Class frmMstCalc
             ' strWork holds only a number from Val, or "0", so it is quoted without doubling
             ' apostrophes.
             strSQL = "UPDATE data_TimeBand SET " & fldName & " = '" & strWork & "'"
-            strSQL = strSQL & " WHERE startTime = " & gridHolyday.Item("startTime", gridHolyday.SelectedCells(0).RowIndex).Value.ToString
+            strSQL = strSQL & " WHERE startTime = " & gridHolyday.Item("startTime", e.RowIndex).Value.ToString
             strSQL = strSQL & " AND SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
             Dim Connect, Command As Object
@@ -1220,14 +1229,14 @@ Public Class frmMstCalc
             Case gridAutoBalance.Columns.Item("balanceMinute").Index
                 fldName = "balanceMinute"
                 Try
-                    strWork = Val(gridAutoBalance.Item("balanceMinute", gridAutoBalance.SelectedCells(0).RowIndex).Value)
+                    strWork = Val(gridAutoBalance.Item("balanceMinute", e.RowIndex).Value)
                 Catch ex As Exception
                     strWork = "0"
                 End Try
         End Select
         If fldName <> "" Then
             strSQL = "UPDATE data_AutoBalance SET " & fldName & " = '" & strWork & "'"
-            strSQL = strSQL & " WHERE judgeMinute = " & gridAutoBalance.Item("judgeMinute", gridAutoBalance.SelectedCells(0).RowIndex).Value.ToString
+            strSQL = strSQL & " WHERE judgeMinute = " & gridAutoBalance.Item("judgeMinute", e.RowIndex).Value.ToString
             strSQL = strSQL & " AND SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
             Dim Connect, Command As Object
