@@ -506,8 +506,8 @@ Partial Public Class frmMstStaff
     End Sub
 
     ''' <summary>
-    ''' Replaces src's data with a new table filled from selectCommand. Only SqlException is caught
-    ''' and shown; SQLite and OleDb errors reach the caller.
+    ''' Replaces src's data with a new table filled from selectCommand. Only SqlException is caught,
+    ''' shown, and leaves src without data; SQLite and OleDb errors reach the caller.
     ''' </summary>
     Private Sub GetData(ByVal selectCommand As String, ByVal src As BindingSource)
         Dim adapter As Object
@@ -535,6 +535,7 @@ Partial Public Class frmMstStaff
 
             src.DataSource = table
         Catch ex As SqlClient.SqlException
+            src.DataSource = Nothing
             MessageBox.Show(ex.ToString)
         End Try
     End Sub
