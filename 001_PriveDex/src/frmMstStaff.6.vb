@@ -177,6 +177,7 @@ Partial Public Class frmMstStaff
     End Sub
 
     Private Sub btnDeleteStaff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteStaff.Click
+        If lstStaff.SelectedItem Is Nothing Then Exit Sub
         If MsgBox("本当に削除しますか?削除するとすべての過去の履歴も消去されます。", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim strSQL As String
             strSQL = "DELETE FROM mst_Staff WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString & ";"
@@ -224,7 +225,7 @@ Partial Public Class frmMstStaff
             MsgBox("スタッフが選択されていません。")
             Exit Sub
         End If
-        Dim frmAS As New frmAddSalary
+        Using frmAS As New frmAddSalary
         ' Only the dialog label depends on these radio buttons. The INSERT stores just StaffID,
         ' the date and the amount.
         If rdoSalaryType1.Checked = True Then
@@ -303,6 +304,7 @@ Partial Public Class frmMstStaff
         cmd.ExecuteNonQuery()
         con.close()
         Call indicateSalaryTable()
+        End Using
     End Sub
 
     Private Sub gridSalary_CellFormatting(ByVal sender As Object, _
