@@ -211,9 +211,11 @@ Partial Public Class frmSchedule
         DS = New DataSet
         dataAdapter.fill(DS)
         Dim dr2 As DataRow
-        dr2 = DS.Tables(0).NewRow
-        dr2("CloseDay") = ClosingDate
-        DS.Tables(0).Rows.Add(dr2)
+        If DS.Tables(0).Select("CloseDay = " & ClosingDate.ToString).Length = 0 Then
+            dr2 = DS.Tables(0).NewRow
+            dr2("CloseDay") = ClosingDate
+            DS.Tables(0).Rows.Add(dr2)
+        End If
 
         ' The section's own closing day is added to the stored close days before sorting, so the
         ' list is never empty and the loop below always has a last entry to fall back on.
@@ -265,7 +267,8 @@ Partial Public Class frmSchedule
 
         SyokaiSumType = False
 
-        Call ComboSET(cmbClass, "mst_Classify", "ClassifyName", "ClassifyID", True, True, 1, "", 0)
+        Call ComboSET(cmbClass, "mst_Classify", "ClassifyName", "ClassifyID", True, True, 1, _
+            "SectionID = " & CLng(cmbSection.SelectedItem.itemdata).ToString, 0)
 
     End Sub
 
