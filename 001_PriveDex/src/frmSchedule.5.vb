@@ -82,13 +82,14 @@ Partial Public Class frmSchedule
             Next
         End If
 
-        ' A single-day refresh refills only that day's column and the next one. All other columns
-        ' keep their earlier counts even though DtsRec was refetched for the whole range.
+        ' A single-day refresh refills only that day's column, the previous one and the next one.
+        ' All other columns keep their earlier counts even though DtsRec was refetched for the whole range.
         If targetDay = -1 Then
             For m = 0 To indiDays - 1
                 indicateEachTimeValue(m)
             Next
         Else
+            If targetDay > 0 Then indicateEachTimeValue(targetDay - 1)
             indicateEachTimeValue(targetDay)
             If targetDay < indiDays - 1 Then indicateEachTimeValue(targetDay + 1)
         End If
@@ -268,6 +269,7 @@ Partial Public Class frmSchedule
                 End Select
                 cn.ConnectionString = pbl_strConnectionString
                 cn.Open()
+                Try
 
                 ' A pattern ID above zero assigns that pattern; zero or less clears the day and
                 ' marks the cell -1.
@@ -402,17 +404,17 @@ Partial Public Class frmSchedule
 
                         Select Case DBType
                             Case 2
-                                SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - 2).ToString("yyyy/MM/dd") & " " & wpIn(selectedPatID).ToString("HH:mm")).ToString & "'"
-                                ' The after-break segment always starts on the clicked date; only
-                                ' its end may move to the next day.
-                                If wpEnd(selectedPatID) > wpIn(selectedPatID) Then
+                                SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - If(wpIn(selectedPatID) > wpStt(selectedPatID), 2, 1)).ToString("yyyy/MM/dd") & " " & wpIn(selectedPatID).ToString("HH:mm")).ToString & "'"
+                                ' The after-break segment's start and end each move to the next
+                                ' day when they are not later than the start time.
+                                If wpEnd(selectedPatID) > wpStt(selectedPatID) Then
                                     SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - 2).ToString("yyyy/MM/dd") & " " & wpEnd(selectedPatID).ToString("HH:mm")).ToString & "'"
                                 Else
                                     SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - 1).ToString("yyyy/MM/dd") & " " & wpEnd(selectedPatID).ToString("HH:mm")).ToString & "'"
                                 End If
                             Case Else
-                                SQL = SQL & "," & CDate(indicateData.AddDays(e.ColumnIndex - 2).ToString("yyyy/MM/dd") & " " & wpIn(selectedPatID).ToString("HH:mm")).ToOADate.ToString
-                                If wpEnd(selectedPatID) > wpIn(selectedPatID) Then
+                                SQL = SQL & "," & CDate(indicateData.AddDays(e.ColumnIndex - If(wpIn(selectedPatID) > wpStt(selectedPatID), 2, 1)).ToString("yyyy/MM/dd") & " " & wpIn(selectedPatID).ToString("HH:mm")).ToOADate.ToString
+                                If wpEnd(selectedPatID) > wpStt(selectedPatID) Then
                                     SQL = SQL & "," & CDate(indicateData.AddDays(e.ColumnIndex - 2).ToString("yyyy/MM/dd") & " " & wpEnd(selectedPatID).ToString("HH:mm")).ToOADate.ToString
                                 Else
                                     SQL = SQL & "," & CDate(indicateData.AddDays(e.ColumnIndex - 1).ToString("yyyy/MM/dd") & " " & wpEnd(selectedPatID).ToString("HH:mm")).ToOADate.ToString
@@ -457,7 +459,9 @@ Partial Public Class frmSchedule
                         cmd.ExecuteNonQuery()
                     End If
                 Next
-                cn.close()
+                Finally
+                    cn.close()
+                End Try
 
                 ' After writing, the pattern totals, the hourly counts from the clicked day and
                 ' IndicateTotalSalaly for that staff member are recomputed.
