@@ -14,7 +14,7 @@ Partial Public Class frmSchedule
                 Dim cm As Object ' データの操作権を得る
                 Dim command As Object
                 Dim sql As String = ""
-                ' Every statement is appended to one batch and run in a single ExecuteNonQuery
+                ' Every statement is appended to one batch, and its statements are run one by one
                 ' after the loop.
                 For i As Integer = 0 To indiDays - 1
                     Select Case indicateData.AddDays(i).DayOfWeek
@@ -121,21 +121,23 @@ Partial Public Class frmSchedule
                                 sql = sql & "," & indicateData.AddDays(i).ToOADate.ToString
                             End If
                             sql = sql & ",0"
+                            Dim inDay As Integer = i
+                            If wpIn(patID) <= wpStt(patID) Then inDay = i + 1
                             If DBType = 2 Then
-                                sql = sql & ",'" & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & wpIn(patID).ToString("HH:mm")).ToString & "'"
+                                sql = sql & ",'" & CDate(indicateData.AddDays(inDay).ToString("yyyy/MM/dd") & " " & wpIn(patID).ToString("HH:mm")).ToString & "'"
                                 ' The in-to-end segment rolls over midnight by the same rule as
                                 ' the start-to-end case.
                                 If wpEnd(patID) > wpIn(patID) Then
-                                    sql = sql & ",'" & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToString & "'"
+                                    sql = sql & ",'" & CDate(indicateData.AddDays(inDay).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToString & "'"
                                 Else
-                                    sql = sql & ",'" & CDate(indicateData.AddDays(i + 1).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToString & "'"
+                                    sql = sql & ",'" & CDate(indicateData.AddDays(inDay + 1).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToString & "'"
                                 End If
                             Else
-                                sql = sql & "," & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & wpIn(patID).ToString("HH:mm")).ToOADate.ToString
+                                sql = sql & "," & CDate(indicateData.AddDays(inDay).ToString("yyyy/MM/dd") & " " & wpIn(patID).ToString("HH:mm")).ToOADate.ToString
                                 If wpEnd(patID) > wpIn(patID) Then
-                                    sql = sql & "," & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToOADate.ToString
+                                    sql = sql & "," & CDate(indicateData.AddDays(inDay).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToOADate.ToString
                                 Else
-                                    sql = sql & "," & CDate(indicateData.AddDays(i + 1).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToOADate.ToString
+                                    sql = sql & "," & CDate(indicateData.AddDays(inDay + 1).ToString("yyyy/MM/dd") & " " & wpEnd(patID).ToString("HH:mm")).ToOADate.ToString
                                 End If
                             End If
                             sql = sql & ");"
@@ -154,18 +156,29 @@ Partial Public Class frmSchedule
                         cm = New SqlClient.SqlConnection
                 End Select
                 cm.ConnectionString = pbl_strConnectionString
-                cm.Open()
+                Try
+                    cm.Open()
 
-                Select Case DBType
-                    Case 0
-                        command = New SQLite.SQLiteCommand(sql, cm)
-                    Case 1
-                        command = New OleDb.OleDbCommand(sql, cm)
-                    Case Else
-                        command = New System.Data.SqlClient.SqlCommand(sql, cm)
-                End Select
-                command.ExecuteNonQuery()
-                cm.close()
+                    Select Case DBType
+                        Case 0
+                            command = New SQLite.SQLiteCommand(sql, cm)
+                        Case 1
+                            command = New OleDb.OleDbCommand(sql, cm)
+                        Case Else
+                            command = New System.Data.SqlClient.SqlCommand(sql, cm)
+                    End Select
+                    For Each stmt As String In sql.Split(";"c)
+                        If stmt.Trim <> "" Then
+                            command.CommandText = stmt
+                            command.ExecuteNonQuery()
+                        End If
+                    Next
+                Catch
+                    Me.Cursor = Cursors.Default
+                    Throw
+                Finally
+                    cm.close()
+                End Try
                 ' All grids and the total are reloaded so the imported rows appear.
                 indicateTitleAndSchedule()
                 indicateSumPat()
