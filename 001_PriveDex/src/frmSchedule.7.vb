@@ -84,10 +84,9 @@ Partial Public Class frmSchedule
                             ' The tray is searched only once the paper size has matched, so an
                             ' unknown paper size leaves both indexes at -1.
                             For Each r As PaperSource In pd.PrinterSettings.PaperSources
-                                ' Like treats pbl_printerTray as a pattern, so *, ?, # and
-                                ' brackets in the setting act as wildcards, not literal
-                                ' characters. The paper size above is matched by plain equality.
-                                If r.SourceName Like pbl_printerTray Then
+                                ' The tray name must match pbl_printerTray exactly, as the
+                                ' paper size above does.
+                                If r.SourceName = pbl_printerTray Then
                                     resultOfFind = True
                                     Exit For
                                 End If
@@ -294,7 +293,7 @@ Partial Public Class frmSchedule
                             'トレイの設定
                             N = 0
                             For Each r As PaperSource In pd.PrinterSettings.PaperSources
-                                If r.SourceName Like pbl_printerTray Then
+                                If r.SourceName = pbl_printerTray Then
                                     resultOfFind = True
                                     Exit For
                                 End If
@@ -564,7 +563,7 @@ Partial Public Class frmSchedule
                                             End If
                                         End If
                                     Else
-                                        sCsvLine = sCsvLine & """" & dt.Item(csv_HyoujiItem(i).Name) & ""","
+                                        sCsvLine = sCsvLine & """" & dt.Item(csv_HyoujiItem(i).Name).ToString().Replace("""", """""") & ""","
                                     End If
                                 End If
                             Next
@@ -586,6 +585,8 @@ Partial Public Class frmSchedule
                             dr = ptdbsa.Tables(0).Select("StaffID = " + intStaffID.ToString + " AND WorkPatID = 0")
                             If dr.Length > 0 Then
                                 sCsvLine = sCsvLine & """" & dr(0).Item("CntPat") & ""","
+                            Else
+                                sCsvLine = sCsvLine & """"","
                             End If
                             '日付0の行を作成　ここまで
 
