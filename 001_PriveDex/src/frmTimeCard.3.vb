@@ -17,6 +17,7 @@ Partial Public Class frmTimeCard
             Case Else
                 cmd = New System.Data.SqlClient.SqlConnection
         End Select
+        Try
         cmd.ConnectionString = pbl_strConnectionString
         cmd.Open()
 
@@ -149,9 +150,11 @@ Partial Public Class frmTimeCard
                 .zoneTimeSuu = .zoneTimeSuu + 1
             Loop
         End With
-        dr.close
-        cmd.close
-        flgHyouji = False
+        Finally
+            If dr IsNot Nothing Then dr.close
+            cmd.close
+            flgHyouji = False
+        End Try
     End Sub
     Private Sub IndicateTimeCard()
         Cursor = Cursors.WaitCursor
