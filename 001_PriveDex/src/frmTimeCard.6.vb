@@ -161,6 +161,8 @@ Partial Public Class frmTimeCard
 
                     objCommand.ExecuteNonQuery()
                     objConnection.close()
+                    selectedRecID = 0
+                    cls_timeCard.cellProperty(e.RowIndex, e.ColumnIndex - 1).recID = 0
                 Else
                     ' Cancelling redraws the grid so the cleared cell shows its stored time again,
                     ' once the edit has ended (rebuilt inside the commit, Mono's grid breaks).
@@ -169,9 +171,10 @@ Partial Public Class frmTimeCard
             End If
 
         Else
-            ' Only two-digit hour and minute, such as 09:05, is accepted. Any other text redraws
-            ' the grid to undo the edit, once the edit has ended, and then shows the message.
-            If System.Text.RegularExpressions.Regex.IsMatch(grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString, "^[0-9]{2}:[0-9]{2}$") = True Then
+            ' Only two-digit hour and minute from 00:00 to 23:59, such as 09:05, is accepted. Any
+            ' other text redraws the grid to undo the edit, once the edit has ended, and then
+            ' shows the message.
+            If System.Text.RegularExpressions.Regex.IsMatch(grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString, "^([01][0-9]|2[0-3]):[0-5][0-9]$") = True Then
 
                 Select Case DBType
                     Case DBTypes.SQLite
@@ -184,6 +187,7 @@ Partial Public Class frmTimeCard
 
                 objConnection.ConnectionString = pbl_strConnectionString
                 objConnection.Open()
+                Try
 
                 If selectedRecID > 0 Then
                     addDateTime = CDate((CDate(grdTimeCard.Rows(e.RowIndex).Cells(grdTimeCard.ColumnCount - 1).Value).ToShortDateString) & " " & grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString)
@@ -254,7 +258,22 @@ Partial Public Class frmTimeCard
 
                 objCommand.ExecuteNonQuery()
 
-                objConnection.close()
+                ' A new record's ID is read back and kept for the cell, so that a further edit of this
+                ' cell updates it, also after the selection has moved away and back.
+                If selectedRecID <= 0 Then
+                    Select Case DBType
+                        Case DBTypes.SQLite
+                            objCommand.CommandText = "SELECT last_insert_rowid()"
+                        Case Else
+                            objCommand.CommandText = "SELECT @@IDENTITY"
+                    End Select
+                    selectedRecID = objCommand.ExecuteScalar()
+                    cls_timeCard.cellProperty(e.RowIndex, e.ColumnIndex - 1).recID = selectedRecID
+                End If
+
+                Finally
+                    objConnection.close()
+                End Try
 
                 ' Yellow marks a cell that was saved from a manual edit.
                 grdTimeCard.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Color.Yellow
@@ -313,7 +332,7 @@ Partial Public Class frmTimeCard
                 ' forBaseFlg = 0 limits the update to the item rows for this staff member and
                 ' closing date (lastDay).
                 strSQL = strSQL & " AND forBaseFlg = 0"
-                strSQL = strSQL & " AND SalaryItemID = " & gridTeate.Item("SalaryItemID", gridTeate.SelectedCells(0).RowIndex).Value.ToString
+                strSQL = strSQL & " AND SalaryItemID = " & gridTeate.Item("SalaryItemID", e.RowIndex).Value.ToString
 
                 Select Case DBType
                     Case DBTypes.SQLite
@@ -374,7 +393,7 @@ Partial Public Class frmTimeCard
                 End Select
 
                 strSQL = strSQL & " AND forBaseFlg = 0"
-                strSQL = strSQL & " AND SalaryItemID = " & gridKoujo.Item("SalaryItemID", gridKoujo.SelectedCells(0).RowIndex).Value.ToString
+                strSQL = strSQL & " AND SalaryItemID = " & gridKoujo.Item("SalaryItemID", e.RowIndex).Value.ToString
 
                 Select Case DBType
                     Case DBTypes.SQLite
