@@ -74,9 +74,9 @@ Partial Public Class frmTimeCard
                             oclsPrint.doPrinterPaperNo = idx
                             idx = 0
                             For Each psize As PaperSource In doPrintDoc.PrinterSettings.PaperSources
-                                ' The tray uses Like, so *, ? and # in pbl_printerTray act as
-                                ' wildcards, and a tray name with [ is read as a pattern.
-                                If psize.SourceName Like pbl_printerTray Then
+                                ' The tray name must match pbl_printerTray exactly, as the paper
+                                ' name does.
+                                If psize.SourceName = pbl_printerTray Then
                                     flgOK = True
                                     Exit For
                                 Else
@@ -572,7 +572,7 @@ Partial Public Class frmTimeCard
                         rowD = oclsPrint.dtsPrint.Tables(0).NewRow
                         For idx1 = 0 To grdTimeCard.ColumnCount - 1
                             ' Cells whose Value is Nothing or an empty string are written as "".
-                            If IsDBNull(grdTimeCard.Rows(idx0).Cells(idx1)) = False And grdTimeCard.Rows(idx0).Cells(idx1).Value <> Nothing Then
+                            If IsDBNull(grdTimeCard.Rows(idx0).Cells(idx1).Value) = False AndAlso grdTimeCard.Rows(idx0).Cells(idx1).Value IsNot Nothing Then
                                 ' If the assignment throws, that column in rowD is left unset and
                                 ' the row is still added.
                                 Try
