@@ -42,6 +42,9 @@ Partial Public Class frmTimeCard
     Private Sub btnReGetTeate_Click(ByVal sender As System.Object _
                                   , ByVal e As System.EventArgs _
                                   ) Handles btnReGetTeate.Click
+        If Me.lstStaff.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         If MsgBox("この処理を実行すると、手当、控除の全ての項目、金額をマスタから再取得し、リセットされます。よろしいですか？", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
             Exit Sub
         End If
@@ -54,8 +57,8 @@ Partial Public Class frmTimeCard
         ' Only this staff member's items for the period ending lastDay are removed. Other periods
         ' and other staff are untouched.
         StrSql = "DELETE FROM data_SalaryForItem"
-        ' This assumes a staff member is selected. SelectedItem is used here without the index
-        ' check that the delete handler makes.
+        ' A staff member is selected here, because the handler exits above when the list has no
+        ' selection.
         StrSql += "     WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
         '//登録の場合、更新の場合の処理（２度押し防止にもなる）
         Select Case DBType
@@ -146,6 +149,9 @@ Partial Public Class frmTimeCard
         Dim intCou As Integer
         Dim rsTimeCard
 
+        If Me.lstStaff.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         If MsgBox("予定表のデータをそのままタイムカードデータとして取り込みます。よろしいですか?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
             '//該当範囲の予定データをテーブルに設定
