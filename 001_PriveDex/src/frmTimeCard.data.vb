@@ -95,7 +95,7 @@ Partial Public Class frmTimeCard
                 gridKoujo.Visible = False
             End If
 
-            sql = "SELECT data_SalaryForItem.SalaryItemID, data_SalaryForItem.salary, mst_SalaryItem.SalaryItemName, mst_SalaryItem.forAnyTime, mst_SalaryItem.forTax"
+            sql = "SELECT data_SalaryForItem.SalaryItemID, data_SalaryForItem.salary, data_SalaryForItem.appDate, mst_SalaryItem.SalaryItemName, mst_SalaryItem.forAnyTime, mst_SalaryItem.forTax"
             sql = sql & " FROM ((data_SalaryForItem"
             sql = sql & " INNER JOIN mst_SalaryItem ON mst_SalaryItem.SalaryItemID = data_SalaryForItem.SalaryItemID)"
             sql = sql & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_SalaryForItem.StaffID)"
