@@ -188,6 +188,7 @@ Public Class frmTodayTimeCard
                     cm = New System.Data.SqlClient.SqlCommand(sql, cn)
             End Select
 
+            Try
             rd = cm.ExecuteReader()
 
             ' If no row matches, the previous section's settings stay in the fields.
@@ -214,8 +215,10 @@ Public Class frmTodayTimeCard
                 zangyouUpValue = rd.item("zangyouUpValue")
             End If
 
-            rd.close()
+            Finally
+            If rd IsNot Nothing Then rd.close()
             cn.close()
+            End Try
 
             indicateSaralyTable()
         End If
@@ -368,7 +371,7 @@ Continue_i:
                 For j = 0 To HyoujiItemSuu - 1
                     If HyoujiItem(j).Hyouji Then
                         strLine = strLine & """" & cls_timeCard.DtsToday.Rows(i).Item( _
-                            HyoujiItem(j).Name) & ""","
+                            HyoujiItem(j).Name).ToString().Replace("""", """""") & ""","
                     End If
                 Next
                 strLine = strLine & vbCrLf
