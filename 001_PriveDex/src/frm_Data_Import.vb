@@ -65,15 +65,15 @@ Public Class frm_Data_Import
         Dim i, j, k As Integer
         Dim InData1 As String
 
-        ' Code page 932 is Shift_JIS. The reader is opened outside the Try, so a missing file
-        ' throws out of Load.
-        Lr = New StreamReader(InportFileName, System.Text.Encoding.GetEncoding(932))
+        ' Code page 932 is Shift_JIS. The reader is opened inside the Try, so a missing file
+        ' shows the failure message.
 
         Dim SpTkn As New clsDataSplit
         Dim ds As New DataSet
         Dim dt As DataTable
         Dim dr As DataRow
         Try
+            Lr = New StreamReader(InportFileName, System.Text.Encoding.GetEncoding(932))
 
             InData1 = Lr.ReadLine
             ' The first line's token count fixes the column count for every row.
@@ -145,7 +145,8 @@ Public Class frm_Data_Import
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MsgBox("ファイル読み込みに失敗しました。")
-            Lr.Close()
+            If Lr IsNot Nothing Then Lr.Close()
+            btnOK.Enabled = False
             Me.Cursor = Cursors.Default
             Exit Sub
         End Try
