@@ -225,6 +225,7 @@ Module mdlMain
 
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Throw
         End Try
     End Sub
 
@@ -254,32 +255,34 @@ Module mdlMain
         m_SQLCon.ConnectionString = pbl_strConnectionString
         m_SQLCon.Open()
 
+        Try
+            Dim m_sqlCom
+            Dim m_strSQL As String
 
-        Dim m_sqlCom
-        Dim m_strSQL As String
+            m_strSQL = "DELETE FROM data_ReciptSaraly"
+            m_strSQL = m_strSQL & " WHERE StaffID = " & intStaffID.ToString
+            Select Case DBType
+                Case 2
+                    m_strSQL = m_strSQL & " AND SaralyCloseDate >= '" & startDate.ToShortDateString & "'"
+                    m_strSQL = m_strSQL & " AND SaralyCloseDate < '" & endDate.ToShortDateString & "'"
+                Case Else
+                    m_strSQL = m_strSQL & " AND SaralyCloseDate >= " & startDate.ToOADate.ToString
+                    m_strSQL = m_strSQL & " AND SaralyCloseDate < " & endDate.ToOADate.ToString
+            End Select
 
-        m_strSQL = "DELETE FROM data_ReciptSaraly"
-        m_strSQL = m_strSQL & " WHERE StaffID = " & intStaffID.ToString
-        Select Case DBType
-            Case 2
-                m_strSQL = m_strSQL & " AND SaralyCloseDate >= '" & startDate.ToShortDateString & "'"
-                m_strSQL = m_strSQL & " AND SaralyCloseDate < '" & endDate.ToShortDateString & "'"
-            Case Else
-                m_strSQL = m_strSQL & " AND SaralyCloseDate >= " & startDate.ToOADate.ToString
-                m_strSQL = m_strSQL & " AND SaralyCloseDate < " & endDate.ToOADate.ToString
-        End Select
+            Select Case DBType
+                Case 0
+                    m_sqlCom = New System.Data.SQLite.SQLiteCommand(m_strSQL, m_SQLCon)
+                Case 1
+                    m_sqlCom = New System.Data.OleDb.OleDbCommand(m_strSQL, m_SQLCon)
+                Case Else
+                    m_sqlCom = New System.Data.SqlClient.SqlCommand(m_strSQL, m_SQLCon)
+            End Select
 
-        Select Case DBType
-            Case 0
-                m_sqlCom = New System.Data.SQLite.SQLiteCommand(m_strSQL, m_SQLCon)
-            Case 1
-                m_sqlCom = New System.Data.OleDb.OleDbCommand(m_strSQL, m_SQLCon)
-            Case Else
-                m_sqlCom = New System.Data.SqlClient.SqlCommand(m_strSQL, m_SQLCon)
-        End Select
-
-        m_sqlCom.ExecuteNonQuery()
-        m_SQLCon.close()
+            m_sqlCom.ExecuteNonQuery()
+        Finally
+            m_SQLCon.close()
+        End Try
     End Sub
 
 
@@ -312,14 +315,19 @@ Module mdlMain
         End Select
         m_objCom.Parameters.AddWithValue("@ItemName", If(strBaseItemName, ""))
 
-        Dim m_reader
-        m_reader = m_objCom.ExecuteReader
+        Dim m_reader = Nothing
+        Try
+            m_reader = m_objCom.ExecuteReader
 
-        If m_reader.Read Then
-            getBasicSetting = CStr(m_reader.Item("ItemValue"))
-        End If
-        m_reader.Close()
-        m_SQLCon.Close()
+            If m_reader.Read Then
+                If Not IsDBNull(m_reader.Item("ItemValue")) Then
+                    getBasicSetting = CStr(m_reader.Item("ItemValue"))
+                End If
+            End If
+        Finally
+            If m_reader IsNot Nothing Then m_reader.Close()
+            m_SQLCon.Close()
+        End Try
     End Function
 
 
