@@ -190,13 +190,13 @@ Module mdlStd
     Public Function DirKyouyuu(ByVal FolderName As String, ByVal DirName As String) As Boolean
 
         DirKyouyuu = False
+        Dim Fnetname, Fremark, Fpath As System.Runtime.InteropServices.GCHandle
 
         Try
 
             Dim spacecode As Integer
             Dim FerrorRet As Integer
             Dim Space As String
-            Dim Fnetname, Fremark, Fpath As System.Runtime.InteropServices.GCHandle
             Dim uServerInfo As SHARE_INFO_2
 
             Space = " "
@@ -221,11 +221,11 @@ Module mdlStd
                 DirKyouyuu = True
             End If
 
-            Fnetname.Free()
-            Fremark.Free()
-            Fpath.Free()
-
         Catch ex As Exception
+        Finally
+            If Fnetname.IsAllocated Then Fnetname.Free()
+            If Fremark.IsAllocated Then Fremark.Free()
+            If Fpath.IsAllocated Then Fpath.Free()
         End Try
 
     End Function
@@ -294,9 +294,9 @@ Module mdlStd
             If InStr(line, lpKeyName) > 0 Then
                 myFind = True
                 delim = "="
-                ' Only the text between the first and the second "=" is returned. A matching line
+                ' Everything after the first "=" is returned. A matching line
                 ' with no "=" throws IndexOutOfRangeException.
-                stArray = Split(line, delim)
+                stArray = Split(line, delim, 2)
                 a = stArray(1)
                 Exit While
             End If
@@ -570,7 +570,6 @@ Module mdlStd
         Dim ret As Short = -1
 
         Try
-            ret = 1
             ' File.Create makes or empties the file only so that it exists; SaveIniFile below
             ' writes the content. The folder custumFolder must already exist.
             Dim fp As FileStream = File.Create(pbl_strIniFilePath)
@@ -640,7 +639,7 @@ Module mdlStd
 
             DBType = 0
 
-            Call SaveIniFile()
+            ret = SaveIniFile()
 
         Catch ex As Exception
             Call MessageBox.Show("データの登録に失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -662,8 +661,8 @@ Module mdlStd
         Dim ret As Short = -1
 
         Try
-            ret = 1
             Call File.Delete(pbl_strIniFilePath)
+            ret = 1
 
         Catch ex As Exception
             Call MessageBox.Show("データの削除に失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -706,56 +705,62 @@ Module mdlStd
         Dim DR As SqlClient.SqlDataReader
 
         CN = New SqlClient.SqlConnection
-        CN.ConnectionString = pbl_strConnectionString
-        CN.Open()
+        Try
+            CN.ConnectionString = pbl_strConnectionString
+            CN.Open()
 
 
-        CMD = New SqlClient.SqlCommand(sql, CN)
+            CMD = New SqlClient.SqlCommand(sql, CN)
 
-        DR = CMD.ExecuteReader()
+            DR = CMD.ExecuteReader()
 
-        ' Defaults for a customer with no row: price setting 0 and a rate of 100 percent, which
-        ' gives the full shop price.
-        Dim strPriceSetting As Integer = 0
-        Dim Waritsu As Integer = 100
-
-
-        If DR.Read() Then
-            strPriceSetting = DR.Item("単価設定")
-            Waritsu = DR.Item("掛率")
-        End If
-
-        DR.Close()
-
-        ' An item with no row leaves both prices at 0, so the result is 0.
-        Dim dblTanka As Double = 0
-        Dim dblUwadai As Double = 0
-
-        Dim intUwadai As Integer = 0
-        sql = "SELECT 販売単価, 店頭販売価格, 上代設定 FROM mst_商品 WHERE 商品ID = " & itemID.ToString
-        CMD = New SqlClient.SqlCommand(sql, CN)
-
-        DR = CMD.ExecuteReader()
-
-        If DR.Read() Then
-            dblTanka = DR.Item("販売単価")
-            dblUwadai = DR.Item("店頭販売価格")
-            intUwadai = DR.Item("上代設定")
-        End If
-        DR.Close()
+            ' Defaults for a customer with no row: price setting 0 and a rate of 100 percent, which
+            ' gives the full shop price.
+            Dim strPriceSetting As Integer = 0
+            Dim Waritsu As Integer = 100
 
 
-        ' Setting 0 takes the shop price times the customer's rate in percent, e.g. 1000 * 80 /
-        ' 100 = 800. Any other setting returns the sales unit price unchanged.
-        If strPriceSetting = 0 Then
+            If DR.Read() Then
+                strPriceSetting = DR.Item("単価設定")
+                Waritsu = DR.Item("掛率")
+            End If
 
-            ret = dblUwadai * Waritsu / 100
-        Else
-            ret = dblTanka
+            DR.Close()
 
-        End If
+            ' An item with no row leaves both prices at 0, so the result is 0.
+            Dim dblTanka As Double = 0
+            Dim dblUwadai As Double = 0
 
-        CN.Close()
+            Dim intUwadai As Integer = 0
+            sql = "SELECT 販売単価, 店頭販売価格, 上代設定 FROM mst_商品 WHERE 商品ID = " & itemID.ToString
+            CMD = New SqlClient.SqlCommand(sql, CN)
+
+            DR = CMD.ExecuteReader()
+
+            If DR.Read() Then
+                dblTanka = DR.Item("販売単価")
+                dblUwadai = DR.Item("店頭販売価格")
+                intUwadai = DR.Item("上代設定")
+            End If
+            DR.Close()
+
+
+            ' Setting 0 takes the shop price times the customer's rate in percent, e.g. 1000 * 80 /
+            ' 100 = 800. Any other setting returns the sales unit price unchanged.
+            If strPriceSetting = 0 Then
+
+                ret = dblUwadai * Waritsu / 100
+            Else
+                ret = dblTanka
+
+            End If
+
+        Finally
+            If DR IsNot Nothing Then
+                DR.Close()
+            End If
+            CN.Close()
+        End Try
 
         Return ret
 
@@ -1089,13 +1094,11 @@ Module mdlStd
         ' exception.
         Cn.Open()
 
-        Dim tran As SQLite.SQLiteTransaction
-        ' Only SQLite runs the restore as one transaction, committed after all tables or rolled
-        ' back on any error. For Access and SQL Server each statement takes effect at once, so an
-        ' error leaves the earlier tables already replaced.
-        If DBType = 0 Then
-            tran = Cn.BeginTransaction()
-        End If
+        Dim tran As Object
+        ' The restore runs as one transaction, committed after all tables or rolled
+        ' back on any error.
+        tran = Cn.BeginTransaction()
+        Dim Reader As StreamReader = Nothing
 
 
         Dim syori2 As String = ""
@@ -1130,7 +1133,6 @@ Module mdlStd
 
             Dim i As Integer, j As Integer
             Dim RColumnName() As String
-            Dim Reader As StreamReader
             Dim readStr As String
             Dim Phrase As Integer
             Dim datasplit As clsDataSplit = New clsDataSplit
@@ -1173,6 +1175,7 @@ Module mdlStd
                     Case Else
                         CMD = New SqlClient.SqlCommand(SQLstr, Cn)
                 End Select
+                CMD.Transaction = tran
                 Try
                     CMD.ExecuteNonQuery()
                     okFlg = True
@@ -1191,6 +1194,7 @@ Module mdlStd
                     Case Else
                         CMD = New SqlClient.SqlCommand(SQLstr, Cn)
                 End Select
+                CMD.Transaction = tran
                 CMD.ExecuteNonQuery()
 
                 ' The first line is the header; its tokens become the column names in file order.
@@ -1267,6 +1271,7 @@ Module mdlStd
                             Case Else
                                 CMD = New SqlClient.SqlCommand(syori2, Cn)
                         End Select
+                        CMD.Transaction = tran
                         CMD.ExecuteNonQuery()
                     End If
                     readStr = Reader.ReadLine()
@@ -1284,14 +1289,13 @@ Module mdlStd
                         Case Else
                             CMD = New SqlClient.SqlCommand(SQLstr, Cn)
                     End Select
+                    CMD.Transaction = tran
                     CMD.ExecuteNonQuery()
                 End If
             Next
 
 
-            If DBType = 0 Then
-                tran.Commit()
-            End If
+            tran.Commit()
 
             Cn.Close()
             frmProg.Close()
@@ -1301,9 +1305,14 @@ Module mdlStd
             ' Any error returns False; nothing is shown to the user here.
             ret = False
 
-            If DBType = 0 Then
-                tran.Rollback()
+            If Reader IsNot Nothing Then
+                Reader.Close()
             End If
+            ' SQL Server may already have rolled the transaction back (e.g. a conversion error).
+            Try
+                tran.Rollback()
+            Catch
+            End Try
             Cn.Close()
             frmProg.Close()
         End Try
