@@ -38,7 +38,7 @@ Public Class clsRdf
     Public Function GetInformation() As Int16
         Try
             '取得対象を順次読み込み
-            Dim a_Reader As New XmlTextReader(Me.pbl_strXmlResource)
+            Using a_Reader As New XmlTextReader(Me.pbl_strXmlResource)
             ' A feed that contains a DTD is rejected, so this returns -1.
             a_Reader.ProhibitDtd = True
             Dim a_Type As XmlNodeType
@@ -140,6 +140,7 @@ Public Class clsRdf
                     End Select
                 End If
             End While
+            End Using
             ' Also returned when none of the expected elements appear.
             Return 1
         Catch excp As Exception
