@@ -160,9 +160,9 @@ Public Class frmMain
         Catch ex As Exception
             If File.Exists(val_LocalFile) = True Then
                 File.Delete(val_LocalFile)
-                If File.Exists(val_LocalFile & ".BAK") Then
-                    Rename(val_LocalFile & ".BAK", val_LocalFile)
-                End If
+            End If
+            If File.Exists(val_LocalFile & ".BAK") Then
+                Rename(val_LocalFile & ".BAK", val_LocalFile)
             End If
 
             Dim clsLog As New clsLog(pbl_strLogOutputPath, pbl_strLogFileName)
