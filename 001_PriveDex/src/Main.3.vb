@@ -42,7 +42,7 @@ Partial Public Class Main
 
         Dim clsKeitai As Object
         Dim cmdKeitai As Object
-        Dim rdrKeitai As Object
+        Dim rdrKeitai As Object = Nothing
 
         ' 0 is SQLite, 1 is OleDb, anything else is SQL Server. The Object variables let the same
         ' late-bound calls serve all three.
@@ -65,6 +65,7 @@ Partial Public Class Main
             Case Else
                 cmdKeitai = New SqlClient.SqlCommand(strSql, CType(clsKeitai, SqlClient.SqlConnection))
         End Select
+        Try
         rdrKeitai = cmdKeitai.ExecuteReader()
         toCmb.Items.Clear()
 
@@ -92,8 +93,10 @@ Partial Public Class Main
             End While
         End If
 
-        rdrKeitai.Close()
-        clsKeitai.Close()
+        Finally
+            If rdrKeitai IsNot Nothing Then rdrKeitai.Close()
+            clsKeitai.Close()
+        End Try
 
         'ID一致データがない場合1行目抽出
         If matchID = 0 And toCmb.Items.Count > 0 Then
@@ -548,6 +551,7 @@ Partial Public Class Main
         End If
 
         optDlg.ShowDialog()
+        optDlg.Dispose()
 
         If optDlg.TimeCancel = False Then
             '出勤打刻
