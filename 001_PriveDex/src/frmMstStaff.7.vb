@@ -20,9 +20,8 @@ Partial Public Class frmMstStaff
             Case gridSalary.Columns("salary").Index
                 strItemName = "salary"
                 Try
-                    ' The row comes from the first selected cell, not e.RowIndex. Val keeps only a
-                    ' leading number: "12abc" gives 12, and "abc" gives 0.
-                    newVal = Val(gridSalary("salary", gridSalary.SelectedCells(0).RowIndex).Value)
+                    ' Val keeps only a leading number: "12abc" gives 12, and "abc" gives 0.
+                    newVal = Val(gridSalary("salary", e.RowIndex).Value)
                 Catch ex As Exception
                     newVal = ""
                 End Try
@@ -35,9 +34,9 @@ Partial Public Class frmMstStaff
             ' DBType picks the provider: 0 is SQLite, 1 is OleDb, anything else is SqlClient. Only
             ' type 2 compares appDate with quoted text; the others compare it with a bare value.
             If DBType = 2 Then
-                strUpdateSQL = strUpdateSQL & " WHERE appDate = '" & gridSalary("appDate", gridSalary.SelectedCells(0).RowIndex).Value.ToString & "'"
+                strUpdateSQL = strUpdateSQL & " WHERE appDate = '" & gridSalary("appDate", e.RowIndex).Value.ToString & "'"
             Else
-                strUpdateSQL = strUpdateSQL & " WHERE appDate = " & gridSalary("appDate", gridSalary.SelectedCells(0).RowIndex).Value.ToString
+                strUpdateSQL = strUpdateSQL & " WHERE appDate = " & gridSalary("appDate", e.RowIndex).Value.ToString
             End If
             ' A staff member must be selected in lstStaff. The update only touches rows for that
             ' StaffID.
@@ -255,7 +254,7 @@ Partial Public Class frmMstStaff
             Case gridTeate.Columns("salary").Index
                 strItemName = "salary"
                 Try
-                    newVal = Val(gridTeate("salary", gridTeate.SelectedCells(0).RowIndex).Value)
+                    newVal = Val(gridTeate("salary", e.RowIndex).Value)
                 Catch ex As Exception
                     newVal = ""
                 End Try
@@ -264,7 +263,7 @@ Partial Public Class frmMstStaff
 
         If strItemName <> "" Then
             ' Allowances are written to data_SalaryForItem with forBaseFlg = 1. The row is picked
-            ' by staff and by the SalaryItemID of the selected grid row.
+            ' by staff and by the SalaryItemID of the edited grid row.
             Dim strUpdateSQL As String = "UPDATE data_SalaryForItem SET " & strItemName & " = '" & newVal & "'"
             If DBType = 2 Then
                 ' The appDate literal depends on DBType: quoted '1900/01/01' for type 2, the
@@ -276,7 +275,7 @@ Partial Public Class frmMstStaff
             End If
             strUpdateSQL += " AND StaffID = " & lstStaff.SelectedItem.itemdata.ToString
             strUpdateSQL += " AND forBaseFlg = 1"
-            strUpdateSQL += " AND SalaryItemID = " & gridTeate("SalaryItemID", gridTeate.SelectedCells(0).RowIndex).Value.ToString
+            strUpdateSQL += " AND SalaryItemID = " & gridTeate("SalaryItemID", e.RowIndex).Value.ToString
 
             Dim db_CN
             Select Case DBType
@@ -317,7 +316,7 @@ Partial Public Class frmMstStaff
             Case gridKoujo.Columns("salary").Index
                 strItemName = "salary"
                 Try
-                    newVal = Val(gridKoujo("salary", gridKoujo.SelectedCells(0).RowIndex).Value)
+                    newVal = Val(gridKoujo("salary", e.RowIndex).Value)
                 Catch ex As Exception
                     newVal = ""
                 End Try
@@ -335,7 +334,7 @@ Partial Public Class frmMstStaff
             End If
             strUpdateSQL += " AND StaffID = " & lstStaff.SelectedItem.itemdata.ToString
             strUpdateSQL += " AND forBaseFlg = 1"
-            strUpdateSQL += " AND SalaryItemID = " & gridKoujo("SalaryItemID", gridKoujo.SelectedCells(0).RowIndex).Value.ToString
+            strUpdateSQL += " AND SalaryItemID = " & gridKoujo("SalaryItemID", e.RowIndex).Value.ToString
 
             Dim db_CN
             Select Case DBType
