@@ -259,14 +259,16 @@ Partial Public Class frmTimeCard
 
         ' DrCloseDay holds every closing day of the section: the rows of data_SectionDate plus
         ' closingDate and salaryDate from mst_Section.
-        Dr = myDS.Tables(0).NewRow()
+        If myDS.Tables(0).Select("CloseDay = " & ClosingDate.ToString).Length = 0 Then
+            Dr = myDS.Tables(0).NewRow()
 
-        Dr("CloseDay") = ClosingDate
-        Dr("SaralyDay") = payDay
-        myDS.Tables(0).Rows.Add(Dr)
+            Dr("CloseDay") = ClosingDate
+            Dr("SaralyDay") = payDay
+            myDS.Tables(0).Rows.Add(Dr)
+        End If
         ' The section's own closing day is added as an extra row, so rows are sorted here in
         ' memory; the SQL ORDER BY alone would leave that row last. A day also held in
-        ' data_SectionDate appears twice.
+        ' data_SectionDate is kept once.
         DrCloseDay = myDS.Tables(0).Select("", "CloseDay")
 
         Dim flgInputDateSet As Boolean = False
