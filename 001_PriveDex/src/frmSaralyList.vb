@@ -276,12 +276,14 @@ Public Class frmSaralyList
             Dts = New DataSet
             dataAdapter.fill(Dts)
             ' The section's own closingDate and salaryDate are added to the extra dates from
-            ' data_SectionDate. DrCloseDay therefore always has at least one entry, which btnNext,
-            ' btnPre and indicateSaralyTable index into.
-            DR = Dts.Tables(0).NewRow
-            DR.Item("CloseDay") = ClosingDate
-            DR.Item("SaralyDay") = payDay
-            Dts.Tables(0).Rows.Add(DR)
+            ' data_SectionDate unless that CloseDay is already there. DrCloseDay therefore always
+            ' has at least one entry, which btnNext, btnPre and indicateSaralyTable index into.
+            If Dts.Tables(0).Select("CloseDay = " & ClosingDate.ToString).Length = 0 Then
+                DR = Dts.Tables(0).NewRow
+                DR.Item("CloseDay") = ClosingDate
+                DR.Item("SaralyDay") = payDay
+                Dts.Tables(0).Rows.Add(DR)
+            End If
             ' DrCloseDay is sorted ascending by CloseDay, and the period logic walks it
             ' cyclically.
             DrCloseDay = Dts.Tables(0).Select("", "CloseDay")
@@ -1661,7 +1663,7 @@ Public Class frmSaralyList
                     If HyoujiItem(i).Hyouji = True Then
                         ' Fields are read by HyoujiItem.Name, so HyoujiItem must hold the main
                         ' layout, whose names are the aliases in prv_SqlStr.
-                        CR = CR & """" & DBReader.Item(HyoujiItem(i).Name) & ""","
+                        CR = CR & """" & DBReader.Item(HyoujiItem(i).Name).ToString().Replace("""", """""") & ""","
                     End If
                 Next
                 CR = CR & vbCrLf
@@ -1721,8 +1723,8 @@ Public Class frmSaralyList
                 cls.doPrinterPaperNo = S
                 S = 0
                 For Each sTray In pdPage.PrinterSettings.PaperSources
-                    ' Like treats *, ?, # and [ ] in pbl_printerTray as pattern characters.
-                    If sTray.SourceName Like pbl_printerTray Then
+                    ' The tray name must match pbl_printerTray exactly, as the paper name does.
+                    If sTray.SourceName = pbl_printerTray Then
                         flg = True
                         Exit For
                     End If
