@@ -295,12 +295,14 @@ Public Class frmSpanSalaryList
 
 
         ' The section's master closingDate is appended to its data_SectionDate rows, and the set
-        ' is sorted again by CloseDay. Duplicates are kept: a CloseDay present in both gives two
-        ' rows per month. If the section has no mst_Section row, simeBi and sitate stay 0.
-        Dim Dr1 As DataRow = ds.Tables(0).NewRow
-        Dr1.Item("CloseDay") = simeBi
-        Dr1.Item("SaralyDay") = sitate
-        ds.Tables(0).Rows.Add(Dr1)
+        ' is sorted again by CloseDay. A CloseDay present in both is kept once. If the section
+        ' has no mst_Section row, simeBi and sitate stay 0.
+        If ds.Tables(0).Select("CloseDay = " & simeBi.ToString).Length = 0 Then
+            Dim Dr1 As DataRow = ds.Tables(0).NewRow
+            Dr1.Item("CloseDay") = simeBi
+            Dr1.Item("SaralyDay") = sitate
+            ds.Tables(0).Rows.Add(Dr1)
+        End If
 
         DrCloseDay = ds.Tables(0).Select("", "CloseDay")
 
@@ -1185,7 +1187,7 @@ Public Class frmSpanSalaryList
                         ' Cells(j) indexes the Columns collection, not the display order, so a
                         ' user reordering columns does not change the export order. Empty amounts
                         ' hold DBNull, which writes as "".
-                        prnText = prnText & """" & grdMain.Rows(i).Cells(j).Value.ToString & ""","
+                        prnText = prnText & """" & grdMain.Rows(i).Cells(j).Value.ToString.Replace("""", """""") & ""","
                     End If
                 Next
                 prnText = prnText & vbNewLine
