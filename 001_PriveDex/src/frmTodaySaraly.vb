@@ -653,7 +653,7 @@ Public Class frmTodaySaraly
                     ' Every field is quoted and followed by a comma, so each line ends with a
                     ' trailing comma. Empty cells, such as the code on a subtotal row, come out as
                     ' "".
-                    CSVDataWork &= """" & grdMain.Rows(ii).Cells(jj).Value & ""","
+                    CSVDataWork &= """" & Convert.ToString(grdMain.Rows(ii).Cells(jj).Value).Replace("""", """""") & ""","
                 End If
             Next
 
