@@ -222,12 +222,13 @@ Public Class MasterTests
                 f.nudSatUpValue.Value = 3
                 f.rdoSatUpType2.Checked = True
                 f.nudZangyouHour.Value = 8
+                f.nudZangyouMinute.Value = 30
                 f.nudZangyouValue.Value = 25
             End Using
             Assert.Equal({"frmNewTimeZone", "frmNewTimeZone", "同じ開始時間が既に登録されています。", "frmNewAutoBalance"}, seen)
             Assert.Equal("1320 深夜 25.0", t.Scalar("SELECT group_concat(startTime || ' ' || TimeZoneName || ' ' || upValue) FROM data_TimeBand WHERE SectionID = 1"))
             Assert.Equal("360 45", t.Scalar("SELECT judgeMinute || ' ' || balanceMinute FROM data_AutoBalance WHERE SectionID = 1"))
-            Assert.Equal("1 3.0 480 25.0", t.Scalar("SELECT SaturdayUpPat || ' ' || SaturdayUpValue || ' ' || zangyouJudgeTime || ' ' || zangyouUpValue FROM mst_Section WHERE SectionID = 1"))
+            Assert.Equal("1 3.0 510 25.0", t.Scalar("SELECT SaturdayUpPat || ' ' || SaturdayUpValue || ' ' || zangyouJudgeTime || ' ' || zangyouUpValue FROM mst_Section WHERE SectionID = 1"))
         End Using
     End Sub
 

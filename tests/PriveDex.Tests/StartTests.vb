@@ -42,7 +42,7 @@ Public Class StartTests
         Using t As New TestFolder(False)
             Assert.Equal(CShort(1), LoadIniFile())
             Assert.True(File.Exists(pbl_strIniFilePath))
-            PassWord = "ひみつ"
+            PassWord = "ひ=みつ"
             passUse = ePassUse.Use
             pbl_printerName = "PDF"
             pbl_YearSpanFrom = 2013
@@ -50,7 +50,7 @@ Public Class StartTests
             SaveIniFile()
             PassWord = "" : passUse = 0 : pbl_printerName = "" : pbl_YearSpanFrom = 0 : DBType = 0
             Assert.Equal(CShort(1), LoadIniFile())
-            Assert.Equal("ひみつ", PassWord)
+            Assert.Equal("ひ=みつ", PassWord)
             Assert.Equal(1, passUse)
             Assert.Equal("PDF", pbl_printerName)
             Assert.Equal(2013, pbl_YearSpanFrom)

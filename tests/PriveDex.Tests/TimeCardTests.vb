@@ -116,6 +116,19 @@ Public Class TimeCardTests
                 f.btnReCalc.PerformClick()
                 Assert.Equal("19.00", f.txtRoudouHours.Text)
                 Assert.Equal(250, Yen(f.txtZoneUp))
+                ' day 4, a new clock-in edited again after moving away and back stays one row
+                f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(3).Cells(1)
+                f.grdTimeCard.Rows(3).Cells(1).Value = "10:00"
+                f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(3).Cells(2)
+                f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(3).Cells(1)
+                f.grdTimeCard.Rows(3).Cells(1).Value = "10:30"
+                Assert.Equal(7L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime WHERE StaffID = 1"))
+                ' cleared and confirmed, then typed again: a new row beside the deleted one
+                Using Answer(Ok)
+                    f.grdTimeCard.Rows(3).Cells(1).Value = ""
+                End Using
+                f.grdTimeCard.Rows(3).Cells(1).Value = "11:00"
+                Assert.Equal("1 0", t.Scalar("SELECT group_concat(flgDelete, ' ') FROM data_RecordTime WHERE StaffID = 1 AND recordDate = " & month1.AddDays(3).ToOADate.ToString))
             End Using
         End Using
     End Sub
@@ -126,20 +139,22 @@ Public Class TimeCardTests
         Using t As New TestFolder
             Seed(t)
             Using f = OpenCard()
-                Dim seen As New List(Of String)
-                Using Answer(seen, Ok)
-                    f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(1).Cells(2)
-                    f.grdTimeCard.BeginEdit(True)
-                    f.grdTimeCard.EditingControl.Text = "2300"
-                    f.grdTimeCard.EndEdit()
-                    Dim until = Now.AddSeconds(10)
-                    Do While seen.Count = 0 And Now < until
-                        Application.DoEvents()
-                    Loop
-                End Using
-                Assert.Equal({"00:00の形でご記入ください"}, seen)
-                Assert.Equal("23:30", f.grdTimeCard.Rows(1).Cells(2).Value)
-                Assert.Null(f.grdTimeCard.EditingControl)
+                For Each wrong In {"2300", "25:00"}
+                    Dim seen As New List(Of String)
+                    Using Answer(seen, Ok)
+                        f.grdTimeCard.CurrentCell = f.grdTimeCard.Rows(1).Cells(2)
+                        f.grdTimeCard.BeginEdit(True)
+                        f.grdTimeCard.EditingControl.Text = wrong
+                        f.grdTimeCard.EndEdit()
+                        Dim until = Now.AddSeconds(10)
+                        Do While seen.Count = 0 And Now < until
+                            Application.DoEvents()
+                        Loop
+                    End Using
+                    Assert.Equal({"00:00の形でご記入ください"}, seen)
+                    Assert.Equal("23:30", f.grdTimeCard.Rows(1).Cells(2).Value)
+                    Assert.Null(f.grdTimeCard.EditingControl)
+                Next
                 f.btnReCalc.PerformClick()
                 Assert.Equal("19.50", f.txtRoudouHours.Text)
             End Using
@@ -484,6 +499,8 @@ Public Class TimeCardTests
             Assert.Equal(3400, tax.calcTax(161925, 0, y2013, 1))
             Assert.Equal(440, tax.calcTax(169425, 2, y2013, 1))
             Assert.Equal(3330, tax.calcTax(161925, 0, y2012, 1))
+            Assert.Equal(730, tax.calcTax(100334, 0, y2012, 1))     ' 725 rounds half up
+            Assert.Equal(2490, tax.calcTax(135613, 0, y2012, 1))    ' the deduction's fraction rounds up
             ' 乙: 3.063 % (3 % before 2013) under 88,000, the tables from 88,000, a formula from 1,010,000
             Assert.Equal(1531, tax.calcTax(50000, 0, y2013, 0))
             Assert.Equal(1500, tax.calcTax(50000, 0, y2012, 0))
