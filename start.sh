@@ -5,20 +5,20 @@
 set -e
 ROOT="$(cd "$(dirname "$0")" && pwd)"
 HOME_DIR="${PRIVEDEX_HOME:-$ROOT/run}"
-BIN="$ROOT/001_PriveDex/src/bin/Debug"
-UPBIN="$ROOT/002_UpDate/src/bin/Debug"
+BIN="$ROOT/PriveDex/src/bin/Debug"
+UPBIN="$ROOT/UpDate/src/bin/Debug"
 if [ ! -f "$BIN/PriveDex.exe" ] || [ ! -f "$UPBIN/UpDate.exe" ]; then
-  dotnet build "$ROOT/001_PriveDex/src/PriveDex.vbproj" >/dev/null
-  dotnet build "$ROOT/002_UpDate/src/UpDate.vbproj" >/dev/null
+  dotnet build "$ROOT/PriveDex/src/PriveDex.vbproj" >/dev/null
+  dotnet build "$ROOT/UpDate/src/UpDate.vbproj" >/dev/null
 fi
 . "$ROOT/host-setup.sh"
 mkdir -p "$HOME_DIR"
 cp -r "$BIN"/. "$HOME_DIR"/
 cd "$HOME_DIR"
 C='c:\PriveDexNet'
-[ -f "$C\\UpInfo.ini" ] || cp "$ROOT/001_PriveDex/src/UpInfo.ini" "$C\\UpInfo.ini"
+[ -f "$C\\UpInfo.ini" ] || cp "$ROOT/PriveDex/src/UpInfo.ini" "$C\\UpInfo.ini"
 for f in tax2012.csv tax2013.csv; do
-  [ ! -f "$ROOT/001_PriveDex/src/$f" ] || cp "$ROOT/001_PriveDex/src/$f" "$C\\$f"
+  [ ! -f "$ROOT/PriveDex/src/$f" ] || cp "$ROOT/PriveDex/src/$f" "$C\\$f"
 done
 cp "$UPBIN/UpDate.exe" "$C\\Update.exe"
 cp "$UPBIN/UpDate.exe.config" "$C\\Update.exe.config"
@@ -26,7 +26,7 @@ cp "$UPBIN/UpDate.exe.config" "$C\\Update.exe.config"
 chmod +x "$C\\Update.exe"
 mkdir -p 'c:/PriveDexNet' && ln -sf "../../$C\\Update.exe" 'c:/PriveDexNet/Update.exe'
 # the updater reads upInfo.ini from its own folder, the working folder
-[ -f upInfo.ini ] || cp "$ROOT/002_UpDate/src/upInfo.ini" upInfo.ini
+[ -f upInfo.ini ] || cp "$ROOT/UpDate/src/upInfo.ini" upInfo.ini
 export LANG=ja_JP.SJIS LC_ALL=ja_JP.SJIS
 if [ -n "$DISPLAY" ]; then exec mono PriveDex.exe "$@"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono PriveDex.exe "$@"

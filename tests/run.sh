@@ -2,8 +2,8 @@
 # Builds both programs and the tests, then runs the tests under Mono (Xvfb for the forms).
 set -e
 ROOT="$(cd "$(dirname "$0")/.." && pwd)"
-dotnet build "$ROOT/001_PriveDex/src/PriveDex.vbproj" -nologo -v q -clp:ErrorsOnly
-dotnet build "$ROOT/002_UpDate/src/UpDate.vbproj" -nologo -v q -clp:ErrorsOnly
+dotnet build "$ROOT/PriveDex/src/PriveDex.vbproj" -nologo -v q -clp:ErrorsOnly
+dotnet build "$ROOT/UpDate/src/UpDate.vbproj" -nologo -v q -clp:ErrorsOnly
 dotnet build "$ROOT/tests/PriveDex.Tests/PriveDex.Tests.vbproj" -nologo -v q -clp:ErrorsOnly
 . "$ROOT/host-setup.sh"
 RUNNER="$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe"

@@ -6,8 +6,8 @@
 set -e
 DIR="$(cd "$(dirname "$0")" && pwd)"
 ROOT="$(cd "$DIR/../.." && pwd)"
-BIN="$ROOT/001_PriveDex/src/bin/Debug"
-dotnet build "$ROOT/001_PriveDex/src/PriveDex.vbproj" -nologo -v q -clp:ErrorsOnly
+BIN="$ROOT/PriveDex/src/bin/Debug"
+dotnet build "$ROOT/PriveDex/src/PriveDex.vbproj" -nologo -v q -clp:ErrorsOnly
 rm -f "$DIR/download/PriveDex.zip"
 (cd "$BIN" && python3 -m zipfile -c "$DIR/download/PriveDex.zip" PriveDex.exe)
 exec python3 -m http.server "${1:-8765}" --bind 127.0.0.1 --directory "$DIR"

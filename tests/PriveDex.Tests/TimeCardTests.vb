@@ -47,7 +47,7 @@ Public Class TimeCardTests
     ''' <summary>The shipped 乙 tables, laid out in the working folder as the installer does.</summary>
     Private Sub CopyTaxTables()
         For Each f In {"tax2012.csv", "tax2013.csv"}
-            File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "001_PriveDex", "src", f), custumFolder & "\" & f, True)
+            File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "PriveDex", "src", f), custumFolder & "\" & f, True)
         Next
     End Sub
 
