@@ -78,9 +78,9 @@ Partial Public Class Main
         strSQL = "SELECT SectionName FROM mst_Section WHERE SectionID = " & importSectionID.ToString
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cn = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -90,9 +90,9 @@ Partial Public Class Main
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New SQLite.SQLiteCommand(strSQL, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New OleDb.OleDbCommand(strSQL, cn)
             Case Else
                 cm = New SqlClient.SqlCommand(strSQL, cn)
@@ -120,9 +120,9 @@ Partial Public Class Main
         ' string. That happens before the transaction starts, so they hold the committed state.
         strSQL = "SELECT SectionID, StaffID, InChildID FROM mst_Staff"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -137,9 +137,9 @@ Partial Public Class Main
         ' Each cache maps a branch ID (InChildID) to the central ID within a section. New rows are
         ' added to it during the run, so later files can resolve records created by earlier ones.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -150,9 +150,9 @@ Partial Public Class Main
         'WORKPAT
         strSQL = "SELECT SectionID, WorkPatID, InChildID FROM mst_WorkPat"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -165,9 +165,9 @@ Partial Public Class Main
         ' Salary items are not remapped. A branch SalaryItemID is used only if the same ID already
         ' exists centrally.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -182,9 +182,9 @@ Partial Public Class Main
         strSQL = strSQL & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_SalaryForItem.StaffID"
         strSQL = strSQL & " WHERE mst_Staff.SectionID = " & importSectionID.ToString
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -199,9 +199,9 @@ Partial Public Class Main
         ' judgeDay are never loaded and so never deleted below.
         strSQL = strSQL & " AND holyday >= '" & judgeDay.ToString("yyyy/MM/dd") & "'"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -217,9 +217,9 @@ Partial Public Class Main
         strSQL = strSQL & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_ReciptSaraly.StaffID"
         strSQL = strSQL & " WHERE mst_Staff.SectionID = " & importSectionID.ToString
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 da = New SQLite.SQLiteDataAdapter(strSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 da = New OleDb.OleDbDataAdapter(strSQL, pbl_strConnectionString)
             Case Else
                 da = New SqlClient.SqlDataAdapter(strSQL, pbl_strConnectionString)
@@ -230,7 +230,7 @@ Partial Public Class Main
 
         ' Only SQLite gets a transaction. Commands created on cn run inside it, and the Catch can
         ' roll it back. With OleDb or SqlClient each statement takes effect when it runs.
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
             tr = cn.BeginTransaction()
         End If
 
@@ -285,9 +285,9 @@ Partial Public Class Main
                     Case "data_SectionDate"
                         sql = "DELETE FROM data_SectionDate WHERE SectionID = " & importSectionID.ToString
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cm = New OleDb.OleDbCommand(sql, cn)
                             Case Else
                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -299,9 +299,9 @@ Partial Public Class Main
                         sql = "DELETE FROM data_TimeBand WHERE SectionID = " & importSectionID.ToString
                         sql = sql & " OR StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString & ")"
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cm = New OleDb.OleDbCommand(sql, cn)
                             Case Else
                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -310,9 +310,9 @@ Partial Public Class Main
                     Case "data_AutoBalance"
                         sql = "DELETE FROM data_AutoBalance WHERE SectionID = " & importSectionID.ToString
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cm = New OleDb.OleDbCommand(sql, cn)
                             Case Else
                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -323,9 +323,9 @@ Partial Public Class Main
                         ' then reinserts only rows whose branch StaffID maps to central staff.
                         sql = "DELETE FROM data_Salary WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString & ")"
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cm = New OleDb.OleDbCommand(sql, cn)
                             Case Else
                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -334,15 +334,15 @@ Partial Public Class Main
                     Case "data_RecordTime"
                         sql = "DELETE FROM data_RecordTime WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString & ")"
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 sql = sql & " AND recordTime >= '" & judgeDay.ToString & "'"
                             Case Else
                                 sql = sql & " AND recordTime >=" & judgeDay.ToOADate.ToString
                         End Select
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cm = New OleDb.OleDbCommand(sql, cn)
                             Case Else
                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -351,15 +351,15 @@ Partial Public Class Main
                     Case "data_Schedule"
                         sql = "DELETE FROM data_Schedule WHERE StaffID IN (SELECT StaffID FROM mst_Staff WHERE SectionID = " & importSectionID.ToString & ")"
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 sql = sql & " AND entryDate >= '" & judgeDay.ToString & "'"
                             Case Else
                                 sql = sql & " AND entryDate >=" & judgeDay.ToOADate.ToString
                         End Select
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cm = New OleDb.OleDbCommand(sql, cn)
                             Case Else
                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -435,7 +435,7 @@ Partial Public Class Main
                                 sql = sql & ", LoginID = " & bindValue(prm, dt.Rows(i).Item("LoginID"))
                                 ' Under OleDb the password and memo columns carry a dbname_
                                 ' prefix. The other providers use the plain names.
-                                If DBType = 1 Then
+                                If DBType = DBTypes.Access Then
                                     sql = sql & ", dbname_PassWord = " & bindValue(prm, dt.Rows(i).Item("PassWord"))
                                 Else
                                     sql = sql & ", PassWord = " & bindValue(prm, dt.Rows(i).Item("PassWord"))
@@ -467,9 +467,9 @@ Partial Public Class Main
                                 ' is written.
                                 sql = sql & " WHERE SectionID = " & importSectionID.ToString
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -499,9 +499,9 @@ Partial Public Class Main
                                     iSectionID = dr3(0).Item("StaffID")
                                     sql = "UPDATE mst_Staff SET InChildID = " & bindValue(prm, dt.Rows(i).Item("StaffID")) & " WHERE StaffID = " & bindValue(prm, dt.Rows(i).Item("masterID"))
                                     Select Case DBType
-                                        Case 0
+                                        Case DBTypes.SQLite
                                             cm = New SQLite.SQLiteCommand(sql, cn)
-                                        Case 1
+                                        Case DBTypes.Access
                                             cm = New OleDb.OleDbCommand(sql, cn)
                                         Case Else
                                             cm = New SqlClient.SqlCommand(sql, cn)
@@ -530,10 +530,10 @@ Partial Public Class Main
                                 iStaffID = iStaffID + 1
 
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         sql = "INSERT INTO mst_Staff (SectionID, StaffID, InChildID) VALUES (" & _
                                             importSectionID.ToString & "," & iStaffID.ToString & "," & bindValue(prm, dt.Rows(i).Item("StaffID")) & ") "
-                                    Case 1
+                                    Case DBTypes.Access
                                         sql = "INSERT INTO mst_Staff (SectionID, InChildID) VALUES (" & _
                                                 importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("StaffID")) & ") "
                                     Case Else
@@ -541,11 +541,11 @@ Partial Public Class Main
                                                 importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("StaffID")) & ") SELECT @StaffID=SCOPE_IDENTITY();"
                                 End Select
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
                                         addBoundValues(cm, prm)
                                         cm.ExecuteNonQuery()
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                         addBoundValues(cm, prm)
                                         cm.ExecuteNonQuery()
@@ -589,9 +589,9 @@ Partial Public Class Main
                                 sql = "INSERT INTO data_StaffSection2 (SectionID,StaffID,InDate)"
                                 sql = sql & " VALUES (" & importSectionID.ToString & "," & iStaffID.ToString & "," & Now().ToOADate & ");"
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -614,7 +614,7 @@ Partial Public Class Main
                             sql = sql & ", StaffName = " & bindValue(prm, dt.Rows(i).Item("StaffName"))
                             sql = sql & ", StaffNameKana = " & bindValue(prm, dt.Rows(i).Item("StaffNameKana"))
                             sql = sql & ", LoginID = " & bindValue(prm, dt.Rows(i).Item("LoginID"))
-                            If DBType = 1 Then
+                            If DBType = DBTypes.Access Then
                                 sql = sql & ", dbname_PassWord = " & bindValue(prm, dt.Rows(i).Item("PassWord"))
                             Else
                                 sql = sql & ", PassWord = " & bindValue(prm, dt.Rows(i).Item("PassWord"))
@@ -656,7 +656,7 @@ Partial Public Class Main
                             sql = sql & ", sex = " & bindValue(prm, dt.Rows(i).Item("sex"))
                             sql = sql & ", eto = " & bindValue(prm, dt.Rows(i).Item("eto"))
                             sql = sql & ", Email = " & bindValue(prm, dt.Rows(i).Item("Email"))
-                            If DBType = 1 Then
+                            If DBType = DBTypes.Access Then
                                 sql = sql & ", dbname_memo = " & bindValue(prm, dt.Rows(i).Item("memo"))
                             Else
                                 sql = sql & ", memo = " & bindValue(prm, dt.Rows(i).Item("memo"))
@@ -677,9 +677,9 @@ Partial Public Class Main
                             sql = sql & " WHERE StaffID = " & iSectionID.ToString
 
                             Select Case DBType
-                                Case 0
+                                Case DBTypes.SQLite
                                     cm = New SQLite.SQLiteCommand(sql, cn)
-                                Case 1
+                                Case DBTypes.Access
                                     cm = New OleDb.OleDbCommand(sql, cn)
                                 Case Else
                                     cm = New SqlClient.SqlCommand(sql, cn)
@@ -703,9 +703,9 @@ Partial Public Class Main
                                         iSectionID = dr3(0).Item("ClassifyID")
                                         sql = "UPDATE mst_Classify SET InChildID = " & bindValue(prm, dt.Rows(i).Item("ClassifyID")) & " WHERE ClassifyID = " & bindValue(prm, dt.Rows(i).Item("masterID"))
                                         Select Case DBType
-                                            Case 0
+                                            Case DBTypes.SQLite
                                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                                            Case 1
+                                            Case DBTypes.Access
                                                 cm = New OleDb.OleDbCommand(sql, cn)
                                             Case Else
                                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -727,10 +727,10 @@ Partial Public Class Main
                                     iClassifyID = iClassifyID + 1
 
                                     Select Case DBType
-                                        Case 0
+                                        Case DBTypes.SQLite
                                             sql = "INSERT INTO mst_Classify (SectionID, ClassifyID, InChildID) VALUES (" & _
                                                 importSectionID.ToString & "," & iClassifyID.ToString & "," & bindValue(prm, dt.Rows(i).Item("ClassifyID")) & ") "
-                                        Case 1
+                                        Case DBTypes.Access
                                             sql = "INSERT INTO mst_Classify (SectionID, InChildID) VALUES (" & _
                                                     importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("ClassifyID")) & ");"
                                         Case Else
@@ -738,11 +738,11 @@ Partial Public Class Main
                                                     importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("ClassifyID")) & ") SELECT @ClassifyID=SCOPE_IDENTITY();"
                                     End Select
                                     Select Case DBType
-                                        Case 0
+                                        Case DBTypes.SQLite
                                             cm = New SQLite.SQLiteCommand(sql, cn)
                                             addBoundValues(cm, prm)
                                             cm.ExecuteNonQuery()
-                                        Case 1
+                                        Case DBTypes.Access
                                             cm = New OleDb.OleDbCommand(sql, cn)
                                             addBoundValues(cm, prm)
                                             cm.ExecuteNonQuery()
@@ -780,9 +780,9 @@ Partial Public Class Main
                                 sql = sql & ", sortOrder = " & bindValue(prm, dt.Rows(i).Item("sortOrder"))
                                 sql = sql & " WHERE ClassifyID = " & iSectionID.ToString
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -804,9 +804,9 @@ Partial Public Class Main
                                         iSectionID = dr3(0).Item("WorkPatID")
                                         sql = "UPDATE mst_WorkPat SET InChildID = " & bindValue(prm, dt.Rows(i).Item("WorkPatID")) & " WHERE WorkPatID = " & bindValue(prm, dt.Rows(i).Item("masterID"))
                                         Select Case DBType
-                                            Case 0
+                                            Case DBTypes.SQLite
                                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                                            Case 1
+                                            Case DBTypes.Access
                                                 cm = New OleDb.OleDbCommand(sql, cn)
                                             Case Else
                                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -826,10 +826,10 @@ Partial Public Class Main
                                     iWorkPatID = iWorkPatID + 1
 
                                     Select Case DBType
-                                        Case 0
+                                        Case DBTypes.SQLite
                                             sql = "INSERT INTO mst_WorkPat (SectionID, WorkPatID, InChildID) VALUES (" & _
                                                 importSectionID.ToString & "," & iWorkPatID.ToString & "," & bindValue(prm, dt.Rows(i).Item("WorkPatID")) & ") "
-                                        Case 1
+                                        Case DBTypes.Access
                                             sql = "INSERT INTO mst_WorkPat (SectionID, InChildID) VALUES (" & _
                                                     importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("WorkPatID")) & ");"
                                         Case Else
@@ -837,11 +837,11 @@ Partial Public Class Main
                                                     importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("WorkPatID")) & ") SELECT @WorkPatID=SCOPE_IDENTITY();"
                                     End Select
                                     Select Case DBType
-                                        Case 0
+                                        Case DBTypes.SQLite
                                             cm = New SQLite.SQLiteCommand(sql, cn)
                                             addBoundValues(cm, prm)
                                             cm.ExecuteNonQuery()
-                                        Case 1
+                                        Case DBTypes.Access
                                             cm = New OleDb.OleDbCommand(sql, cn)
                                             addBoundValues(cm, prm)
                                             cm.ExecuteNonQuery()
@@ -881,9 +881,9 @@ Partial Public Class Main
                                 sql = sql & ", sortOrder = " & bindValue(prm, dt.Rows(i).Item("sortOrder"))
                                 sql = sql & " WHERE WorkPatID = " & iSectionID.ToString
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -897,9 +897,9 @@ Partial Public Class Main
                                 sql = "INSERT INTO data_SectionDate (SectionID, CloseDay, SaralyDay) VALUES (" & _
                                     importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("CloseDay")) & "," & bindValue(prm, dt.Rows(i).Item("SaralyDay")) & ");"
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -940,9 +940,9 @@ Partial Public Class Main
                                 sql = sql & "," & bindValue(prm, dt.Rows(i).Item("SaturdayUpValue"))
                                 sql = sql & ");"
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -956,9 +956,9 @@ Partial Public Class Main
                                 sql = "INSERT INTO data_AutoBalance (SectionID, judgeMinute, balanceMinute) VALUES(" & _
                                     importSectionID.ToString & "," & bindValue(prm, dt.Rows(i).Item("judgeMinute")) & "," & bindValue(prm, dt.Rows(i).Item("balanceMinute")) & ");"
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -976,9 +976,9 @@ Partial Public Class Main
                                 sql = sql & dr3(0).Item("StaffID")
                                 sql = sql & "," & bindValue(prm, dt.Rows(i).Item("appDate")) & "," & bindValue(prm, dt.Rows(i).Item("salary")) & ");"
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -1011,7 +1011,7 @@ Partial Public Class Main
                                             ' For OleDb, appDate is converted to Double before
                                             ' binding, so the WHERE compares a number rather than
                                             ' the text from the file.
-                                            If DBType = 1 Then
+                                            If DBType = DBTypes.Access Then
                                                 sql = sql & " AND appDate = " & bindValue(prm, CDbl(dt.Rows(i).Item("appDate"))) & ";"
                                             Else
                                                 sql = sql & " AND appDate = " & bindValue(prm, dt.Rows(i).Item("appDate")) & ";"
@@ -1029,9 +1029,9 @@ Partial Public Class Main
                                         End If
 
                                         Select Case DBType
-                                            Case 0
+                                            Case DBTypes.SQLite
                                                 cm = New SQLite.SQLiteCommand(sql, cn)
-                                            Case 1
+                                            Case DBTypes.Access
                                                 cm = New OleDb.OleDbCommand(sql, cn)
                                             Case Else
                                                 cm = New SqlClient.SqlCommand(sql, cn)
@@ -1058,9 +1058,9 @@ Partial Public Class Main
                                 ' them.
                                 If sql <> "" Then
                                     Select Case DBType
-                                        Case 0
+                                        Case DBTypes.SQLite
                                             cm = New SQLite.SQLiteCommand(sql, cn)
-                                        Case 1
+                                        Case DBTypes.Access
                                             cm = New OleDb.OleDbCommand(sql, cn)
                                         Case Else
                                             cm = New SqlClient.SqlCommand(sql, cn)
@@ -1099,7 +1099,7 @@ Partial Public Class Main
                                     sql = sql & " WHERE StaffID = " & iStaffID.ToString
                                     ' As with appDate, OleDb compares the closing date as a
                                     ' Double.
-                                    If DBType = 1 Then
+                                    If DBType = DBTypes.Access Then
                                         sql = sql & " AND SaralyCloseDate = " & bindValue(prm, CDbl(dt.Rows(i).Item("SaralyCloseDate"))) & ";"
                                     Else
                                         sql = sql & " AND SaralyCloseDate = " & bindValue(prm, dt.Rows(i).Item("SaralyCloseDate")) & ";"
@@ -1146,9 +1146,9 @@ Partial Public Class Main
                                     dsReciptSaraly.Tables(0).Rows.Add(dr)
                                 End If
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -1182,9 +1182,9 @@ Partial Public Class Main
                                 sql = sql & ");"
 
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -1215,9 +1215,9 @@ Partial Public Class Main
                                 sql = sql & ");"
 
                                 Select Case DBType
-                                    Case 0
+                                    Case DBTypes.SQLite
                                         cm = New SQLite.SQLiteCommand(sql, cn)
-                                    Case 1
+                                    Case DBTypes.Access
                                         cm = New OleDb.OleDbCommand(sql, cn)
                                     Case Else
                                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -1246,7 +1246,7 @@ Partial Public Class Main
                 sql = sql & ",1"
                 ' The default appDate is 0 as an OLE Automation date, except for DBType 2, which
                 ' gets the text date shown.
-                If DBType = 2 Then
+                If DBType = DBTypes.SQLServer Then
                     sql = sql & ",'1900/01/01'"
                 Else
                     sql = sql & ",0"
@@ -1258,9 +1258,9 @@ Partial Public Class Main
                 ' twice adds nothing the second time.
                 sql = sql & "  AND SalaryItemID NOT IN (SELECT SalaryItemID FROM data_SalaryForItem WHERE StaffID = " & iStaffID.ToString & ")"
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         cm = New SQLite.SQLiteCommand(sql, cn)
-                    Case 1
+                    Case DBTypes.Access
                         cm = New OleDb.OleDbCommand(sql, cn)
                     Case Else
                         cm = New SqlClient.SqlCommand(sql, cn)
@@ -1276,9 +1276,9 @@ Partial Public Class Main
                 If IsDBNull(dsHoliDay.Tables(0).Rows(i).Item("あり")) Then
                     sql = "DELETE FROM data_Holyday WHERE holyday = " & bindValue(prm, dsHoliDay.Tables(0).Rows(i).Item("holyday")) & " AND SectionID = " & importSectionID.ToString
                     Select Case DBType
-                        Case 0
+                        Case DBTypes.SQLite
                             cm = New SQLite.SQLiteCommand(sql, cn)
-                        Case 1
+                        Case DBTypes.Access
                             cm = New OleDb.OleDbCommand(sql, cn)
                         Case Else
                             cm = New SqlClient.SqlCommand(sql, cn)
@@ -1290,7 +1290,7 @@ Partial Public Class Main
 
             ' Commit comes before closing the connection. Closing first would end the transaction
             ' without saving it.
-            If DBType = 0 Then
+            If DBType = DBTypes.SQLite Then
                 tr.Commit()
             End If
             cn.Close()
@@ -1302,7 +1302,7 @@ Partial Public Class Main
             ' On any error the progress window and connection are closed. On SQLite every change
             ' of this run is rolled back.
             getChildDataFromChild = False
-            If DBType = 0 Then
+            If DBType = DBTypes.SQLite Then
                 tr.Rollback()
             End If
             f.Close()
@@ -1314,9 +1314,9 @@ Partial Public Class Main
     Private Sub addBoundValues(ByVal cm As Object, ByVal prm As System.Collections.Generic.List(Of Object))
         For n As Integer = 0 To prm.Count - 1
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cm.Parameters.Add(New SQLite.SQLiteParameter("@p" & n.ToString, prm(n)))
-                Case 1
+                Case DBTypes.Access
                     cm.Parameters.Add(New OleDb.OleDbParameter("@p" & n.ToString, prm(n)))
                 Case Else
                     cm.Parameters.Add(New SqlClient.SqlParameter("@p" & n.ToString, prm(n)))

@@ -51,7 +51,7 @@ Partial Public Class Main
         ' Automation date number. chkPat reads it back with CDate or FromOADate on the same split,
         ' so both places must change together.
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 sql = sql & "," & "'" & Now.ToString & "'"
             Case Else
                 sql = sql & "," & Now.ToOADate.ToString
@@ -63,7 +63,7 @@ Partial Public Class Main
                 ' Before the changeover hour the shift is booked to the previous day: with
                 ' intChangeDate 5, a clock-out at 02:30 gets yesterday's recordDate. With
                 ' intChangeDate 0 no hour qualifies, so recordDate is always today.
-                Case 2
+                Case DBTypes.SQLServer
                     sql = sql & "," & "'" & Now.AddDays(-1.0#).ToShortDateString & "'"
                 Case Else
                     ' Going through ToShortDateString drops the time, so the stored number is
@@ -72,7 +72,7 @@ Partial Public Class Main
             End Select
         Else '通常勤務
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     sql = sql & "," & "'" & Now.ToShortDateString & "'"
                 Case Else
                     sql = sql & "," & CDate(Now.ToShortDateString).ToOADate.ToString
@@ -160,7 +160,7 @@ Partial Public Class Main
             If rs.read Then
                 If CInt(rs.item("recordType")) = nowPat Then
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             tstr = CDate(rs.Item("recordTime")).ToString("MM月dd日HH時mm分")
                         Case Else
                             tstr = Date.FromOADate(rs.Item("recordTime")).ToString("MM月dd日HH時mm分")

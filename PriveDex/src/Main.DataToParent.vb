@@ -15,9 +15,9 @@ Partial Public Class Main
         Dim dbCon
         Dim strTableNames() As String
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dbCon = New System.Data.SQLite.SQLiteConnection()
-            Case 1
+            Case DBTypes.Access
                 dbCon = New System.Data.OleDb.OleDbConnection()
             Case Else
                 dbCon = New System.Data.SqlClient.SqlConnection()
@@ -71,7 +71,7 @@ Partial Public Class Main
                 Dim cnt As Integer = 0
                 Dim flg As Boolean = False
 
-                If DBType = 1 Then
+                If DBType = DBTypes.Access Then
                     ' This late-bound call only works on an OleDbConnection, so it is reached only
                     ' when DBType is 1.
                     Dim strTN As DataTable = dbCon.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
@@ -111,7 +111,7 @@ Partial Public Class Main
                     Next
                 Else
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             sql = " SELECT NAME "
                             sql = sql & " FROM sysobjects "
                             ' sysobjects lists more than tables. The name filter below decides
@@ -124,9 +124,9 @@ Partial Public Class Main
                     End Select
                     Dim drSql
                     Select Case DBType
-                        Case 0
+                        Case DBTypes.SQLite
                             drSql = (New System.Data.SQLite.SQLiteCommand(sql, dbCon)).ExecuteReader
-                        Case 1
+                        Case DBTypes.Access
                             drSql = (New System.Data.OleDb.OleDbCommand(sql, dbCon)).ExecuteReader
                         Case Else
                             drSql = (New System.Data.SqlClient.SqlCommand(sql, dbCon)).ExecuteReader
@@ -217,7 +217,7 @@ Partial Public Class Main
                             sql = sql & " WHERE (forBaseFlg = 1 "
                             sql = sql & " OR "
                             Select Case DBType
-                                Case 2
+                                Case DBTypes.SQLServer
                                     sql = sql & " appDate >= '" & d.ToShortDateString & "'"
                                 Case Else
                                     ' Outside SQL Server the date is compared as an OLE Automation
@@ -236,7 +236,7 @@ Partial Public Class Main
 
                         Case "data_RecordTime"   'sectionIDを直接持っていないので条件が違ってくる
                             Select Case DBType
-                                Case 2
+                                Case DBTypes.SQLServer
                                     sql = sql & " WHERE recordDate >= '" & d.ToShortDateString & "'"
                                 Case Else
                                     sql = sql & " WHERE recordDate >=" & d.ToOADate.ToString
@@ -245,7 +245,7 @@ Partial Public Class Main
 
                         Case "data_Schedule"     'sectionIDを直接持っていないので条件が違ってくる
                             Select Case DBType
-                                Case 2
+                                Case DBTypes.SQLServer
                                     sql = sql & " WHERE entryDate >= '" & d.ToShortDateString & "'"
                                 Case Else
                                     sql = sql & " WHERE entryDate >=" & d.ToOADate.ToString
@@ -254,7 +254,7 @@ Partial Public Class Main
 
                         Case "data_ReciptSaraly"     'sectionIDを直接持っていないので条件が違ってくる
                             Select Case DBType
-                                Case 2
+                                Case DBTypes.SQLServer
                                     sql = sql & " WHERE SaralyCloseDate >= '" & d.ToShortDateString & "'"
                                 Case Else
                                     sql = sql & " WHERE SaralyCloseDate >=" & d.ToOADate.ToString
@@ -278,9 +278,9 @@ Partial Public Class Main
 
                     Dim da
                     Select Case DBType
-                        Case 0
+                        Case DBTypes.SQLite
                             da = (New System.Data.SQLite.SQLiteDataAdapter(sql, pbl_strConnectionString))
-                        Case 1
+                        Case DBTypes.Access
                             da = (New System.Data.OleDb.OleDbDataAdapter(sql, pbl_strConnectionString))
                         Case Else
                             da = (New System.Data.SqlClient.SqlDataAdapter(sql, pbl_strConnectionString))

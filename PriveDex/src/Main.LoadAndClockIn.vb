@@ -47,9 +47,9 @@ Partial Public Class Main
         ' 0 is SQLite, 1 is OleDb, anything else is SQL Server. The Object variables let the same
         ' late-bound calls serve all three.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 clsKeitai = New SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 clsKeitai = New System.Data.OleDb.OleDbConnection
             Case Else
                 clsKeitai = New SqlClient.SqlConnection
@@ -58,9 +58,9 @@ Partial Public Class Main
         clsKeitai.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdKeitai = New SQLiteCommand(strSql, CType(clsKeitai, SQLiteConnection))
-            Case 1
+            Case DBTypes.Access
                 cmdKeitai = New System.Data.OleDb.OleDbCommand(strSql, CType(clsKeitai, OleDb.OleDbConnection))
             Case Else
                 cmdKeitai = New SqlClient.SqlCommand(strSql, CType(clsKeitai, SqlClient.SqlConnection))
@@ -288,7 +288,7 @@ Partial Public Class Main
     Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnd.Click
 
         '終了時にサーバー名が一致した場合"bssift"のバックアップをDATA SET UPで指定したバックアップフォルダにするよう保存処理
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             '任意でBS shift用サーバーを選べるグレードの場合
             If System.Environment.MachineName = ServerName Then
 
@@ -606,9 +606,9 @@ Partial Public Class Main
             strSQLKeitai.Append(");")
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     clsKeitai = New SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     clsKeitai = New System.Data.OleDb.OleDbConnection
                 Case Else
                     clsKeitai = New SqlClient.SqlConnection
@@ -617,9 +617,9 @@ Partial Public Class Main
             clsKeitai.Open()
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cmdKeitai = New SQLiteCommand(strSQLKeitai.ToString, CType(clsKeitai, SQLiteConnection))
-                Case 1
+                Case DBTypes.Access
                     cmdKeitai = New System.Data.OleDb.OleDbCommand(strSQLKeitai.ToString, CType(clsKeitai, OleDb.OleDbConnection))
                 Case Else
                     cmdKeitai = New SqlClient.SqlCommand(strSQLKeitai.ToString, CType(clsKeitai, SqlClient.SqlConnection))

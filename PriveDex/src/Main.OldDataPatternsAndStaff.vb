@@ -228,7 +228,7 @@ Partial Public Class Main
                     ' must change together.
                     strCmd = "INSERT INTO mst_Staff (SectionID,sortOrder,StaffName,StaffID"
                     ' Only the memo column's name depends on DBType. The value is the same.
-                    If DBType = 1 Then
+                    If DBType = DBTypes.Access Then
                         strCmd = strCmd + ",dbname_memo"
                     Else
                         strCmd = strCmd + ",memo"

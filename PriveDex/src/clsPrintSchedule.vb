@@ -180,7 +180,7 @@ Public Class clsPrintSchedule
             ' With DBType 2 the date columns convert straight to Date. Otherwise they hold OLE
             ' Automation date numbers.
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     RDate = CDate(dtsPrint.Tables(0).Rows(PrintI).Item("entryDate"))
                 Case Else
                     RDate = Date.FromOADate(dtsPrint.Tables(0).Rows(PrintI).Item("entryDate"))
@@ -342,7 +342,7 @@ Public Class clsPrintSchedule
         ' Times print in 24-hour form joined by ～, e.g. 09:00～17:30.
         Dim showstring As String
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 showstring = CDate(dtsPrint.Tables(0).Rows(PrintI).Item("startTime")).ToString("HH:mm") & "～"
                 showstring = showstring & CDate(dtsPrint.Tables(0).Rows(PrintI).Item("endTime")).ToString("HH:mm")
             Case Else

@@ -205,7 +205,7 @@ Public Class clsPrintScheduleByStaff
             ' With DBType 2 the date columns convert straight to Date. Otherwise they hold OLE
             ' Automation date numbers.
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     RDate = CDate(dtsPrint.Tables(0).Rows(PrintI).Item("entryDate"))
                 Case Else
                     RDate = Date.FromOADate(dtsPrint.Tables(0).Rows(PrintI).Item("entryDate"))
@@ -331,7 +331,7 @@ Public Class clsPrintScheduleByStaff
         ' Times print in 24-hour form joined by ～, e.g. 09:00～17:30.
         Dim showstring As String
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 showstring = CDate(dtsPrint.Tables(0).Rows(PrintI).Item("startTime")).ToString("HH:mm") & "～"
                 showstring = showstring & CDate(dtsPrint.Tables(0).Rows(PrintI).Item("endTime")).ToString("HH:mm")
             Case Else

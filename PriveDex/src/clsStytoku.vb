@@ -40,7 +40,7 @@ Public Class clsStytoku
                 If ren > 0 Then
                     sqlCmd = sqlCmd & " OR "
                 End If
-                If DBType = 1 Then
+                If DBType = DBTypes.Access Then
                     sqlCmd = sqlCmd & "( ItemName = ?)"
                 Else
                     sqlCmd = sqlCmd & "( ItemName = @p" & ren & ")"

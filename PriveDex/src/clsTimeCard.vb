@@ -108,7 +108,7 @@ Public Class clsTimeCard
         strQuery = strQuery & " AND flgDelete = 0"
         '削除レコード非表示対応
 
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             strQuery = strQuery _
                     & " AND recordDate >= '" & (indicateData.AddDays(-1).AddHours(midNightHour)).ToShortDateString & "'" _
                     & " AND recordDate < '" & (lastDay.AddDays(2).AddHours(midNightHour)).ToShortDateString & "'"
@@ -120,9 +120,9 @@ Public Class clsTimeCard
         ' cnts is declared without a type, so Fill is bound at run time. DBType 0 uses SQLite, 1
         ' uses OleDb, and any other value uses SqlClient.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -140,7 +140,7 @@ Public Class clsTimeCard
         ' indicateData.
         While tmpDate <= lastDay
 
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strQuery = "recordDate >= '" & (tmpDate.AddHours(midNightHour)).ToShortDateString & "'" _
                         & " AND recordDate < '" & (tmpDate.AddDays(1).AddHours(midNightHour)).ToShortDateString & "'"
             Else
@@ -181,7 +181,7 @@ Public Class clsTimeCard
                 If fpType = prevType Then
                     If fpType = 1 Then
                         If j = 0 Then
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 strQuery = "recordDate >= '" & (tmpDate.AddDays(-1).AddHours(midNightHour)).ToShortDateString & "'" _
                                         & " AND recordDate < '" & (tmpDate.AddHours(midNightHour)).ToShortDateString & "'"
                             Else
@@ -196,12 +196,12 @@ Public Class clsTimeCard
                             If tmpPeakDaterow.Length > 0 AndAlso CInt(tmpPeakDaterow(0).Item("recordType")) = 0 Then
                                 Dim mae1 As DateTime
                                 Dim mae2 As DateTime
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     mae1 = tmpDaterow(j).Item("recordTime")
                                 Else
                                     mae1 = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
                                 End If
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     mae2 = tmpPeakDaterow(0).Item("recordTime")
                                 Else
                                     mae2 = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("recordTime")))
@@ -258,7 +258,7 @@ Public Class clsTimeCard
                 ' A trailing clock-in borrows the first punch of the next working day when that
                 ' punch is a clock-out.
                 If fpType = 0 And j = tmpDaterow.Length - 1 Then
-                    If DBType = 2 Then
+                    If DBType = DBTypes.SQLServer Then
                         strQuery = "recordDate >= '" & (tmpDate.AddDays(1).AddHours(midNightHour)).ToShortDateString & "'" _
                                 & " AND recordDate < '" & (tmpDate.AddDays(2).AddHours(midNightHour)).ToShortDateString & "'"
                     Else
@@ -271,12 +271,12 @@ Public Class clsTimeCard
                         Dim mae1 As DateTime
                         Dim mae2 As DateTime
 
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             mae1 = tmpDaterow(j).Item("recordTime")
                         Else
                             mae1 = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
                         End If
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             mae2 = tmpPeakDaterow(0).Item("recordTime")
                         Else
                             mae2 = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("recordTime")))
@@ -302,7 +302,7 @@ Public Class clsTimeCard
 
                     ' DBType 2 reads recordTime directly as a date. Other types hold OLE
                     ' Automation date numbers, which FromOADate turns back into dates.
-                    If DBType = 2 Then
+                    If DBType = DBTypes.SQLServer Then
                         newTime = tmpDaterow(j).Item("recordTime")
                     Else
                         newTime = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
@@ -484,7 +484,7 @@ Public Class clsTimeCard
         strQuery = strQuery & " AND flgDelete = 0"
         '削除レコード非表示対応
 
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             ' Punches are fetched from one day before the period to two days after it, shifted by
             ' midNightHour. This lets the first day look back, and the last day look ahead, across
             ' the working-day boundary.
@@ -498,9 +498,9 @@ Public Class clsTimeCard
         End If
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -516,9 +516,9 @@ Public Class clsTimeCard
         strQuery = strQuery & " ORDER BY judgeMinute DESC"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -536,7 +536,7 @@ Public Class clsTimeCard
 
         ' Schedules are fetched by calendar date, from indicateData up to but not including the
         ' day after lastDay.
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             strQuery = strQuery _
                 & " AND entryDate >= '" & indicateData.ToShortDateString & "'" _
                 & " AND entryDate < '" & (lastDay.AddDays(1)).ToShortDateString & "'"
@@ -547,9 +547,9 @@ Public Class clsTimeCard
         End If
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -564,9 +564,9 @@ Public Class clsTimeCard
                 & " AND holyday < '" & (lastDay.AddDays(1)).ToShortDateString & "'" _
                 & " AND SectionID = " & selectedSectionID.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -582,9 +582,9 @@ Public Class clsTimeCard
         strQuery = strQuery & " ORDER BY appDate DESC;"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -602,7 +602,7 @@ Public Class clsTimeCard
             Dim toDayType As Integer = 0
             Dim tmpDrSalary() As DataRow
 
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 ' Salary rows come newest first, so the first row with an appDate on or before the
                 ' day is the rate in force.
                 tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate <= '" & tmpDate.ToString & "'", "appDate DESC")
@@ -616,7 +616,7 @@ Public Class clsTimeCard
                 ' When no row is dated on or before the day, the earliest future row is used
                 ' instead. With no rows at all, cuurentSalaly keeps the previous day's value,
                 ' which starts at 0.
-                If DBType = 2 Then
+                If DBType = DBTypes.SQLServer Then
                     tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate > '" & tmpDate.ToString & "'", "appDate")
                 Else
                     tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate > " & tmpDate.ToOADate.ToString, "appDate")
@@ -693,7 +693,7 @@ Public Class clsTimeCard
 
             ' The working day tmpDate runs from tmpDate at midNightHour:00 to the next day at the
             ' same hour. With midNightHour 5, a punch at 03:00 belongs to the day before.
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strQuery = "recordDate >= '" & (tmpDate.AddHours(midNightHour)).ToShortDateString & "'" _
                         & " AND recordDate < '" & (tmpDate.AddDays(1).AddHours(midNightHour)).ToShortDateString & "'"
             Else
@@ -721,7 +721,7 @@ Public Class clsTimeCard
                 If fpType = idx1 Then
                     If fpType = 1 Then
                         If j = 0 Then
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 strQuery = "recordDate >= '" & (tmpDate.AddDays(-1).AddHours(midNightHour)).ToShortDateString & "'" _
                                         & " AND recordDate < '" & (tmpDate.AddHours(midNightHour)).ToShortDateString & "'"
                             Else
@@ -732,12 +732,12 @@ Public Class clsTimeCard
                             If tmpPeakDaterow.Length > 0 AndAlso CInt(tmpPeakDaterow(0).Item("recordType")) = 0 Then
                                 Dim mae1 As DateTime
                                 Dim mae2 As DateTime
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     mae1 = tmpDaterow(j).Item("recordTime")
                                 Else
                                     mae1 = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
                                 End If
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     mae2 = tmpPeakDaterow(0).Item("recordTime")
                                 Else
                                     mae2 = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("recordTime")))
@@ -776,7 +776,7 @@ Public Class clsTimeCard
                 ' marumedTime is cleared, fpType stays 0, and the clock-in is dropped without an
                 ' error code.
                 If fpType = 0 And j = tmpDaterow.Length - 1 Then
-                    If DBType = 2 Then
+                    If DBType = DBTypes.SQLServer Then
                         strQuery = "recordDate >= '" & (tmpDate.AddDays(1).AddHours(midNightHour)).ToShortDateString & "'" _
                                 & " AND recordDate < '" & (tmpDate.AddDays(2).AddHours(midNightHour)).ToShortDateString & "'"
                     Else
@@ -789,12 +789,12 @@ Public Class clsTimeCard
                         Dim mae1 As DateTime
                         Dim mae2 As DateTime
 
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             mae1 = tmpDaterow(j).Item("recordTime")
                         Else
                             mae1 = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
                         End If
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             mae2 = tmpPeakDaterow(0).Item("recordTime")
                         Else
                             mae2 = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("recordTime")))
@@ -820,7 +820,7 @@ Public Class clsTimeCard
                 If doRoudKyuk = False Then 'Ver2008.2.29Change "fpFlg" to "doRoudKyuk" 
                     Dim newTime As DateTime
 
-                    If DBType = 2 Then
+                    If DBType = DBTypes.SQLServer Then
                         newTime = tmpDaterow(j).Item("recordTime")
                     Else
                         newTime = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
@@ -865,7 +865,7 @@ Public Class clsTimeCard
 
                             'スケジュール基準によるカットイン･カットアウト
                             If doCutSttBySched And fpFlg Then
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     strQuery = "entryDate = '" & tmpDate.ToShortDateString & "'"
                                 Else
                                     strQuery = "entryDate = " & tmpDate.ToOADate.ToString
@@ -877,7 +877,7 @@ Public Class clsTimeCard
                                 tmpPeakDaterow = tmpDts2.Tables(0).Select(strQuery, "startTime")
                                 If tmpPeakDaterow.Length > 0 Then
 
-                                    If DBType = 2 Then
+                                    If DBType = DBTypes.SQLServer Then
                                         TmpPblData = CDate(tmpPeakDaterow(0).Item("startTime")).ToString("yyyy/MM/dd HH:mm:00")
                                     Else
                                         TmpPblData = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("startTime"))).ToString("yyyy/MM/dd HH:mm:00")
@@ -891,7 +891,7 @@ Public Class clsTimeCard
 
 
                             If doCutEndBySched And j = tmpDaterow.Length - 1 Then
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     strQuery = "entryDate = '" & tmpDate.ToShortDateString & "'"
                                 Else
                                     strQuery = "entryDate = " & tmpDate.ToOADate.ToString
@@ -902,7 +902,7 @@ Public Class clsTimeCard
                                 tmpPeakDaterow = tmpDts2.Tables(0).Select(strQuery, "startTime DESC")
                                 If tmpPeakDaterow.Length > 0 Then
 
-                                    If DBType = 2 Then
+                                    If DBType = DBTypes.SQLServer Then
                                         TmpPblData = CDate(tmpPeakDaterow(0).Item("endTime")).ToString("yyyy/MM/dd HH:mm:00")
                                     Else
                                         TmpPblData = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("endTime"))).ToString("yyyy/MM/dd HH:mm:00")
@@ -1543,7 +1543,7 @@ Public Class clsTimeCard
         strQuery = "SELECT startTime, endTime, entryDate FROM data_Schedule" _
                 & " WHERE StaffID = " & selectedStaffID.ToString
 
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             strQuery = strQuery _
                 & " AND entryDate >= '" & indicateData.ToShortDateString & "'" _
                 & " AND entryDate < '" & (lastDay.AddDays(1)).ToShortDateString & "'"
@@ -1554,9 +1554,9 @@ Public Class clsTimeCard
         End If
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -1572,9 +1572,9 @@ Public Class clsTimeCard
         strQuery = strQuery & " ORDER BY judgeMinute DESC"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -1591,9 +1591,9 @@ Public Class clsTimeCard
                 & " AND SectionID = " & selectedSectionID.ToString & ";"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -1609,9 +1609,9 @@ Public Class clsTimeCard
         strQuery = strQuery & " ORDER BY appDate DESC;"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnts = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnts = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnts = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -1627,7 +1627,7 @@ Public Class clsTimeCard
         While tmpDate <= lastDay
             Dim toDayType As Integer = 0
             Dim tmpDrSalary() As DataRow
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate <= '" & tmpDate.ToString & "'", "appDate DESC")
             Else
                 tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate <= " & tmpDate.ToOADate.ToString, "appDate DESC")
@@ -1636,7 +1636,7 @@ Public Class clsTimeCard
             If tmpDrSalary.Length > 0 Then
                 cuurentSalaly = tmpDrSalary(0).Item("salary")
             Else
-                If DBType = 2 Then
+                If DBType = DBTypes.SQLServer Then
                     tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate > '" & tmpDate.ToString & "'", "appDate")
                 Else
                     tmpDrSalary = tmpDtsSalary.Tables(0).Select("appDate > " & tmpDate.ToOADate.ToString, "appDate")
@@ -1696,7 +1696,7 @@ Public Class clsTimeCard
 
             ' Entries are picked by calendar entryDate, not by the midNightHour window used for
             ' punches.
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strQuery = "entryDate >= '" & tmpDate.ToShortDateString & "'" _
                         & " AND entryDate < '" & (tmpDate.AddDays(1)).ToShortDateString & "'"
             Else
@@ -1712,7 +1712,7 @@ Public Class clsTimeCard
 
             For j = 0 To tmpDaterow.Length - 1
 
-                If DBType = 2 Then
+                If DBType = DBTypes.SQLServer Then
                     SvData = tmpDaterow(j).Item("startTime")
                     TmpPblData = tmpDaterow(j).Item("endTime")
                 Else
@@ -2188,7 +2188,7 @@ Public Class clsTimeCard
                  & " AND data_RecordTime.flgDelete = 0"
         '削除レコード非表示対応
 
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             strQuery = strQuery _
                     & " AND data_RecordTime.recordDate >= '" & (indicateData.AddDays(-1).AddHours(midNightHour)).ToShortDateString & "'" _
                     & " AND data_RecordTime.recordDate < '" & (indicateData.AddDays(2).AddHours(midNightHour)).ToShortDateString & "'"
@@ -2198,9 +2198,9 @@ Public Class clsTimeCard
                     & " AND data_RecordTime.recordDate < " & (indicateData.AddDays(2).AddHours(midNightHour)).ToOADate.ToString
         End If
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnns = New System.Data.SQLite.SQLiteDataAdapter(strQuery, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 cnns = New System.Data.OleDb.OleDbDataAdapter(strQuery, pbl_strConnectionString)
             Case Else
                 cnns = New SqlClient.SqlDataAdapter(strQuery, pbl_strConnectionString)
@@ -2226,9 +2226,9 @@ Public Class clsTimeCard
                 & " AND notIndicate = 0"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnns2 = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 cnns2 = New System.Data.OleDb.OleDbConnection
             Case Else
                 cnns2 = New SqlClient.SqlConnection
@@ -2238,9 +2238,9 @@ Public Class clsTimeCard
         cnns2.ConnectionString = pbl_strConnectionString
         cnns2.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cnns3 = New System.Data.SQLite.SQLiteCommand(strQuery, cnns2)
-            Case 1
+            Case DBTypes.Access
                 cnns3 = New System.Data.OleDb.OleDbCommand(strQuery, cnns2)
             Case Else
                 cnns3 = New SqlClient.SqlCommand(strQuery, cnns2)
@@ -2259,7 +2259,7 @@ Public Class clsTimeCard
             newrow.Item("従業員名") = ddd.item("StaffName")
 
             '2.1出勤時間取得
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strQuery = "recordDate >= '" & (indicateData.AddHours(midNightHour)).ToShortDateString & "'" _
                         & " AND recordDate < '" & (indicateData.AddDays(1).AddHours(midNightHour)).ToShortDateString & "'"
             Else
@@ -2297,7 +2297,7 @@ Public Class clsTimeCard
                 If fpType = prevType Then
                     If fpType = 1 Then
                         If j = 0 Then
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 strQuery = "recordDate >= '" & (indicateData.AddDays(-1).AddHours(midNightHour)).ToShortDateString & "'" _
                                         & " AND recordDate < '" & (indicateData.AddHours(midNightHour)).ToShortDateString & "'"
                             Else
@@ -2312,12 +2312,12 @@ Public Class clsTimeCard
                             If tmpPeakDaterow.Length > 0 AndAlso CInt(tmpPeakDaterow(0).Item("recordType")) = 0 Then
                                 Dim mae1 As DateTime
                                 Dim mae2 As DateTime
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     mae1 = tmpDaterow(j).Item("recordTime")
                                 Else
                                     mae1 = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
                                 End If
-                                If DBType = 2 Then
+                                If DBType = DBTypes.SQLServer Then
                                     mae2 = tmpPeakDaterow(0).Item("recordTime")
                                 Else
                                     mae2 = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("recordTime")))
@@ -2370,7 +2370,7 @@ Public Class clsTimeCard
                 End If
 
                 If fpType = 0 And j = tmpDaterow.Length - 1 Then
-                    If DBType = 2 Then
+                    If DBType = DBTypes.SQLServer Then
                         strQuery = "recordDate >= '" & (indicateData.AddDays(1).AddHours(midNightHour)).ToShortDateString & "'" _
                                 & " AND recordDate < '" & (indicateData.AddDays(2).AddHours(midNightHour)).ToShortDateString & "'"
                     Else
@@ -2385,12 +2385,12 @@ Public Class clsTimeCard
                         Dim mae1 As DateTime
                         Dim mae2 As DateTime
 
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             mae1 = tmpDaterow(j).Item("recordTime")
                         Else
                             mae1 = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))
                         End If
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             mae2 = tmpPeakDaterow(0).Item("recordTime")
                         Else
                             mae2 = DateTime.FromOADate(CDbl(tmpPeakDaterow(0).Item("recordTime")))
@@ -2409,7 +2409,7 @@ Public Class clsTimeCard
 
                 If fpFlg = False Then
                     Dim newTime As DateTime
-                    If DBType = 2 Then
+                    If DBType = DBTypes.SQLServer Then
                         newTime = tmpDaterow(j).Item("recordTime")
                     Else
                         newTime = DateTime.FromOADate(CDbl(tmpDaterow(j).Item("recordTime")))

@@ -42,9 +42,9 @@ Public Class frmEditTimeZone
 
         '接続文字列設定
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dbCon = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 dbCon = New System.Data.OleDb.OleDbConnection
             Case Else
                 dbCon = New System.Data.SqlClient.SqlConnection
@@ -56,9 +56,9 @@ Public Class frmEditTimeZone
         dbCon.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dbCmd = New System.Data.SQLite.SQLiteCommand(strSQL, dbCon)
-            Case 1
+            Case DBTypes.Access
                 dbCmd = New System.Data.OleDb.OleDbCommand(strSQL, dbCon)
             Case Else
                 dbCmd = New System.Data.SqlClient.SqlCommand(strSQL, dbCon)

@@ -87,9 +87,9 @@ Public Class frmMaster
         End If
         Dim myConnection
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myConnection = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myConnection = New OleDb.OleDbConnection
             Case Else
                 myConnection = New SqlClient.SqlConnection
@@ -99,9 +99,9 @@ Public Class frmMaster
 
         Dim myCommand
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myCommand = New SQLite.SQLiteCommand(SQL, myConnection)
-            Case 1
+            Case DBTypes.Access
                 myCommand = New OleDb.OleDbCommand(SQL, myConnection)
             Case Else
                 myCommand = New SqlClient.SqlCommand(SQL, myConnection)
@@ -157,9 +157,9 @@ Public Class frmMaster
         End If
         Dim myConnection
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myConnection = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myConnection = New OleDb.OleDbConnection
             Case Else
                 myConnection = New SqlClient.SqlConnection
@@ -169,9 +169,9 @@ Public Class frmMaster
 
         Dim myCommand
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myCommand = New SQLite.SQLiteCommand(SQL, myConnection)
-            Case 1
+            Case DBTypes.Access
                 myCommand = New OleDb.OleDbCommand(SQL, myConnection)
             Case Else
                 myCommand = New SqlClient.SqlCommand(SQL, myConnection)
@@ -221,9 +221,9 @@ Public Class frmMaster
         SQL += " FROM data_SalaryForItem"
         SQL += " WHERE forBaseFlg = 1"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -238,9 +238,9 @@ Public Class frmMaster
         SQL = "SELECT StaffID "
         SQL += " FROM mst_Staff"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dataAdapter = New SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -254,9 +254,9 @@ Public Class frmMaster
         SQL += " WHERE flgDelete = 0"
         Dim myCon
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myCon = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myCon = New OleDb.OleDbConnection
             Case Else
                 myCon = New SqlClient.SqlConnection
@@ -267,9 +267,9 @@ Public Class frmMaster
         '取得した手当分ループを回す
         Dim myCmd
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myCmd = New SQLite.SQLiteCommand(SQL, myCon)
-            Case 1
+            Case DBTypes.Access
                 myCmd = New OleDb.OleDbCommand(SQL, myCon)
             Case Else
                 myCmd = New SqlClient.SqlCommand(SQL, myCon)
@@ -292,7 +292,7 @@ Public Class frmMaster
                     ' appDate is written as the string '1900/01/01' for SQL Server and 0 for the
                     ' other providers.
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             SQL += ",'1900/01/01'"
                         Case Else
                             SQL += ",0"
@@ -308,9 +308,9 @@ Public Class frmMaster
             For Each stmt As String In SQL.Split(";"c)
                 If stmt <> "" Then
                     Select Case DBType
-                        Case 0
+                        Case DBTypes.SQLite
                             myCmd = New SQLite.SQLiteCommand(stmt, myCon)
-                        Case 1
+                        Case DBTypes.Access
                             myCmd = New OleDb.OleDbCommand(stmt, myCon)
                         Case Else
                             myCmd = New SqlClient.SqlCommand(stmt, myCon)
@@ -445,9 +445,9 @@ Public Class frmMaster
         Try
             connectionString = pbl_strConnectionString
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     dataAdapter = New SQLite.SQLiteDataAdapter(selectCommand, connectionString)
-                Case 1
+                Case DBTypes.Access
                     dataAdapter = New OleDb.OleDbDataAdapter(selectCommand, connectionString)
                 Case Else
                     dataAdapter = New SqlClient.SqlDataAdapter(selectCommand, connectionString)
@@ -553,9 +553,9 @@ Public Class frmMaster
 
         Dim myConnection
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myConnection = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myConnection = New OleDb.OleDbConnection
             Case Else
                 myConnection = New SqlClient.SqlConnection
@@ -565,9 +565,9 @@ Public Class frmMaster
 
         Dim myCommand
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myCommand = New SQLite.SQLiteCommand(SQL, myConnection)
-            Case 1
+            Case DBTypes.Access
                 myCommand = New OleDb.OleDbCommand(SQL, myConnection)
             Case Else
                 myCommand = New SqlClient.SqlCommand(SQL, myConnection)
@@ -586,7 +586,7 @@ Public Class frmMaster
         Dim recOrder As Integer = 0
         ' Only SQLite gets an explicit SalaryItemID of MAX + 1. The other providers leave the
         ' column out of the INSERT.
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
             Select Case cmdNo
                 Case 0
                     SQL = "SELECT MAX(SalaryItemID) AS 最高値 FROM mst_SalaryItem ;"
@@ -613,7 +613,7 @@ Public Class frmMaster
         Select Case cmdNo
             '手当新規追加
             Case 0
-                If DBType = 0 Then
+                If DBType = DBTypes.SQLite Then
                     SQL = "INSERT INTO mst_SalaryItem (SalaryItemID,forKoujo,sortOrder,SalaryItemName)"
                     SQL += " VALUES (" & recOrder.ToString & "," & intKoujo & "," & sortOrder.ToString & ",'新しい項目');"
                 Else
@@ -624,9 +624,9 @@ Public Class frmMaster
         End Select
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myCommand = New SQLite.SQLiteCommand(SQL, myConnection)
-            Case 1
+            Case DBTypes.Access
                 myCommand = New OleDb.OleDbCommand(SQL, myConnection)
             Case Else
                 myCommand = New SqlClient.SqlCommand(SQL, myConnection)
@@ -669,9 +669,9 @@ Public Class frmMaster
                     If SQL <> "" Then
                         Dim myConnection
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 myConnection = New SQLite.SQLiteConnection
-                            Case 1
+                            Case DBTypes.Access
                                 myConnection = New OleDb.OleDbConnection
                             Case Else
                                 myConnection = New SqlClient.SqlConnection
@@ -681,9 +681,9 @@ Public Class frmMaster
 
                         Dim myCommand
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 myCommand = New SQLite.SQLiteCommand(SQL, myConnection)
-                            Case 1
+                            Case DBTypes.Access
                                 myCommand = New OleDb.OleDbCommand(SQL, myConnection)
                             Case Else
                                 myCommand = New SqlClient.SqlCommand(SQL, myConnection)
@@ -835,9 +835,9 @@ Public Class frmMaster
 
             Dim myConnection
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     myConnection = New SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     myConnection = New OleDb.OleDbConnection
                 Case Else
                     myConnection = New SqlClient.SqlConnection
@@ -847,9 +847,9 @@ Public Class frmMaster
 
             Dim myCommand
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     myCommand = New SQLite.SQLiteCommand(SQL, myConnection)
-                Case 1
+                Case DBTypes.Access
                     myCommand = New OleDb.OleDbCommand(SQL, myConnection)
                 Case Else
                     myCommand = New SqlClient.SqlCommand(SQL, myConnection)
@@ -970,9 +970,9 @@ Public Class frmMaster
 
         SQL = "UPDATE " & itemTable & " SET sortOrder = 0 WHERE " & itemID & "ID = " & DataGridView1.Item(itemID & "ID", DataGridView1.SelectedCells(0).RowIndex).Value.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myID = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myID = New OleDb.OleDbConnection
             Case Else
                 myID = New SqlClient.SqlConnection
@@ -981,9 +981,9 @@ Public Class frmMaster
         myID.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -994,9 +994,9 @@ Public Class frmMaster
         ' and flagged-deleted rows alike. This keeps sortOrder unique across all of them.
         SQL = "SELECT " & itemID & "ID FROM " & itemTable & Joken & "  ORDER BY sortOrder;"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1028,9 +1028,9 @@ Public Class frmMaster
         For i = 0 To iMax
             If arrSQls(i) <> "" Then
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         cmdText = New SQLite.SQLiteCommand(arrSQls(i), myID)
-                    Case 1
+                    Case DBTypes.Access
                         cmdText = New OleDb.OleDbCommand(arrSQls(i), myID)
                     Case Else
                         cmdText = New SqlClient.SqlCommand(arrSQls(i), myID)
@@ -1085,9 +1085,9 @@ Public Class frmMaster
 
         SQL = "UPDATE " & itemTable & " SET sortOrder = 99999999 WHERE " & itemID & "ID = " & DataGridView1.Item(itemID & "ID", DataGridView1.SelectedCells(0).RowIndex).Value.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myID = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myID = New OleDb.OleDbConnection
             Case Else
                 myID = New SqlClient.SqlConnection
@@ -1096,9 +1096,9 @@ Public Class frmMaster
         myID.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1107,9 +1107,9 @@ Public Class frmMaster
 
         SQL = "SELECT " & itemID & "ID FROM " & itemTable & Joken & "  ORDER BY sortOrder;"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1139,9 +1139,9 @@ Public Class frmMaster
         For i = 0 To iMax
             If arrSQls(i) <> "" Then
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         cmdText = New SQLite.SQLiteCommand(arrSQls(i), myID)
-                    Case 1
+                    Case DBTypes.Access
                         cmdText = New OleDb.OleDbCommand(arrSQls(i), myID)
                     Case Else
                         cmdText = New SqlClient.SqlCommand(arrSQls(i), myID)
@@ -1200,9 +1200,9 @@ Public Class frmMaster
         SQL = "SELECT sortOrder FROM  " & itemTable & " WHERE " & itemID & "ID = " & DataGridView1.Item(itemID & "ID", DataGridView1.SelectedCells(0).RowIndex).Value.ToString & ";"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myID = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myID = New OleDb.OleDbConnection
             Case Else
                 myID = New SqlClient.SqlConnection
@@ -1211,9 +1211,9 @@ Public Class frmMaster
         myID.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1237,9 +1237,9 @@ Public Class frmMaster
         SQL = "SELECT sortOrder FROM " & itemTable & " WHERE " & itemID & "ID = " & DataGridView1.Item(itemID & "ID", DataGridView1.SelectedCells(0).RowIndex - 1).Value.ToString & ";"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1261,9 +1261,9 @@ Public Class frmMaster
         '選択行の表示順を前の行の表示順[DispJun1]に
         SQL = "UPDATE " & itemTable & " SET sortOrder = " & DispJun1.ToString & " WHERE " & itemID & "ID = " & susumu.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1273,9 +1273,9 @@ Public Class frmMaster
         '前のID[susumu1]を選択行の表示順[recCNT]へ
         SQL = "UPDATE " & itemTable & " SET sortOrder = " & recCNT.ToString & " WHERE " & itemID & "ID = " & susumu1.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1330,9 +1330,9 @@ Public Class frmMaster
         SQL = "SELECT sortOrder FROM " & itemTable & " WHERE " & itemID & "ID = " & DataGridView1.Item(itemID & "ID", DataGridView1.SelectedCells(0).RowIndex).Value.ToString & ";"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myID = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myID = New OleDb.OleDbConnection
             Case Else
                 myID = New SqlClient.SqlConnection
@@ -1341,9 +1341,9 @@ Public Class frmMaster
         myID.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1367,9 +1367,9 @@ Public Class frmMaster
         SQL = "SELECT sortOrder FROM " & itemTable & " WHERE " & itemID & "ID = " & DataGridView1.Item(itemID & "ID", DataGridView1.SelectedCells(0).RowIndex + 1).Value.ToString & ";"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1391,9 +1391,9 @@ Public Class frmMaster
         '選択行の表示順を次の行の表示順[DispJun1]に
         SQL = "UPDATE " & itemTable & " SET sortOrder = " & DispJun1.ToString & " WHERE " & itemID & "ID = " & susumu.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)
@@ -1403,9 +1403,9 @@ Public Class frmMaster
         '次のID[susumu1]を選択行の表示順[recCNT]へ
         SQL = "UPDATE " & itemTable & " SET sortOrder = " & recCNT.ToString & " WHERE " & itemID & "ID = " & susumu1.ToString & ";"
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmdText = New SQLite.SQLiteCommand(SQL, myID)
-            Case 1
+            Case DBTypes.Access
                 cmdText = New OleDb.OleDbCommand(SQL, myID)
             Case Else
                 cmdText = New SqlClient.SqlCommand(SQL, myID)

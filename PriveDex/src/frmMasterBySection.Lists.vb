@@ -24,9 +24,9 @@ Partial Public Class frmMasterBySection
         ' DBType 0 uses SQLite, 1 uses OLE DB (Access), and any other value uses SQL Server. The
         ' variables are Object, so calls on them bind at run time.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cn = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 cn = New System.Data.OleDb.OleDbConnection
             Case Else
                 cn = New System.Data.SqlClient.SqlConnection
@@ -35,9 +35,9 @@ Partial Public Class frmMasterBySection
         cn.ConnectionString = pbl_strConnectionString
         cn.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New System.Data.SQLite.SQLiteCommand(sqlstr, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New System.Data.OleDb.OleDbCommand(sqlstr, cn)
             Case Else
                 cm = New System.Data.SqlClient.SqlCommand(sqlstr, cn)

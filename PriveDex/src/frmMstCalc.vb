@@ -75,9 +75,9 @@ Public Class frmMstCalc
         Connect.ConnectionString = pbl_strConnectionString
         Connect.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Command = New System.Data.SQLite.SQLiteCommand(wrkSQL, Connect)
-            Case 1
+            Case DBTypes.Access
                 Command = New System.Data.OleDb.OleDbCommand(wrkSQL, Connect)
             Case Else
                 Command = New System.Data.SqlClient.SqlCommand(wrkSQL, Connect)
@@ -157,9 +157,9 @@ Public Class frmMstCalc
         wrkSQL = wrkSQL & " WHERE SectionID = " & lstSection.SelectedItem.itemdata.ToString
         '連結先オブジェクトの作成
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Connect = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 Connect = New System.Data.OleDb.OleDbConnection
             Case Else
                 Connect = New System.Data.SqlClient.SqlConnection
@@ -167,9 +167,9 @@ Public Class frmMstCalc
         Connect.ConnectionString = pbl_strConnectionString
         Connect.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Command = New System.Data.SQLite.SQLiteCommand(wrkSQL, Connect)
-            Case 1
+            Case DBTypes.Access
                 Command = New System.Data.OleDb.OleDbCommand(wrkSQL, Connect)
             Case Else
                 Command = New System.Data.SqlClient.SqlCommand(wrkSQL, Connect)
@@ -210,11 +210,11 @@ Public Class frmMstCalc
         '検索サーチ文作成
         Dim wrkSQL As String
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 ' For 510 minutes, SQLite yields 8時間30分 while the other two yield 8時30分. STR pads
                 ' numbers on the left, so LTRIM is needed.
                 wrkSQL = "SELECT FLOOR(judgeMinute/60) || '時間' || (judgeMinute-FLOOR(judgeMinute/60)*60) || '分' AS 判断時間"
-            Case 1
+            Case DBTypes.Access
                 wrkSQL = "SELECT LTRIM(STR(INT(judgeMinute/60))) + '時' + LTRIM(STR(judgeMinute-INT(judgeMinute/60)*60)) + '分' AS 判断時間"
             Case Else
                 wrkSQL = "SELECT LTRIM(STR(FLOOR(judgeMinute/60))) + '時' + LTRIM(STR(judgeMinute-FLOOR(judgeMinute/60)*60)) + '分' AS 判断時間"
@@ -285,9 +285,9 @@ Public Class frmMstCalc
         Dim wrkSQL As String = "SELECT useDetailUpPat,addUsualUpWithHoliday FROM mst_Section WHERE SectionID = " & lstSection.SelectedItem.itemdata.ToString
         '連結先オブジェクトの作成
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Connect = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 Connect = New System.Data.OleDb.OleDbConnection
             Case Else
                 Connect = New System.Data.SqlClient.SqlConnection
@@ -295,9 +295,9 @@ Public Class frmMstCalc
         Connect.ConnectionString = pbl_strConnectionString
         Connect.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Command = New System.Data.SQLite.SQLiteCommand(wrkSQL, Connect)
-            Case 1
+            Case DBTypes.Access
                 Command = New System.Data.OleDb.OleDbCommand(wrkSQL, Connect)
             Case Else
                 Command = New System.Data.SqlClient.SqlCommand(wrkSQL, Connect)
@@ -330,7 +330,7 @@ Public Class frmMstCalc
         gridHolyday.Visible = False
         upPatData = New DataTable
         upPatData.Columns.Add("upTypeName", System.Type.GetType("System.String"))
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
             ' System.Data.SQLite returns INTEGER columns as Int64, so the combo's ValueMember must
             ' use the same type as the bound upPat column. If the types differ, no list item
             ' matches the cell value and the grid raises DataError.
@@ -351,10 +351,10 @@ Public Class frmMstCalc
         Dim dmmint As Integer
         Dim wrkSQL As String
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 ' For a startTime of 1350, this produces 22時30分 on every database type.
                 wrkSQL = "SELECT FLOOR(startTime/60) || '時' || (startTime-FLOOR(startTime/60)*60) || '分' AS 開始時間"
-            Case 1
+            Case DBTypes.Access
                 wrkSQL = "SELECT LTRIM(STR(INT(startTime/60))) + '時' + LTRIM(STR(startTime-INT(startTime/60)*60)) + '分' AS 開始時間"
             Case Else
                 wrkSQL = "SELECT LTRIM(STR(FLOOR(startTime/60))) + '時' + LTRIM(STR(startTime-FLOOR(startTime/60)*60)) + '分' AS 開始時間"
@@ -432,9 +432,9 @@ Public Class frmMstCalc
         wrkSQL = wrkSQL & " WHERE SectionID = " & lstSection.SelectedItem.itemdata.ToString
         '連結先オブジェクトの作成
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Connect = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 Connect = New System.Data.OleDb.OleDbConnection
             Case Else
                 Connect = New System.Data.SqlClient.SqlConnection
@@ -442,9 +442,9 @@ Public Class frmMstCalc
         Connect.ConnectionString = pbl_strConnectionString
         Connect.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Command = New System.Data.SQLite.SQLiteCommand(wrkSQL, Connect)
-            Case 1
+            Case DBTypes.Access
                 Command = New System.Data.OleDb.OleDbCommand(wrkSQL, Connect)
             Case Else
                 Command = New System.Data.SqlClient.SqlCommand(wrkSQL, Connect)
@@ -480,7 +480,7 @@ Public Class frmMstCalc
         ' its own reference, so replacing this field does not disturb the other grid.
         upPatData = New DataTable
         upPatData.Columns.Add("upTypeName", System.Type.GetType("System.String"))
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
             ' Int64 for SQLite and Int32 for the others, to match the type the adapter gives
             ' upPat. A mismatch leaves the combo cells without a matching item.
             upPatData.Columns.Add("upTypeID", System.Type.GetType("System.Int64"))
@@ -500,9 +500,9 @@ Public Class frmMstCalc
         Dim dmmint As Integer
         Dim wrkSQL As String
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 wrkSQL = "SELECT FLOOR(startTime/60) || '時' || (startTime-FLOOR(startTime/60)*60) || '分' AS 開始時間"
-            Case 1
+            Case DBTypes.Access
                 wrkSQL = "SELECT LTRIM(STR(INT(startTime/60))) + '時' + LTRIM(STR(startTime-INT(startTime/60)*60)) + '分' AS 開始時間"
             Case Else
                 wrkSQL = "SELECT LTRIM(STR(FLOOR(startTime/60))) + '時' + LTRIM(STR(startTime-FLOOR(startTime/60)*60)) + '分' AS 開始時間"
@@ -592,9 +592,9 @@ Public Class frmMstCalc
         Try
             Dim adapter As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     adapter = New System.Data.SQLite.SQLiteDataAdapter(selectCommand, pbl_strConnectionString)
-                Case 1
+                Case DBTypes.Access
                     adapter = New System.Data.OleDb.OleDbDataAdapter(selectCommand, pbl_strConnectionString)
                 Case Else
                     adapter = New System.Data.SqlClient.SqlDataAdapter(selectCommand, pbl_strConnectionString)
@@ -735,9 +735,9 @@ Public Class frmMstCalc
 
             Dim Connect, Command As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -745,9 +745,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -800,9 +800,9 @@ Public Class frmMstCalc
             strSQL = strSQL & ")"
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -810,9 +810,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -848,9 +848,9 @@ Public Class frmMstCalc
 
             If strSQL = "" Then Exit Sub
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -858,9 +858,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -901,9 +901,9 @@ Public Class frmMstCalc
                 strSQL = strSQL & " AND SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         Connect = New System.Data.SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         Connect = New System.Data.OleDb.OleDbConnection
                     Case Else
                         Connect = New System.Data.SqlClient.SqlConnection
@@ -911,9 +911,9 @@ Public Class frmMstCalc
                 Connect.ConnectionString = pbl_strConnectionString
                 Connect.Open()
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                    Case 1
+                    Case DBTypes.Access
                         Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                     Case Else
                         Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -979,9 +979,9 @@ Public Class frmMstCalc
         strSQL = strSQL & " WHERE SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Connect = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 Connect = New System.Data.OleDb.OleDbConnection
             Case Else
                 Connect = New System.Data.SqlClient.SqlConnection
@@ -989,9 +989,9 @@ Public Class frmMstCalc
         Connect.ConnectionString = pbl_strConnectionString
         Connect.Open()
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-            Case 1
+            Case DBTypes.Access
                 Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
             Case Else
                 Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -1073,9 +1073,9 @@ Public Class frmMstCalc
 
             Dim Connect, Command As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -1083,9 +1083,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -1134,9 +1134,9 @@ Public Class frmMstCalc
             strSQL = strSQL & ")"
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -1144,9 +1144,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -1190,9 +1190,9 @@ Public Class frmMstCalc
                 strSQL = strSQL & " AND SectionID = " & lstSection.SelectedItem.itemdata.ToString
 
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         Connect = New System.Data.SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         Connect = New System.Data.OleDb.OleDbConnection
                     Case Else
                         Connect = New System.Data.SqlClient.SqlConnection
@@ -1200,9 +1200,9 @@ Public Class frmMstCalc
                 Connect.ConnectionString = pbl_strConnectionString
                 Connect.Open()
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                    Case 1
+                    Case DBTypes.Access
                         Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                     Case Else
                         Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -1241,9 +1241,9 @@ Public Class frmMstCalc
 
             Dim Connect, Command As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -1251,9 +1251,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)
@@ -1289,9 +1289,9 @@ Public Class frmMstCalc
 
             If strSQL = "" Then Exit Sub
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Connect = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     Connect = New System.Data.OleDb.OleDbConnection
                 Case Else
                     Connect = New System.Data.SqlClient.SqlConnection
@@ -1299,9 +1299,9 @@ Public Class frmMstCalc
             Connect.ConnectionString = pbl_strConnectionString
             Connect.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Command = New System.Data.SQLite.SQLiteCommand(strSQL, Connect)
-                Case 1
+                Case DBTypes.Access
                     Command = New System.Data.OleDb.OleDbCommand(strSQL, Connect)
                 Case Else
                     Command = New System.Data.SqlClient.SqlCommand(strSQL, Connect)

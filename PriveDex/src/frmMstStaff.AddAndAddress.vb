@@ -29,9 +29,9 @@ Partial Public Class frmMstStaff
         '>>66
         Dim myConnection As Object
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myConnection = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myConnection = New System.Data.OleDb.OleDbConnection
             Case Else
                 myConnection = New System.Data.SqlClient.SqlConnection
@@ -43,9 +43,9 @@ Partial Public Class frmMstStaff
 
         Dim tmpDB As Object
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 tmpDB = New System.Data.SQLite.SQLiteCommand(sql, myConnection)
-            Case 1
+            Case DBTypes.Access
                 tmpDB = New System.Data.OleDb.OleDbCommand(sql, myConnection)
             Case Else
                 tmpDB = New System.Data.SqlClient.SqlCommand(sql, myConnection)
@@ -60,7 +60,7 @@ Partial Public Class frmMstStaff
         p.Close()
         sortOrder = sortOrder + 1
         '202
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
 
             'IDの最大値確認
             Select Case cmdNo
@@ -82,7 +82,7 @@ Partial Public Class frmMstStaff
         Select Case cmdNo
             Case 0
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         sql = "INSERT INTO mst_Staff (SectionID,StaffID,StaffName,sortOrder,incomeDate,BirthDay)"
                         sql = sql & " VALUES (" & cmbSection.SelectedItem.itemdata.ToString & "," & tmpId.ToString & ",'" & dlg.txtMain.Text.Replace("'", "''") & "'," & sortOrder.ToString & ",'" & Now.ToShortDateString & "','" & Now.AddYears(-20).ToShortDateString & "');"
                         sql = sql & "INSERT INTO data_StaffSection2 (SectionID,StaffID,InDate)"
@@ -90,7 +90,7 @@ Partial Public Class frmMstStaff
                         tmpDB = New System.Data.SQLite.SQLiteCommand(sql, myConnection)
                         tmpDB.ExecuteNonQuery()
 
-                    Case 1
+                    Case DBTypes.Access
                         sql = "INSERT INTO mst_Staff (SectionID,StaffName,sortOrder,incomeDate,BirthDay)"
                         sql = sql & " VALUES (" & cmbSection.SelectedItem.itemdata.ToString & ",'" & dlg.txtMain.Text.Replace("'", "''") & "'," & sortOrder.ToString & ",'" & Now.ToShortDateString & "','" & Now.AddYears(-20).ToShortDateString & "');"
                         tmpDB = New System.Data.OleDb.OleDbCommand(sql, myConnection)
@@ -108,7 +108,7 @@ Partial Public Class frmMstStaff
                         sql = sql & " VALUES (" & cmbSection.SelectedItem.itemdata.ToString & "," & tmpId.ToString & ",'" & Now.ToOADate & "');"
                         tmpDB = New System.Data.OleDb.OleDbCommand(sql, myConnection)
                         tmpDB.ExecuteNonQuery()
-                    Case 2
+                    Case DBTypes.SQLServer
                         sql = "INSERT INTO mst_Staff (SectionID,StaffName,sortOrder)"
                         sql = sql & " VALUES (" & cmbSection.SelectedItem.itemdata.ToString & ",'" & dlg.txtMain.Text.Replace("'", "''") & "'," & sortOrder.ToString & ") SELECT @StaffID=SCOPE_IDENTITY();"
                         tmpDB = New System.Data.SqlClient.SqlCommand(sql, myConnection)
@@ -147,7 +147,7 @@ Partial Public Class frmMstStaff
             sql = sql & " SET ClassifyID = 0"
         End If
         sql = sql & " , StaffCode = '" & txtCode.Text.Replace("'", "''") & "'"
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             sql = sql & " , dbname_PassWord = '" & txtPass.Text.Replace("'", "''") & "'"
         Else
             sql = sql & " , PassWord = '" & txtPass.Text.Replace("'", "''") & "'"
@@ -201,7 +201,7 @@ Partial Public Class frmMstStaff
         End If
         sql = sql & " ,eto = " & cmbEto.SelectedIndex.ToString
         sql = sql & " ,Email = '" & txtEmail.Text.Replace("'", "''") & "'"
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             sql = sql & " ,dbname_memo = '" & txtBikou.Text.Replace("'", "''") & "'"
         Else
             sql = sql & " ,memo = '" & txtBikou.Text.Replace("'", "''") & "'"
@@ -231,9 +231,9 @@ Partial Public Class frmMstStaff
         sql = sql & " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myConnection = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myConnection = New System.Data.OleDb.OleDbConnection
             Case Else
                 myConnection = New System.Data.SqlClient.SqlConnection
@@ -244,9 +244,9 @@ Partial Public Class frmMstStaff
         myConnection.Open()
         Dim tmpDB As Object
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 tmpDB = New System.Data.SQLite.SQLiteCommand(sql, myConnection)
-            Case 1
+            Case DBTypes.Access
                 tmpDB = New System.Data.OleDb.OleDbCommand(sql, myConnection)
             Case Else
                 tmpDB = New System.Data.SqlClient.SqlCommand(sql, myConnection)
@@ -276,9 +276,9 @@ Partial Public Class frmMstStaff
         sql = "SELECT 都道府県名,市区町村名,町域名 FROM ZipCode WHERE 郵便番号7 = '" & tmp.Replace("'", "''") & "';"
         '>>66
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 myConnection = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 myConnection = New System.Data.OleDb.OleDbConnection
             Case Else
                 myConnection = New System.Data.SqlClient.SqlConnection
@@ -288,9 +288,9 @@ Partial Public Class frmMstStaff
         myConnection.Open()
         Dim tmpDB As Object
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 tmpDB = New System.Data.SQLite.SQLiteCommand(sql, myConnection)
-            Case 1
+            Case DBTypes.Access
                 tmpDB = New System.Data.OleDb.OleDbCommand(sql, myConnection)
             Case Else
                 tmpDB = New System.Data.SqlClient.SqlCommand(sql, myConnection)

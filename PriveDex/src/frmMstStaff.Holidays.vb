@@ -87,9 +87,9 @@ Partial Public Class frmMstStaff
             ' DBType 0 is SQLite, 1 is OleDb, anything else SqlClient; con and cmd are Object so
             ' one late-bound path serves all three.
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     con = New SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     con = New OleDb.OleDbConnection
                 Case Else
                     con = New SqlClient.SqlConnection
@@ -101,9 +101,9 @@ Partial Public Class frmMstStaff
 
             End With
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cmd = New SQLite.SQLiteCommand(tmpSQL, con)
-                Case 1
+                Case DBTypes.Access
                     cmd = New OleDb.OleDbCommand(tmpSQL, con)
                 Case Else
                     cmd = New SqlClient.SqlCommand(tmpSQL, con)

@@ -248,7 +248,7 @@ Partial Public Class frmMstStaff
         Dim strSQL As String
         ' SQL Server compares appDate as a date string. The other databases store it as an OLE
         ' Automation number, where each day adds 1 and midnight gives a whole number.
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             strSQL = "SELECT * FROM data_Salary WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString & " AND appDate = '" & idate.ToShortDateString & "'"
         Else
             strSQL = "SELECT * FROM data_Salary WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString & " AND appDate = " & idate.ToOADate.ToString
@@ -278,7 +278,7 @@ Partial Public Class frmMstStaff
         Else
             strSQL = "INSERT INTO data_Salary (StaffID,appDate,salary)"
             strSQL = strSQL & " VALUES (" & lstStaff.SelectedItem.itemdata.ToString
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strSQL = strSQL & ", '" & idate.ToShortDateString & "'"
             Else
                 strSQL = strSQL & ", " & idate.ToOADate.ToString
@@ -314,7 +314,7 @@ Partial Public Class frmMstStaff
             Case gridSalary.Columns("適用日").Index
                 ' Only non-SQL-Server values are OLE Automation numbers. SQL Server dates are
                 ' shown as they are stored.
-                If DBType <> 2 Then
+                If DBType <> DBTypes.SQLServer Then
                     ' A cell that is not numeric, such as DBNull, makes CDbl throw. The empty
                     ' Catch then leaves the raw value on display.
                     Try

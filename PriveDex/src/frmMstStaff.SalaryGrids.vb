@@ -33,7 +33,7 @@ Partial Public Class frmMstStaff
             Dim strUpdateSQL As String = "UPDATE data_Salary SET " & strItemName & " = '" & newVal & "'"
             ' DBType picks the provider: 0 is SQLite, 1 is OleDb, anything else is SqlClient. Only
             ' type 2 compares appDate with quoted text; the others compare it with a bare value.
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strUpdateSQL = strUpdateSQL & " WHERE appDate = '" & gridSalary("appDate", e.RowIndex).Value.ToString & "'"
             Else
                 strUpdateSQL = strUpdateSQL & " WHERE appDate = " & gridSalary("appDate", e.RowIndex).Value.ToString
@@ -46,9 +46,9 @@ Partial Public Class frmMstStaff
             ' for all three providers.
             Dim db_CN
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     db_CN = New SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     db_CN = New OleDb.OleDbConnection
                 Case Else
                     db_CN = New SqlConnection
@@ -58,9 +58,9 @@ Partial Public Class frmMstStaff
 
             Dim DB_Command
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     DB_Command = New SQLiteCommand(strUpdateSQL, db_CN)
-                Case 1
+                Case DBTypes.Access
                     DB_Command = New OleDb.OleDbCommand(strUpdateSQL, db_CN)
                 Case Else
                     DB_Command = New SqlCommand(strUpdateSQL, db_CN)
@@ -97,7 +97,7 @@ Partial Public Class frmMstStaff
 
         Dim strDeleteSQL As String = ""
 
-        If DBType = 2 Then
+        If DBType = DBTypes.SQLServer Then
             ' For SQL Server the date is sent as ToShortDateString text, which follows the current
             ' culture. The other providers get the value converted with CDbl.
             strDeleteSQL = "DELETE FROM data_Salary WHERE appDate = '" & CDate(gridSalary("appDate", gridSalary.SelectedCells(0).RowIndex).Value).ToShortDateString & "'"
@@ -109,9 +109,9 @@ Partial Public Class frmMstStaff
         If strDeleteSQL <> "" Then
             Dim db_CN
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     db_CN = New SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     db_CN = New OleDb.OleDbConnection
                 Case Else
                     db_CN = New SqlConnection
@@ -121,9 +121,9 @@ Partial Public Class frmMstStaff
 
             Dim DB_Command
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     DB_Command = New SQLiteCommand(strDeleteSQL, db_CN)
-                Case 1
+                Case DBTypes.Access
                     DB_Command = New OleDb.OleDbCommand(strDeleteSQL, db_CN)
                 Case Else
                     DB_Command = New SqlCommand(strDeleteSQL, db_CN)
@@ -265,7 +265,7 @@ Partial Public Class frmMstStaff
             ' Allowances are written to data_SalaryForItem with forBaseFlg = 1. The row is picked
             ' by staff and by the SalaryItemID of the edited grid row.
             Dim strUpdateSQL As String = "UPDATE data_SalaryForItem SET " & strItemName & " = '" & newVal & "'"
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 ' The appDate literal depends on DBType: quoted '1900/01/01' for type 2, the
                 ' number 0 otherwise. The deduction handler uses the same pair, so both must
                 ' change together.
@@ -279,9 +279,9 @@ Partial Public Class frmMstStaff
 
             Dim db_CN
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     db_CN = New SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     db_CN = New OleDb.OleDbConnection
                 Case Else
                     db_CN = New SqlConnection
@@ -291,9 +291,9 @@ Partial Public Class frmMstStaff
 
             Dim DB_Command
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     DB_Command = New SQLiteCommand(strUpdateSQL, db_CN)
-                Case 1
+                Case DBTypes.Access
                     DB_Command = New OleDb.OleDbCommand(strUpdateSQL, db_CN)
                 Case Else
                     DB_Command = New SqlCommand(strUpdateSQL, db_CN)
@@ -327,7 +327,7 @@ Partial Public Class frmMstStaff
             ' This is the same statement as the allowance grid. Deductions share
             ' data_SalaryForItem and are told apart only by SalaryItemID.
             Dim strUpdateSQL As String = "UPDATE data_SalaryForItem SET " & strItemName & " = '" & newVal & "'"
-            If DBType = 2 Then
+            If DBType = DBTypes.SQLServer Then
                 strUpdateSQL = strUpdateSQL & " WHERE appDate = '1900/01/01'"
             Else
                 strUpdateSQL = strUpdateSQL & " WHERE appDate = 0"
@@ -338,9 +338,9 @@ Partial Public Class frmMstStaff
 
             Dim db_CN
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     db_CN = New SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     db_CN = New OleDb.OleDbConnection
                 Case Else
                     db_CN = New SqlConnection
@@ -350,9 +350,9 @@ Partial Public Class frmMstStaff
 
             Dim DB_Command
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     DB_Command = New SQLiteCommand(strUpdateSQL, db_CN)
-                Case 1
+                Case DBTypes.Access
                     DB_Command = New OleDb.OleDbCommand(strUpdateSQL, db_CN)
                 Case Else
                     DB_Command = New SqlCommand(strUpdateSQL, db_CN)

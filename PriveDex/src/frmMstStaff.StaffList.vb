@@ -259,7 +259,7 @@ Partial Public Class frmMstStaff
                 End Try
         End Select
 
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             Select Case e.ColumnIndex
                 Case DataGridView1.Columns("dbname_PassWord").Index
                     strColumnsHenkou = "dbname_PassWord"
@@ -303,9 +303,9 @@ Partial Public Class frmMstStaff
             strSQL = strSQL & " WHERE StaffID = " & DataGridView1.Item("StaffID", DataGridView1.SelectedCells(0).RowIndex).Value.ToString
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     dbcn = New SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     dbcn = New OleDbConnection
                 Case Else
                     dbcn = New SqlConnection
@@ -314,9 +314,9 @@ Partial Public Class frmMstStaff
             dbcn.ConnectionString = pbl_strConnectionString
             dbcn.Open()
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     sqlCm = New SQLiteCommand(strSQL, dbcn)
-                Case 1
+                Case DBTypes.Access
                     sqlCm = New OleDbCommand(strSQL, dbcn)
                 Case Else
                     sqlCm = New SqlCommand(strSQL, dbcn)

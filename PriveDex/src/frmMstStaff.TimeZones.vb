@@ -31,9 +31,9 @@ Partial Public Class frmMstStaff
                 ' DBType 0 is SQLite, 1 is OleDb, and any other value is SQL Server. Each
                 ' open-and-execute block below uses the same mapping.
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         SQLCon = New SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         SQLCon = New OleDb.OleDbConnection
                     Case Else ' DBKIND_SQLSVR
                         SQLCon = New SqlClient.SqlConnection
@@ -42,9 +42,9 @@ Partial Public Class frmMstStaff
                 SQLCon.Open()
                 Dim SQLComm As Object
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         SQLComm = New SQLite.SQLiteCommand(strUpdate, SQLCon)
-                    Case 1
+                    Case DBTypes.Access
                         SQLComm = New OleDb.OleDbCommand(strUpdate, SQLCon)
                     Case Else ' DBKIND_SQLSVR
                         SQLComm = New SqlClient.SqlCommand(strUpdate, SQLCon)
@@ -77,7 +77,7 @@ Partial Public Class frmMstStaff
         ' The ComboBox column matches cell values against upTypeID by value and type.
         ' System.Data.SQLite returns integer columns as Int64, while the other providers return
         ' Int32 here.
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
             upPatData.Columns.Add("upTypeID", Type.GetType("System.Int64"))
         Else
             upPatData.Columns.Add("upTypeID", Type.GetType("System.Int32"))
@@ -95,11 +95,11 @@ Partial Public Class frmMstStaff
         Dim selSQL As String
         Dim cntItem As Integer
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 ' startTime holds minutes since midnight. For example, 570 shows as 9時30分. Minutes
                 ' are not zero-padded, so 545 shows as 9時5分. SQLite joins strings with ||.
                 selSQL = "SELECT FLOOR(startTime/60) || '時' || (startTime-FLOOR(startTime/60)*60) || '分' AS 開始時間"
-            Case 1
+            Case DBTypes.Access
                 ' STR pads numbers with leading spaces, so LTRIM is needed before joining with +.
                 ' The other two branches must produce the same text so the grid looks the same on
                 ' every database.
@@ -176,7 +176,7 @@ Partial Public Class frmMstStaff
         'upPat data for grid
         upPatData = New DataTable
         upPatData.Columns.Add("upTypeName", Type.GetType("System.String"))
-        If DBType = 0 Then
+        If DBType = DBTypes.SQLite Then
             upPatData.Columns.Add("upTypeID", Type.GetType("System.Int64"))
         Else
             upPatData.Columns.Add("upTypeID", Type.GetType("System.Int32"))
@@ -194,9 +194,9 @@ Partial Public Class frmMstStaff
         Dim selSQL As String
         Dim cntItem As Integer
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 selSQL = "SELECT FLOOR(startTime/60) || '時' || (startTime-FLOOR(startTime/60)*60) || '分' AS 開始時間"
-            Case 1
+            Case DBTypes.Access
                 selSQL = "SELECT LTRIM(STR(INT(startTime/60))) + '時' + LTRIM(STR(startTime-INT(startTime/60)*60)) + '分' AS 開始時間"
             Case Else ' DBKIND_SQLSVR
                 selSQL = "SELECT LTRIM(STR(FLOOR(startTime/60))) + '時' + LTRIM(STR(startTime-FLOOR(startTime/60)*60)) + '分' AS 開始時間"
@@ -292,9 +292,9 @@ Partial Public Class frmMstStaff
             strUpdate = strUpdate & ")"
             Dim SQLCon As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     SQLCon = New SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     SQLCon = New OleDb.OleDbConnection
                 Case Else ' DBKIND_SQLSVR
                     SQLCon = New SqlClient.SqlConnection
@@ -303,9 +303,9 @@ Partial Public Class frmMstStaff
             SQLCon.Open()
             Dim SQLComm As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     SQLComm = New SQLite.SQLiteCommand(strUpdate, SQLCon)
-                Case 1
+                Case DBTypes.Access
                     SQLComm = New OleDb.OleDbCommand(strUpdate, SQLCon)
                 Case Else ' DBKIND_SQLSVR
                     SQLComm = New SqlClient.SqlCommand(strUpdate, SQLCon)
@@ -339,9 +339,9 @@ Partial Public Class frmMstStaff
             If strUpdate <> "" Then
                 Dim SQLCon As Object
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         SQLCon = New SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         SQLCon = New OleDb.OleDbConnection
                     Case Else ' DBKIND_SQLSVR
                         SQLCon = New SqlClient.SqlConnection
@@ -350,9 +350,9 @@ Partial Public Class frmMstStaff
                 SQLCon.Open()
                 Dim SQLComm As Object
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         SQLComm = New SQLite.SQLiteCommand(strUpdate, SQLCon)
-                    Case 1
+                    Case DBTypes.Access
                         SQLComm = New OleDb.OleDbCommand(strUpdate, SQLCon)
                     Case Else ' DBKIND_SQLSVR
                         SQLComm = New SqlClient.SqlCommand(strUpdate, SQLCon)
@@ -389,9 +389,9 @@ Partial Public Class frmMstStaff
                 strUpdate = strUpdate & " AND StaffID = " & lstStaff.SelectedItem.itemdata.ToString
                 Dim SQLCon As Object
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         SQLCon = New SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         SQLCon = New OleDb.OleDbConnection
                     Case Else ' DBKIND_SQLSVR
                         SQLCon = New SqlClient.SqlConnection
@@ -400,9 +400,9 @@ Partial Public Class frmMstStaff
                 SQLCon.Open()
                 Dim SQLComm As Object
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         SQLComm = New SQLite.SQLiteCommand(strUpdate, SQLCon)
-                    Case 1
+                    Case DBTypes.Access
                         SQLComm = New OleDb.OleDbCommand(strUpdate, SQLCon)
                     Case Else ' DBKIND_SQLSVR
                         SQLComm = New SqlClient.SqlCommand(strUpdate, SQLCon)
@@ -461,9 +461,9 @@ Partial Public Class frmMstStaff
             strUpdate = strUpdate & " AND StaffID = " & lstStaff.SelectedItem.itemdata.ToString
             Dim SQLCon As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     SQLCon = New SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     SQLCon = New OleDb.OleDbConnection
                 Case Else ' DBKIND_SQLSVR
                     SQLCon = New SqlClient.SqlConnection
@@ -472,9 +472,9 @@ Partial Public Class frmMstStaff
             SQLCon.Open()
             Dim SQLComm As Object
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     SQLComm = New SQLite.SQLiteCommand(strUpdate, SQLCon)
-                Case 1
+                Case DBTypes.Access
                     SQLComm = New OleDb.OleDbCommand(strUpdate, SQLCon)
                 Case Else ' DBKIND_SQLSVR
                     SQLComm = New SqlClient.SqlCommand(strUpdate, SQLCon)

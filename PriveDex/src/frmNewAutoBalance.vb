@@ -23,9 +23,9 @@ Public Class frmNewAutoBalance
         Select Case DBType
 
 
-            Case 0
+            Case DBTypes.SQLite
                 con = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 con = New OleDb.OleDbConnection
             Case Else
                 con = New SqlClient.SqlConnection
@@ -37,9 +37,9 @@ Public Class frmNewAutoBalance
 
         End With
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cmd = New SQLite.SQLiteCommand(tmpSQL, con)
-            Case 1
+            Case DBTypes.Access
                 cmd = New OleDb.OleDbCommand(tmpSQL, con)
             Case Else
                 cmd = New SqlClient.SqlCommand(tmpSQL, con)

@@ -27,9 +27,9 @@ Public Class frmNewTimeZone
         Dim cn, dr, cm As Object
         ' DBType 0 is SQLite, 1 OleDb, anything else SQL Server.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cn = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -39,9 +39,9 @@ Public Class frmNewTimeZone
         cn.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New SQLite.SQLiteCommand(sql, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New OleDb.OleDbCommand(sql, cn)
             Case Else
                 cm = New SqlClient.SqlCommand(sql, cn)

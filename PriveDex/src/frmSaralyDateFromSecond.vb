@@ -126,9 +126,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
             'VBupdate2011
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     dataAdapter = New SQLite.SQLiteDataAdapter(selectCommand, strConn)
-                Case 1
+                Case DBTypes.Access
                     dataAdapter = New OleDb.OleDbDataAdapter(selectCommand, strConn)
                 Case Else
                     dataAdapter = New SqlClient.SqlDataAdapter(selectCommand, strConn)
@@ -251,9 +251,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cn = New SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -263,9 +263,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Mycmd = New SQLite.SQLiteCommand(strSQL, cn)
-            Case 1
+            Case DBTypes.Access
                 Mycmd = New OleDb.OleDbCommand(strSQL, cn)
             Case Else
                 Mycmd = New SqlClient.SqlCommand(strSQL, cn)
@@ -298,9 +298,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
         If strSQL <> "" Then
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Mycmd = New SQLite.SQLiteCommand(strSQL, cn)
-                Case 1
+                Case DBTypes.Access
                     Mycmd = New OleDb.OleDbCommand(strSQL, cn)
                 Case Else
                     Mycmd = New SqlClient.SqlCommand(strSQL, cn)
@@ -349,9 +349,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
                         Dim cn As Object
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cn = New SQLite.SQLiteConnection
-                            Case 1
+                            Case DBTypes.Access
                                 cn = New OleDb.OleDbConnection
                             Case Else
                                 cn = New SqlClient.SqlConnection
@@ -362,9 +362,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
                         Dim Mycmd As Object
 
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 Mycmd = New SQLite.SQLiteCommand(strSQL, cn)
-                            Case 1
+                            Case DBTypes.Access
                                 Mycmd = New OleDb.OleDbCommand(strSQL, cn)
                             Case Else
                                 Mycmd = New SqlClient.SqlCommand(strSQL, cn)
@@ -492,9 +492,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
 
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cn = New SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     cn = New OleDb.OleDbConnection
                 Case Else
                     cn = New SqlClient.SqlConnection
@@ -504,9 +504,9 @@ Start:      Dim strConn As String = pbl_strConnectionString
             cn.Open()
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     Mycmd = New SQLite.SQLiteCommand(strCode, cn)
-                Case 1
+                Case DBTypes.Access
                     Mycmd = New OleDb.OleDbCommand(strCode, cn)
                 Case Else
                     Mycmd = New SqlClient.SqlCommand(strCode, cn)

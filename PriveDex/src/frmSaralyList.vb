@@ -554,11 +554,11 @@ Public Class frmSaralyList
                 prv_SqlStr = prv_SqlStr & "              mst_SalaryItem.forAnyTime = 1"
                 prv_SqlStr = prv_SqlStr & "             OR (mst_SalaryItem.forTrafic = 1"
                 prv_SqlStr = prv_SqlStr & "               AND (SELECT"
-                If mdlStd.DBType <> 0 Then
+                If mdlStd.DBType <> DBTypes.SQLite Then
                     prv_SqlStr = prv_SqlStr & "                     TOP 1"
                 End If
                 prv_SqlStr = prv_SqlStr & "                     staff.SaralyType FROM mst_Staff AS staff WHERE staff.StaffCode = mst_Staff.StaffCode"
-                If mdlStd.DBType = 0 Then
+                If mdlStd.DBType = DBTypes.SQLite Then
                     prv_SqlStr = prv_SqlStr & "                     LIMIT 1"
                 End If
                 prv_SqlStr = prv_SqlStr & "                    ) <> 2"
@@ -624,11 +624,11 @@ Public Class frmSaralyList
                 prv_SqlStr = prv_SqlStr & "              mst_SalaryItem.forAnyTime = 1"
                 prv_SqlStr = prv_SqlStr & "             OR (mst_SalaryItem.forTrafic = 1"
                 prv_SqlStr = prv_SqlStr & "               AND (SELECT"
-                If mdlStd.DBType <> 0 Then
+                If mdlStd.DBType <> DBTypes.SQLite Then
                     prv_SqlStr = prv_SqlStr & "                     TOP 1"
                 End If
                 prv_SqlStr = prv_SqlStr & "                     staff.SaralyType FROM mst_Staff AS staff WHERE staff.StaffCode = mst_Staff.StaffCode"
-                If mdlStd.DBType = 0 Then
+                If mdlStd.DBType = DBTypes.SQLite Then
                     prv_SqlStr = prv_SqlStr & "                     LIMIT 1"
                 End If
                 prv_SqlStr = prv_SqlStr & "                    ) <> 2"
@@ -938,11 +938,11 @@ Public Class frmSaralyList
                 SqlStr = SqlStr & "              mst_SalaryItem.forAnyTime = 1"
                 SqlStr = SqlStr & "             OR (mst_SalaryItem.forTrafic = 1"
                 SqlStr = SqlStr & "               AND (SELECT"
-                If mdlStd.DBType <> 0 Then
+                If mdlStd.DBType <> DBTypes.SQLite Then
                     SqlStr = SqlStr & "                     TOP 1"
                 End If
                 SqlStr = SqlStr & "                     staff.SaralyType FROM mst_Staff AS staff WHERE staff.StaffCode = mst_Staff.StaffCode"
-                If mdlStd.DBType = 0 Then
+                If mdlStd.DBType = DBTypes.SQLite Then
                     SqlStr = SqlStr & "                     LIMIT 1"
                 End If
                 SqlStr = SqlStr & "                    ) <> 2"
@@ -1008,11 +1008,11 @@ Public Class frmSaralyList
                 SqlStr = SqlStr & "              mst_SalaryItem.forAnyTime = 1"
                 SqlStr = SqlStr & "             OR (mst_SalaryItem.forTrafic = 1"
                 SqlStr = SqlStr & "               AND (SELECT"
-                If mdlStd.DBType <> 0 Then
+                If mdlStd.DBType <> DBTypes.SQLite Then
                     SqlStr = SqlStr & "                     TOP 1"
                 End If
                 SqlStr = SqlStr & "                     staff.SaralyType FROM mst_Staff AS staff WHERE staff.StaffCode = mst_Staff.StaffCode"
-                If mdlStd.DBType = 0 Then
+                If mdlStd.DBType = DBTypes.SQLite Then
                     SqlStr = SqlStr & "                     LIMIT 1"
                 End If
                 SqlStr = SqlStr & "                    ) <> 2"

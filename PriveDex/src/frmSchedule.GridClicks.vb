@@ -47,7 +47,7 @@ Partial Public Class frmSchedule
                         ' DBType 2 stores dates as quoted text. Other types get OLE Automation
                         ' date numbers, where the whole part is the day and the fraction is the
                         ' time of day, so noon adds 0.5.
-                        If DBType = 2 Then
+                        If DBType = DBTypes.SQLServer Then
                             sql = sql & " AND entryDate = '" & indicateData.AddDays(i).ToShortDateString & "'"
                         Else
                             sql = sql & " AND entryDate = " & indicateData.AddDays(i).ToOADate.ToString
@@ -58,13 +58,13 @@ Partial Public Class frmSchedule
                         If wpOut(patID) = wpIn(patID) Then
                             sql = sql & "INSERT INTO data_Schedule (StaffID, entryDate, WorkPatID, startTime, endTime) VALUES ("
                             sql = sql & CInt(grdShift.Item("StaffID", e.RowIndex).Value).ToString
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 sql = sql & ",'" & indicateData.AddDays(i).ToShortDateString & "'"
                             Else
                                 sql = sql & "," & indicateData.AddDays(i).ToOADate.ToString
                             End If
                             sql = sql & "," & patID.ToString
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 sql = sql & ",'" & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & wpStt(patID).ToString("HH:mm")).ToString & "'"
                                 ' An end time not later than the start means the shift crosses
                                 ' midnight, so the end is dated the next day. For example, 22:00
@@ -86,13 +86,13 @@ Partial Public Class frmSchedule
                         Else
                             sql = sql & "INSERT INTO data_Schedule (StaffID, entryDate, WorkPatID, startTime, endTime) VALUES ("
                             sql = sql & CInt(grdShift.Item("StaffID", e.RowIndex).Value).ToString
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 sql = sql & ",'" & indicateData.AddDays(i).ToShortDateString & "'"
                             Else
                                 sql = sql & "," & indicateData.AddDays(i).ToOADate.ToString
                             End If
                             sql = sql & "," & patID.ToString
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 sql = sql & ",'" & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & wpStt(patID).ToString("HH:mm")).ToString & "'"
                                 ' The first segment runs from start to out. It rolls to the next
                                 ' day when out is not after start.
@@ -115,7 +115,7 @@ Partial Public Class frmSchedule
                             ' abbreviation.
                             sql = sql & "INSERT INTO data_Schedule (StaffID, entryDate, WorkPatID, startTime, endTime) VALUES ("
                             sql = sql & CInt(grdShift.Item("StaffID", e.RowIndex).Value).ToString
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 sql = sql & ",'" & indicateData.AddDays(i).ToShortDateString & "'"
                             Else
                                 sql = sql & "," & indicateData.AddDays(i).ToOADate.ToString
@@ -123,7 +123,7 @@ Partial Public Class frmSchedule
                             sql = sql & ",0"
                             Dim inDay As Integer = i
                             If wpIn(patID) <= wpStt(patID) Then inDay = i + 1
-                            If DBType = 2 Then
+                            If DBType = DBTypes.SQLServer Then
                                 sql = sql & ",'" & CDate(indicateData.AddDays(inDay).ToString("yyyy/MM/dd") & " " & wpIn(patID).ToString("HH:mm")).ToString & "'"
                                 ' The in-to-end segment rolls over midnight by the same rule as
                                 ' the start-to-end case.
@@ -148,9 +148,9 @@ Partial Public Class frmSchedule
                 ' The connection and command types must match DBType: 0 is SQLite, 1 is OleDb, and
                 ' anything else is SqlClient.
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         cm = New SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         cm = New OleDb.OleDbConnection
                     Case Else
                         cm = New SqlClient.SqlConnection
@@ -160,9 +160,9 @@ Partial Public Class frmSchedule
                     cm.Open()
 
                     Select Case DBType
-                        Case 0
+                        Case DBTypes.SQLite
                             command = New SQLite.SQLiteCommand(sql, cm)
-                        Case 1
+                        Case DBTypes.Access
                             command = New OleDb.OleDbCommand(sql, cm)
                         Case Else
                             command = New System.Data.SqlClient.SqlCommand(sql, cm)
@@ -231,7 +231,7 @@ Partial Public Class frmSchedule
     Private Sub btnByHour_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnByHour.Click
 
         ' The hourly screen is refused when DBType is 1.
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             MsgBox("MDBではこの機能はご利用いただけません。申し訳ございません。")
             Exit Sub
         End If

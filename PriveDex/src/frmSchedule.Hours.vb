@@ -37,7 +37,7 @@ Partial Public Class frmSchedule
         ' entries. The range is indicateData through lastDay inclusive, expressed as before the
         ' day after lastDay.
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 SQL = SQL & " AND data_Schedule.entryDate >= '" & indicateData.ToShortDateString & "'"
                 SQL = SQL & " AND data_Schedule.entryDate < '" & lastDay.AddDays(1).ToShortDateString & "'"
             Case Else
@@ -46,9 +46,9 @@ Partial Public Class frmSchedule
         End Select
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dataAdapter = New SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 dataAdapter = New OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -111,14 +111,14 @@ Partial Public Class frmSchedule
         ' not at 9時. A zero count shows as an empty cell.
         For j = MidnightHour To 23
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     strSQL = "startTime <= '" & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & j.ToString & ":00:00").ToString & "'"
                 Case Else
                     strSQL = "startTime <= " & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & j.ToString & ":00:00").ToOADate.ToString
             End Select
 
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     strSQL = strSQL & " AND endTime >= '" & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & j.ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     strSQL = strSQL & " AND endTime >= " & CDate(indicateData.AddDays(i).ToString("yyyy/MM/dd") & " " & j.ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -138,14 +138,14 @@ Partial Public Class frmSchedule
         ' plus i + 1 days.
         For k = 24 To 35 + MidnightHour
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     strSQL = "startTime <= '" & CDate(indicateData.AddDays(i + 1).ToString("yyyy/MM/dd") & " " & (k - 24).ToString & ":00:00").ToString & "'"
                 Case Else
                     strSQL = "startTime <= " & CDate(indicateData.AddDays(i + 1).ToString("yyyy/MM/dd") & " " & (k - 24).ToString & ":00:00").ToOADate.ToString
             End Select
 
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     strSQL = strSQL & " AND endTime >= '" & CDate(indicateData.AddDays(i + 1).ToString("yyyy/MM/dd") & " " & (k - 24).ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     strSQL = strSQL & " AND endTime >= " & CDate(indicateData.AddDays(i + 1).ToString("yyyy/MM/dd") & " " & (k - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -172,9 +172,9 @@ Partial Public Class frmSchedule
 
         Try
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     adapter = New SQLiteDataAdapter(selectCommand, pbl_strConnectionString)
-                Case 1
+                Case DBTypes.Access
                     adapter = New OleDbDataAdapter(selectCommand, pbl_strConnectionString)
                 Case Else
                     adapter = New SqlDataAdapter(selectCommand, pbl_strConnectionString)
@@ -260,9 +260,9 @@ Partial Public Class frmSchedule
             If chkEditable.Checked = True Then      'ユーザーから「マウス決定値の登録」にチェックが入っている場合のみ実行
 
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         cn = New SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         cn = New OleDbConnection
                     Case Else
                         cn = New SqlConnection
@@ -307,7 +307,7 @@ Partial Public Class frmSchedule
                     SQL = SQL & " WHERE StaffID = " & grdShift.Item("StaffID", e.RowIndex).Value.ToString
 
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             SQL = SQL & " AND entryDate = '" & indicateData.AddDays(e.ColumnIndex - 2).ToShortDateString & "'"
                         Case Else
                             SQL = SQL & " AND entryDate = " & indicateData.AddDays(e.ColumnIndex - 2).ToOADate.ToString
@@ -325,7 +325,7 @@ Partial Public Class frmSchedule
                         SQL = SQL & grdShift.Item("StaffID", e.RowIndex).Value.ToString
 
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 SQL = SQL & ",'" & indicateData.AddDays(e.ColumnIndex - 2).ToShortDateString & "'"
                             Case Else
                                 SQL = SQL & "," & indicateData.AddDays(e.ColumnIndex - 2).ToOADate.ToString
@@ -334,7 +334,7 @@ Partial Public Class frmSchedule
                         SQL = SQL & "," & selectedPatID.ToString
 
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - 2).ToString("yyyy/MM/dd") & " " & wpStt(selectedPatID).ToString("HH:mm")).ToString & "'"
                                 ' An end that is not later than the start is placed on the
                                 ' following day, because column index minus 1 is one day after the
@@ -362,7 +362,7 @@ Partial Public Class frmSchedule
                         SQL = SQL & grdShift.Item("StaffID", e.RowIndex).Value.ToString
 
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 SQL = SQL & ",'" & indicateData.AddDays(e.ColumnIndex - 2).ToShortDateString & "'"
                             Case Else
                                 SQL = SQL & "," & indicateData.AddDays(e.ColumnIndex - 2).ToOADate.ToString
@@ -371,7 +371,7 @@ Partial Public Class frmSchedule
                         SQL = SQL & "," & selectedPatID.ToString
 
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - 2).ToString("yyyy/MM/dd") & " " & wpStt(selectedPatID).ToString("HH:mm")).ToString & "'"
                                 ' The same next-day rule applies to the out time.
                                 If wpOut(selectedPatID) > wpStt(selectedPatID) Then
@@ -394,7 +394,7 @@ Partial Public Class frmSchedule
                         SQL = SQL & grdShift.Item("StaffID", e.RowIndex).Value.ToString
 
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 SQL = SQL & ",'" & indicateData.AddDays(e.ColumnIndex - 2).ToShortDateString & "'"
                             Case Else
                                 SQL = SQL & "," & indicateData.AddDays(e.ColumnIndex - 2).ToOADate.ToString
@@ -403,7 +403,7 @@ Partial Public Class frmSchedule
                         SQL = SQL & ",0"
 
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 SQL = SQL & ",'" & CDate(indicateData.AddDays(e.ColumnIndex - If(wpIn(selectedPatID) > wpStt(selectedPatID), 2, 1)).ToString("yyyy/MM/dd") & " " & wpIn(selectedPatID).ToString("HH:mm")).ToString & "'"
                                 ' The after-break segment's start and end each move to the next
                                 ' day when they are not later than the start time.
@@ -431,7 +431,7 @@ Partial Public Class frmSchedule
                     SQL = SQL & " WHERE StaffID = " & grdShift.Item("StaffID", e.RowIndex).Value.ToString
 
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             SQL = SQL & " AND entryDate = '" & indicateData.AddDays(e.ColumnIndex - 2).ToShortDateString & "'"
                         Case Else
                             SQL = SQL & " AND entryDate = " & indicateData.AddDays(e.ColumnIndex - 2).ToOADate.ToString
@@ -449,9 +449,9 @@ Partial Public Class frmSchedule
                 For i = 0 To UBound(strSQL)
                     If strSQL(i) <> "" Then
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 cmd = New SQLiteCommand(strSQL(i), cn)
-                            Case 1
+                            Case DBTypes.Access
                                 cmd = New OleDbCommand(strSQL(i), cn)
                             Case Else
                                 cmd = New SqlCommand(strSQL(i), cn)

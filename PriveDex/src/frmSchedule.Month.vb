@@ -46,9 +46,9 @@ Partial Public Class frmSchedule
 
         'データアダプタ生成
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dataAdapter = New System.Data.SQLite.SQLiteDataAdapter(baseSQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 dataAdapter = New System.Data.OleDb.OleDbDataAdapter(baseSQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New System.Data.SqlClient.SqlDataAdapter(baseSQL, pbl_strConnectionString)
@@ -245,7 +245,7 @@ Partial Public Class frmSchedule
             ' DBType 1 builds IIF(cond, a, b) and the others build CASE WHEN cond THEN a ELSE b
             ' END. Each piece below is written in pairs, so every DBType branch must be kept in
             ' step.
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 csv_SqlStr = csv_SqlStr & ",    IIF("                                   'If文
             Else
                 csv_SqlStr = csv_SqlStr & ",    CASE WHEN"
@@ -258,7 +258,7 @@ Partial Public Class frmSchedule
             ' compare it with the OLE Automation day number, so a match needs entryDate stored at
             ' midnight.
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     csv_SqlStr = csv_SqlStr & " AND data_Schedule.entryDate = '" & indicateData.AddDays(i).ToShortDateString & "'"
                 Case Else
                     csv_SqlStr = csv_SqlStr & " AND data_Schedule.entryDate = " & indicateData.AddDays(i).ToOADate.ToString
@@ -271,7 +271,7 @@ Partial Public Class frmSchedule
             csv_SqlStr = csv_SqlStr & "     )"   'IsNothing()の括弧
             csv_SqlStr = csv_SqlStr & "     IS NULL"
 
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 csv_SqlStr = csv_SqlStr & " ,"
             Else
                 csv_SqlStr = csv_SqlStr & " THEN"
@@ -280,7 +280,7 @@ Partial Public Class frmSchedule
             ' A day with no schedule row shows the string -1.
             csv_SqlStr = csv_SqlStr & " '-1'"
 
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 csv_SqlStr = csv_SqlStr & " ,"
             Else
                 csv_SqlStr = csv_SqlStr & " ELSE"
@@ -290,7 +290,7 @@ Partial Public Class frmSchedule
             csv_SqlStr = csv_SqlStr & "      FROM data_Schedule"
             csv_SqlStr = csv_SqlStr & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     csv_SqlStr = csv_SqlStr & " AND data_Schedule.entryDate = '" & indicateData.AddDays(i).ToShortDateString & "'"
                 Case Else
                     csv_SqlStr = csv_SqlStr & " AND data_Schedule.entryDate = " & indicateData.AddDays(i).ToOADate.ToString
@@ -301,7 +301,7 @@ Partial Public Class frmSchedule
 
             csv_SqlStr = csv_SqlStr & "     )"   'Ifの条件の括弧
 
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 csv_SqlStr = csv_SqlStr & "     )"   'Ifの条件の括弧
             Else
                 csv_SqlStr = csv_SqlStr & "     END"
@@ -412,7 +412,7 @@ Partial Public Class frmSchedule
         '設定を集計用に調整する
         baseSQL = "SELECT  mst_Staff.StaffID"
         For i As Integer = 0 To cmbPat.Items.Count - 1
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 baseSQL = baseSQL & ",    IIF("                                   'If文
             Else
                 baseSQL = baseSQL & ",    CASE WHEN"
@@ -422,7 +422,7 @@ Partial Public Class frmSchedule
             baseSQL = baseSQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
 
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     baseSQL = baseSQL & " AND data_Schedule.entryDate >= '" & indicateData.ToShortDateString & "'"
                     ' The range is half-open up to the day after lastDay, so the whole last day is
                     ' counted even if entryDate holds a time.
@@ -436,7 +436,7 @@ Partial Public Class frmSchedule
             baseSQL = baseSQL & "     )"
             baseSQL = baseSQL & "     IS NULL"
 
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 baseSQL = baseSQL & " ,"
             Else
                 baseSQL = baseSQL & " THEN"
@@ -444,7 +444,7 @@ Partial Public Class frmSchedule
 
             baseSQL = baseSQL & " 0"
 
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 baseSQL = baseSQL & " ,"
             Else
                 baseSQL = baseSQL & " ELSE"
@@ -454,7 +454,7 @@ Partial Public Class frmSchedule
             baseSQL = baseSQL & "      FROM data_Schedule"
             baseSQL = baseSQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     baseSQL = baseSQL & " AND data_Schedule.entryDate >= '" & indicateData.ToShortDateString & "'"
                     baseSQL = baseSQL & " AND data_Schedule.entryDate < '" & lastDay.AddDays(1).ToShortDateString & "'"
                 Case Else
@@ -465,7 +465,7 @@ Partial Public Class frmSchedule
             baseSQL = baseSQL & "      AND data_Schedule.WorkPatID = " & cmbPat.Items.Item(i).itemdata.ToString
             baseSQL = baseSQL & "     )"
 
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 baseSQL = baseSQL & "     )"
             Else
                 baseSQL = baseSQL & "     END"
@@ -478,7 +478,7 @@ Partial Public Class frmSchedule
         Next
 
         '他休暇シフト用国民の日なども含めて集計
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             baseSQL = baseSQL & ",    IIF("                                   'If文
         Else
             baseSQL = baseSQL & ",    CASE WHEN"
@@ -488,7 +488,7 @@ Partial Public Class frmSchedule
         baseSQL = baseSQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
 
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 baseSQL = baseSQL & " AND data_Schedule.entryDate >= '" & indicateData.ToShortDateString & "'"
                 baseSQL = baseSQL & " AND data_Schedule.entryDate < '" & lastDay.AddDays(1).ToShortDateString & "'"
             Case Else
@@ -500,7 +500,7 @@ Partial Public Class frmSchedule
         baseSQL = baseSQL & "     )"
         baseSQL = baseSQL & "     IS NULL"
 
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             baseSQL = baseSQL & " ,"
         Else
             baseSQL = baseSQL & " THEN"
@@ -508,7 +508,7 @@ Partial Public Class frmSchedule
 
         baseSQL = baseSQL & " 0"
 
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             baseSQL = baseSQL & " ,"
         Else
             baseSQL = baseSQL & " ELSE"
@@ -518,7 +518,7 @@ Partial Public Class frmSchedule
         baseSQL = baseSQL & "      FROM data_Schedule"
         baseSQL = baseSQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 baseSQL = baseSQL & " AND data_Schedule.entryDate >= '" & indicateData.ToShortDateString & "'"
                 baseSQL = baseSQL & " AND data_Schedule.entryDate < '" & lastDay.AddDays(1).ToShortDateString & "'"
             Case Else
@@ -529,7 +529,7 @@ Partial Public Class frmSchedule
         baseSQL = baseSQL & "      AND data_Schedule.WorkPatID = 0"
         baseSQL = baseSQL & "     )"
 
-        If DBType = 1 Then
+        If DBType = DBTypes.Access Then
             baseSQL = baseSQL & "     )"
         Else
             baseSQL = baseSQL & "     END"

@@ -40,9 +40,9 @@ Partial Public Class frmSchedule
         ' DBType 0 is SQLite, 1 is OleDb, anything else SQL Server. Every command and adapter
         ' below must match this provider.
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cn = New SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 cn = New OleDb.OleDbConnection
             Case Else
                 cn = New SqlClient.SqlConnection
@@ -51,9 +51,9 @@ Partial Public Class frmSchedule
         cn.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New SQLiteCommand(Sql, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New OleDb.OleDbCommand(Sql, cn)
             Case Else
                 cm = New SqlClient.SqlCommand(Sql, cn)
@@ -81,9 +81,9 @@ Partial Public Class frmSchedule
         Sql = Sql & " FROM mst_Classify"
         Sql = Sql & " WHERE SectionID = " & CLng(cmbSection.SelectedItem.itemdata).ToString
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New SQLiteCommand(Sql, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New OleDb.OleDbCommand(Sql, cn)
             Case Else
                 cm = New SqlClient.SqlCommand(Sql, cn)
@@ -115,9 +115,9 @@ Partial Public Class frmSchedule
         Sql = Sql & " WHERE SectionID = " & CLng(cmbSection.SelectedItem.itemdata).ToString
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New SQLiteCommand(Sql, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New OleDb.OleDbCommand(Sql, cn)
             Case Else
                 cm = New SqlClient.SqlCommand(Sql, cn)
@@ -153,9 +153,9 @@ Partial Public Class frmSchedule
         Sql = Sql & " AND notIndicate = 0"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New SQLiteCommand(Sql, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New OleDb.OleDbCommand(Sql, cn)
             Case Else
                 cm = New SqlClient.SqlCommand(Sql, cn)
@@ -199,11 +199,11 @@ Partial Public Class frmSchedule
         Sql = Sql & " ORDER BY CloseDay"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 ' The adapter opens and closes its own connection from the string, since cn is
                 ' already closed.
                 dataAdapter = New SQLiteDataAdapter(Sql, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 dataAdapter = New System.Data.OleDb.OleDbDataAdapter(Sql, pbl_strConnectionString)
             Case Else
                 dataAdapter = New System.Data.SqlClient.SqlDataAdapter(Sql, pbl_strConnectionString)

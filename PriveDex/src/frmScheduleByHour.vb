@@ -79,9 +79,9 @@ Public Class frmScheduleByHour
         End If
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CN = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 CN = New OleDb.OleDbConnection
             Case Else
                 CN = New SqlConnection
@@ -93,9 +93,9 @@ Public Class frmScheduleByHour
         Dim CM
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CM = New System.Data.SQLite.SQLiteCommand(SQL, CN)
-            Case 1
+            Case DBTypes.Access
                 CM = New OleDb.OleDbCommand(SQL, CN)
             Case Else
                 CM = New SqlCommand(SQL, CN)
@@ -179,9 +179,9 @@ Public Class frmScheduleByHour
         SQL = SQL & " WHERE SectionID = " & cmbSection.SelectedItem.itemdata.ToString
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CN = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 CN = New OleDb.OleDbConnection
             Case Else
                 CN = New SqlConnection
@@ -191,9 +191,9 @@ Public Class frmScheduleByHour
         CN.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CM = New System.Data.SQLite.SQLiteCommand(SQL, CN)
-            Case 1
+            Case DBTypes.Access
                 CM = New OleDb.OleDbCommand(SQL, CN)
             Case Else
                 CM = New SqlCommand(SQL, CN)
@@ -215,9 +215,9 @@ Public Class frmScheduleByHour
         SQL = SQL & " AND mst_Staff.notIndicate = 0"
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CM = New System.Data.SQLite.SQLiteCommand(SQL, CN)
-            Case 1
+            Case DBTypes.Access
                 CM = New OleDb.OleDbCommand(SQL, CN)
             Case Else
                 CM = New SqlCommand(SQL, CN)
@@ -265,9 +265,9 @@ Public Class frmScheduleByHour
 
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CM = New System.Data.SQLite.SQLiteCommand(SQL, CN)
-            Case 1
+            Case DBTypes.Access
                 CM = New OleDb.OleDbCommand(SQL, CN)
             Case Else
                 CM = New SqlCommand(SQL, CN)
@@ -348,7 +348,7 @@ Public Class frmScheduleByHour
         SQL = SQL & " WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
 
         Select Case DBType
-            Case 2
+            Case DBTypes.SQLServer
                 ' The load range covers the selected day and the next, because the 32 shown hours
                 ' run into the next day. SQL Server compares date strings; the other two providers
                 ' compare OLE Automation date numbers, so their dates are stored in that form.
@@ -360,9 +360,9 @@ Public Class frmScheduleByHour
         End Select
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 dataAdapter = New System.Data.SQLite.SQLiteDataAdapter(SQL, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 dataAdapter = New OleDb.OleDbDataAdapter(SQL, pbl_strConnectionString)
             Case Else
                 dataAdapter = New SqlClient.SqlDataAdapter(SQL, pbl_strConnectionString)
@@ -420,9 +420,9 @@ Public Class frmScheduleByHour
 
                             ' A stored record that starts at or after the run's end (a later run's
                             ' record, or the next day's beyond the grid's hours) is not paired.
-                            If dRow1.Length > ScheduleID AndAlso dRow1(ScheduleID).Item("startTime") < IIf(DBType = 2, endTime, endTime.ToOADate) Then
+                            If dRow1.Length > ScheduleID AndAlso dRow1(ScheduleID).Item("startTime") < IIf(DBType = DBTypes.SQLServer, endTime, endTime.ToOADate) Then
                                 Select Case DBType
-                                    Case 2
+                                    Case DBTypes.SQLServer
                                         ' In these comparisons entryDate holds the stored record's
                                         ' endTime, not its entryDate column.
                                         startDate = dRow1(ScheduleID).Item("startTime")
@@ -437,7 +437,7 @@ Public Class frmScheduleByHour
                                 Else
                                     outSQL = outSQL & "UPDATE data_Schedule SET WorkPatID = 0"
                                     Select Case DBType
-                                        Case 2
+                                        Case DBTypes.SQLServer
                                             outSQL = outSQL & ", startTime = '" & startTime.ToString & "'"
                                             outSQL = outSQL & ", endTime = '" & endTime.ToString & "'"
                                             ' entryDate becomes the calendar date of the new
@@ -457,7 +457,7 @@ Public Class frmScheduleByHour
                                 outSQL = outSQL & "INSERT INTO data_Schedule (StaffID, entryDate, startTime, endTime) VALUES ("
                                 outSQL = outSQL & wpID.ToString
                                 Select Case DBType
-                                    Case 2
+                                    Case DBTypes.SQLServer
                                         outSQL = outSQL & ",'" & startTime.ToShortDateString & "'"
                                         outSQL = outSQL & ",'" & startTime.ToString & "'"
                                         outSQL = outSQL & ",'" & endTime.ToString & "'"
@@ -482,9 +482,9 @@ Public Class frmScheduleByHour
                 ' next day at 8 + MidnightHour, e.g. 13:00 when MidnightHour is 5.
                 endTime = CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (32 - (24 - MidnightHour)).ToString & ":00:00")
 
-                If dRow1.Length > ScheduleID AndAlso dRow1(ScheduleID).Item("startTime") < IIf(DBType = 2, endTime, endTime.ToOADate) Then
+                If dRow1.Length > ScheduleID AndAlso dRow1(ScheduleID).Item("startTime") < IIf(DBType = DBTypes.SQLServer, endTime, endTime.ToOADate) Then
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             startDate = dRow1(ScheduleID).Item("startTime")
                             entryDate = dRow1(ScheduleID).Item("endTime")
                         Case Else
@@ -497,7 +497,7 @@ Public Class frmScheduleByHour
                     Else
                         outSQL = outSQL & "UPDATE data_Schedule SET WorkPatID = 0"
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 outSQL = outSQL & ", startTime = '" & startTime.ToString & "'"
                                 ' endTime is only ever moved later here. A stored record that runs
                                 ' past the window end keeps its longer end, since the grid cannot
@@ -520,7 +520,7 @@ Public Class frmScheduleByHour
                     outSQL = outSQL & "INSERT INTO data_Schedule (StaffID, entryDate, startTime, endTime) VALUES ("
                     outSQL = outSQL & wpID.ToString
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             outSQL = outSQL & ",'" & startTime.ToShortDateString & "'"
                             outSQL = outSQL & ",'" & startTime.ToString & "'"
                             outSQL = outSQL & ",'" & endTime.ToString & "'"
@@ -535,7 +535,7 @@ Public Class frmScheduleByHour
 
             For di = ScheduleID To dRow1.Length - 1
                 Select Case DBType
-                    Case 2
+                    Case DBTypes.SQLServer
                         startDate = dRow1(di).Item("startTime")
                         entryDate = dRow1(di).Item("endTime")
                     Case Else
@@ -555,7 +555,7 @@ Public Class frmScheduleByHour
                     Else
                         outSQL = outSQL & "UPDATE data_Schedule SET WorkPatID = 0"
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 outSQL = outSQL & ", startTime = '" & selectedSchedDate.AddDays(1).AddHours(8 + MidnightHour).ToString & "'"
                                 outSQL = outSQL & ", entryDate = '" & selectedSchedDate.AddDays(1).AddHours(8 + MidnightHour).ToShortDateString & "'"
                             Case Else
@@ -575,9 +575,9 @@ Public Class frmScheduleByHour
             Dim CMu
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     CNu = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     CNu = New OleDb.OleDbConnection
                 Case Else
                     CNu = New SqlClient.SqlConnection
@@ -586,9 +586,9 @@ Public Class frmScheduleByHour
             CNu.Open()
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     CMu = New System.Data.SQLite.SQLiteCommand(outSQL, CNu)
-                Case 1
+                Case DBTypes.Access
                     CMu = New OleDb.OleDbCommand(outSQL, CNu)
                 Case Else
                     CMu = New SqlClient.SqlCommand(outSQL, CNu)
@@ -610,7 +610,7 @@ Public Class frmScheduleByHour
         flgHyouji = True
         SQL = "SELECT  mst_Staff.StaffID, mst_Staff.StaffName"
         For hour As Integer = MidnightHour To 23
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 ' DBType 1 writes the conditional as IIF and the others as CASE WHEN. Both forms
                 ' yield the same H columns.
                 SQL = SQL & ", IIF("
@@ -621,7 +621,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "         FROM data_Schedule"
             SQL = SQL & "         WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -633,13 +633,13 @@ Public Class frmScheduleByHour
             ' before the hour and ends at or after the next hour. When a record does cover it, the
             ' cell holds that record's WorkPatID.
             SQL = SQL & "     IS NULL"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " THEN"
             End If
             SQL = SQL & " '-1'"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " ELSE"
@@ -648,7 +648,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      FROM data_Schedule"
             SQL = SQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -656,7 +656,7 @@ Public Class frmScheduleByHour
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToOADate.ToString
             End Select
             SQL = SQL & "     )"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & "     )"
             Else
                 SQL = SQL & "     END"
@@ -667,7 +667,7 @@ Public Class frmScheduleByHour
         ' MidnightHour, which with the first loop gives 32 hour columns. With MidnightHour 5 that
         ' is H5 to H23 plus H24 to H36.
         For hour As Integer = 24 To 31 + MidnightHour
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & ", IIF("
             Else
                 SQL = SQL & ", CASE WHEN"
@@ -676,7 +676,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      FROM data_Schedule"
             SQL = SQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -685,13 +685,13 @@ Public Class frmScheduleByHour
             End Select
             SQL = SQL & "     )"
             SQL = SQL & "     IS NULL"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " THEN"
             End If
             SQL = SQL & " '-1'"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " ELSE"
@@ -700,7 +700,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      FROM data_Schedule"
             SQL = SQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -708,7 +708,7 @@ Public Class frmScheduleByHour
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString
             End Select
             SQL = SQL & "     )"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & "     )"
             Else
                 SQL = SQL & "     END"
@@ -782,7 +782,7 @@ Public Class frmScheduleByHour
             If hour > MidnightHour Then
                 SQL = SQL & ","
             End If
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " IIF("
             Else
                 SQL = SQL & " CASE WHEN"
@@ -792,7 +792,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      INNER JOIN mst_Staff ON mst_Staff.StaffID = data_Schedule.StaffID)"
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -801,13 +801,13 @@ Public Class frmScheduleByHour
             End Select
             SQL = SQL & "     )"
             SQL = SQL & "     IS NULL"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " THEN"
             End If
             SQL = SQL & " '0'"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " ELSE"
@@ -817,7 +817,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      INNER JOIN mst_Staff ON mst_Staff.StaffID = data_Schedule.StaffID)"
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -825,7 +825,7 @@ Public Class frmScheduleByHour
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToOADate.ToString
             End Select
             SQL = SQL & "     )"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & "     )"
             Else
                 SQL = SQL & "     END"
@@ -833,7 +833,7 @@ Public Class frmScheduleByHour
             SQL = SQL & " AS H" & hour.ToString
         Next hour
         For hour As Integer = 24 To 31 + MidnightHour
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & ", IIF("
             Else
                 SQL = SQL & ", CASE WHEN"
@@ -843,7 +843,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      INNER JOIN mst_Staff ON mst_Staff.StaffID = data_Schedule.StaffID)"
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -852,13 +852,13 @@ Public Class frmScheduleByHour
             End Select
             SQL = SQL & "     )"
             SQL = SQL & "     IS NULL"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " THEN"
             End If
             SQL = SQL & " '0'"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & " ,"
             Else
                 SQL = SQL & " ELSE"
@@ -868,7 +868,7 @@ Public Class frmScheduleByHour
             SQL = SQL & "      INNER JOIN mst_Staff ON mst_Staff.StaffID = data_Schedule.StaffID)"
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
                     SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
                 Case Else
@@ -876,7 +876,7 @@ Public Class frmScheduleByHour
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString
             End Select
             SQL = SQL & "     )"
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 SQL = SQL & "     )"
             Else
                 SQL = SQL & "     END"
@@ -889,9 +889,9 @@ Public Class frmScheduleByHour
         Dim DR
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CN = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 CN = New OleDb.OleDbConnection
             Case Else
                 CN = New SqlConnection
@@ -900,9 +900,9 @@ Public Class frmScheduleByHour
         CN.Open()
 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 CM = New System.Data.SQLite.SQLiteCommand(SQL, CN)
-            Case 1
+            Case DBTypes.Access
                 CM = New OleDb.OleDbCommand(SQL, CN)
             Case Else
                 CM = New SqlCommand(SQL, CN)
@@ -993,9 +993,9 @@ Public Class frmScheduleByHour
             Dim dataAdapter
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     dataAdapter = New System.Data.SQLite.SQLiteDataAdapter(selectCommand, pbl_strConnectionString)
-                Case 1
+                Case DBTypes.Access
                     dataAdapter = New OleDb.OleDbDataAdapter(selectCommand, pbl_strConnectionString)
                 Case Else
                     dataAdapter = New SqlClient.SqlDataAdapter(selectCommand, pbl_strConnectionString)

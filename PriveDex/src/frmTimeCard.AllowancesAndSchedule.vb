@@ -64,7 +64,7 @@ Partial Public Class frmTimeCard
         Select Case DBType
             ' DBType 2 compares dates as quoted strings. Every other type compares the numeric OLE
             ' date, including the SqlClient fallback used for any value other than 0 or 1.
-            Case 2
+            Case DBTypes.SQLServer
                 StrSql += " AND appDate = '" & lastDay.ToShortDateString & "'"
             Case Else
                 StrSql += " AND appDate = " & lastDay.ToOADate.ToString
@@ -72,9 +72,9 @@ Partial Public Class frmTimeCard
 
         '//処理データセット
         Select Case DBType
-            Case 1
+            Case DBTypes.Access
                 cnn = New System.Data.OleDb.OleDbConnection
-            Case 0
+            Case DBTypes.SQLite
                 cnn = New System.Data.SQLite.SQLiteConnection
             Case Else
                 cnn = New SqlClient.SqlConnection
@@ -86,9 +86,9 @@ Partial Public Class frmTimeCard
         '//登録処理
 
         Select Case DBType
-            Case 1
+            Case DBTypes.Access
                 cmd = New System.Data.OleDb.OleDbCommand(StrSql, cnn)
-            Case 0
+            Case DBTypes.SQLite
                 cmd = New System.Data.SQLite.SQLiteCommand(StrSql, cnn)
             Case Else
                 cmd = New SqlClient.SqlCommand(StrSql, cnn)
@@ -158,7 +158,7 @@ Partial Public Class frmTimeCard
             StrSql = "SELECT startTime, endTime, entryDate FROM data_Schedule"
             StrSql += " WHERE StaffID = " & lstStaff.SelectedItem.itemdata.ToString
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     StrSql += " AND entryDate >= '" & indicateData.ToShortDateString & "'"
                     ' The upper bound is the day after lastDay and is exclusive, so shifts on any
                     ' hour of lastDay are included.
@@ -170,9 +170,9 @@ Partial Public Class frmTimeCard
 
             '//処理データセット
             Select Case DBType
-                Case 1
+                Case DBTypes.Access
                     DtaAdp = New System.Data.OleDb.OleDbDataAdapter(StrSql, pbl_strConnectionString)
-                Case 0
+                Case DBTypes.SQLite
                     DtaAdp = New System.Data.SQLite.SQLiteDataAdapter(StrSql, pbl_strConnectionString)
                 Case Else
                     DtaAdp = New SqlClient.SqlDataAdapter(StrSql, pbl_strConnectionString)
@@ -184,9 +184,9 @@ Partial Public Class frmTimeCard
 
             '//処理データセットの設定
             Select Case DBType
-                Case 1
+                Case DBTypes.Access
                     cnn = New System.Data.OleDb.OleDbConnection
-                Case 0
+                Case DBTypes.SQLite
                     cnn = New System.Data.SQLite.SQLiteConnection
                 Case Else
                     cnn = New SqlClient.SqlConnection
@@ -198,7 +198,7 @@ Partial Public Class frmTimeCard
             For intCou = 0 To dtsYotei.Tables(0).Rows.Count - 1
 
                 Select Case DBType
-                    Case 2
+                    Case DBTypes.SQLServer
                         DtSt = CDate(dtsYotei.Tables(0).Rows(intCou).Item("startTime"))
                         DtEd = CDate(dtsYotei.Tables(0).Rows(intCou).Item("endTime"))
                     Case Else
@@ -215,7 +215,7 @@ Partial Public Class frmTimeCard
                 StrSql += " AND recordType = 0"
                 '//登録の場合、更新の場合の処理（２度押し防止にもなる）
                 Select Case DBType
-                    Case 2
+                    Case DBTypes.SQLServer
                         ' The match is on the exact time, so a record that differs by even a
                         ' second is treated as new and inserted.
                         StrSql += " AND recordTime = '" & DtSt.ToString & "'"
@@ -224,9 +224,9 @@ Partial Public Class frmTimeCard
                 End Select
 
                 Select Case DBType
-                    Case 1
+                    Case DBTypes.Access
                         Cmd = New System.Data.OleDb.OleDbCommand(StrSql, cnn)
-                    Case 0
+                    Case DBTypes.SQLite
                         Cmd = New System.Data.SQLite.SQLiteCommand(StrSql, cnn)
                     Case Else
                         Cmd = New SqlClient.SqlCommand(StrSql, cnn)
@@ -245,7 +245,7 @@ Partial Public Class frmTimeCard
                         StrSql += " AND recordType = 0"
                         '//登録の場合、更新の場合の処理（２度押し防止にもなる）
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 StrSql += " AND recordTime = '" & DtSt.ToString & "'"
                             Case Else
                                 StrSql += " AND recordTime = " & DtSt.ToOADate.ToString
@@ -266,7 +266,7 @@ Partial Public Class frmTimeCard
                     StrSql += ") VALUES ("
                     StrSql &= lstStaff.SelectedItem.itemdata
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             StrSql += ", '" & DtSt.ToString & "'"
                             StrSql += ", '" & setDate.ToString & "'"
                         Case Else
@@ -283,9 +283,9 @@ Partial Public Class frmTimeCard
                 If StrSql <> "" Then
                     '//処理データセット
                     Select Case DBType
-                        Case 1
+                        Case DBTypes.Access
                             Cmd = New System.Data.OleDb.OleDbCommand(StrSql, cnn)
-                        Case 0
+                        Case DBTypes.SQLite
                             Cmd = New System.Data.SQLite.SQLiteCommand(StrSql, cnn)
                         Case Else
                             Cmd = New SqlClient.SqlCommand(StrSql, cnn)
@@ -306,16 +306,16 @@ Partial Public Class frmTimeCard
                 StrSql += " AND recordType = 1"
                 '//登録の場合、更新の場合の処理（２度押し防止にもなる）
                 Select Case DBType
-                    Case 2
+                    Case DBTypes.SQLServer
                         StrSql += " AND recordTime = '" & DtEd.ToString & "'"
                     Case Else
                         StrSql += " AND recordTime = " & DtEd.ToOADate.ToString
                 End Select
 
                 Select Case DBType
-                    Case 1
+                    Case DBTypes.Access
                         Cmd = New System.Data.OleDb.OleDbCommand(StrSql, cnn)
-                    Case 0
+                    Case DBTypes.SQLite
                         Cmd = New System.Data.SQLite.SQLiteCommand(StrSql, cnn)
                     Case Else
                         Cmd = New SqlClient.SqlCommand(StrSql, cnn)
@@ -332,7 +332,7 @@ Partial Public Class frmTimeCard
                         StrSql += " AND recordType = 1"
                         '//登録の場合、更新の場合の処理（２度押し防止にもなる）
                         Select Case DBType
-                            Case 2
+                            Case DBTypes.SQLServer
                                 StrSql += " AND recordTime = '" & DtEd.ToString & "'"
                             Case Else
                                 StrSql += " AND recordTime = " & DtEd.ToOADate.ToString
@@ -354,7 +354,7 @@ Partial Public Class frmTimeCard
                     StrSql += ") VALUES ("
                     StrSql &= lstStaff.SelectedItem.itemdata
                     Select Case DBType
-                        Case 2
+                        Case DBTypes.SQLServer
                             StrSql += ", '" & DtEd.ToString & "'"
                             StrSql += ", '" & setDate.ToString & "'"
                         Case Else
@@ -368,9 +368,9 @@ Partial Public Class frmTimeCard
                 If StrSql <> "" Then
                     '//処理データセット
                     Select Case DBType
-                        Case 1
+                        Case DBTypes.Access
                             Cmd = New System.Data.OleDb.OleDbCommand(StrSql, cnn)
-                        Case 0
+                        Case DBTypes.SQLite
                             Cmd = New System.Data.SQLite.SQLiteCommand(StrSql, cnn)
                         Case Else
                             Cmd = New SqlClient.SqlCommand(StrSql, cnn)

@@ -50,11 +50,11 @@ Partial Public Class frmTimeCard
             ' 510 becomes 8:30. Minutes are not zero-padded, so 540 becomes 9:0. Each DBType
             ' branch uses its own concatenation and truncation syntax. Only the SQLite branch puts
             ' a space before the time.
-            Case 0
+            Case DBTypes.SQLite
                 SQL = "SELECT TimeZoneName || ' ' " & _
                            "|| FLOOR(startTime/60) || ':' " & _
                            "|| (startTime-FLOOR(startTime/60)*60) || '～' AS TimeZoneName"
-            Case 1
+            Case DBTypes.Access
                 SQL = "SELECT TimeZoneName + LTRIM(STR(INT(startTime/60))) + ':' " & _
                            "+ LTRIM(STR(startTime-INT(startTime/60)*60)) + '～' AS TimeZoneName"
             Case Else
@@ -156,7 +156,7 @@ Partial Public Class frmTimeCard
             ' Automation date number for every other type. It must match how SaralyCloseDate was
             ' stored for that database.
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     SQL = SQL & " AND SaralyCloseDate = '" & lastDay.ToShortDateString & "'"
                 Case Else
                     SQL = SQL & " AND SaralyCloseDate = " & lastDay.ToOADate.ToString
@@ -166,10 +166,10 @@ Partial Public Class frmTimeCard
             ' run time against whichever provider class was created.
             Dim cn
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cn = New SQLite.SQLiteConnection
 
-                Case 1
+                Case DBTypes.Access
                     cn = New OleDbConnection
 
                 Case Else
@@ -181,10 +181,10 @@ Partial Public Class frmTimeCard
 
             Dim com
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     com = New SQLite.SQLiteCommand(SQL, cn)
 
-                Case 1
+                Case DBTypes.Access
                     com = New OleDbCommand(SQL, cn)
 
                 Case Else

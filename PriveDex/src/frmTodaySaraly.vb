@@ -80,9 +80,9 @@ Public Class frmTodaySaraly
         '接続オブジェクト作成
         Select Case DBType
             ' DBType 0 is SQLite, 1 is OLE DB, and any other value is SQL Server.
-            Case 0
+            Case DBTypes.SQLite
                 sqlCnct = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 sqlCnct = New System.Data.OleDb.OleDbConnection
             Case Else
                 sqlCnct = New System.Data.SqlClient.SqlConnection
@@ -92,9 +92,9 @@ Public Class frmTodaySaraly
         sqlCnct.Open()
         'データ取得コマンド作成
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 sqlComm = New System.Data.SQLite.SQLiteCommand(sql, sqlCnct)
-            Case 1
+            Case DBTypes.Access
                 sqlComm = New System.Data.OleDb.OleDbCommand(sql, sqlCnct)
             Case Else
                 sqlComm = New System.Data.SqlClient.SqlCommand(sql, sqlCnct)
@@ -180,9 +180,9 @@ Public Class frmTodaySaraly
 
             '接続オブジェクト作成
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     sqlCnct = New System.Data.SQLite.SQLiteConnection
-                Case 1
+                Case DBTypes.Access
                     sqlCnct = New System.Data.OleDb.OleDbConnection
                 Case Else
                     sqlCnct = New System.Data.SqlClient.SqlConnection
@@ -192,9 +192,9 @@ Public Class frmTodaySaraly
             sqlCnct.Open()
             'データ取得コマンド作成
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     sqlComm = New System.Data.SQLite.SQLiteCommand(sql, sqlCnct)
-                Case 1
+                Case DBTypes.Access
                     sqlComm = New System.Data.OleDb.OleDbCommand(sql, sqlCnct)
                 Case Else
                     sqlComm = New System.Data.SqlClient.SqlCommand(sql, sqlCnct)
@@ -355,9 +355,9 @@ Public Class frmTodaySaraly
 
         '＊＊データアダプタの作成 
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 adp = New System.Data.SQLite.SQLiteDataAdapter(sql, pbl_strConnectionString)
-            Case 1
+            Case DBTypes.Access
                 adp = New System.Data.OleDb.OleDbDataAdapter(sql, pbl_strConnectionString)
             Case Else
                 adp = New System.Data.SqlClient.SqlDataAdapter(sql, pbl_strConnectionString)
@@ -371,9 +371,9 @@ Public Class frmTodaySaraly
         sectionUpNomalDayWithHoliday = upNomalDayWithHoliday
         '接続オブジェクト作成
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 sqlCnct = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 sqlCnct = New System.Data.OleDb.OleDbConnection
             Case Else
                 sqlCnct = New System.Data.SqlClient.SqlConnection
@@ -461,9 +461,9 @@ Public Class frmTodaySaraly
 
             sql &= " ORDER BY startTime"
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     sqlComm = New System.Data.SQLite.SQLiteCommand(sql, sqlCnct)
-                Case 1
+                Case DBTypes.Access
                     sqlComm = New System.Data.OleDb.OleDbCommand(sql, sqlCnct)
                 Case Else
                     sqlComm = New System.Data.SqlClient.SqlCommand(sql, sqlCnct)

@@ -76,9 +76,9 @@ Public Class frmTodayTimeCard
         Select Case DBType
             ' DBType 0 is SQLite, 1 is OleDb, and any other value is SqlClient. Late-bound Object
             ' lets the same calls work for all three.
-            Case 0
+            Case DBTypes.SQLite
                 cn = New System.Data.SQLite.SQLiteConnection()
-            Case 1
+            Case DBTypes.Access
                 cn = New System.Data.OleDb.OleDbConnection()
             Case Else
                 cn = New System.Data.SqlClient.SqlConnection()
@@ -90,9 +90,9 @@ Public Class frmTodayTimeCard
 
         ' コマンドオブジェクトのインスタンス化
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 cm = New System.Data.SQLite.SQLiteCommand(sql, cn)
-            Case 1
+            Case DBTypes.Access
                 cm = New System.Data.OleDb.OleDbCommand(sql, cn)
             Case Else
                 cm = New System.Data.SqlClient.SqlCommand(sql, cn)
@@ -166,9 +166,9 @@ Public Class frmTodayTimeCard
 
             '接続文字列の設定ファイル読み込み
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cn = New System.Data.SQLite.SQLiteConnection()
-                Case 1
+                Case DBTypes.Access
                     cn = New System.Data.OleDb.OleDbConnection()
                 Case Else
                     cn = New System.Data.SqlClient.SqlConnection()
@@ -180,9 +180,9 @@ Public Class frmTodayTimeCard
 
             ' コマンドオブジェクトのインスタンス化
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     cm = New System.Data.SQLite.SQLiteCommand(sql, cn)
-                Case 1
+                Case DBTypes.Access
                     cm = New System.Data.OleDb.OleDbCommand(sql, cn)
                 Case Else
                     cm = New System.Data.SqlClient.SqlCommand(sql, cn)

@@ -104,17 +104,17 @@ Module mdlMain
                 End Try
             End If
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     pbl_strConnectionString = "Data Source=bssift.db"
-                Case 1
+                Case DBTypes.Access
                     If Not System.IO.File.Exists(pbl_strAppPath & "\shiftdb.mdb") Then
                         MsgBox("MDBのファイルが存在しません。インターネットに接続できる環境でソフトを起動していただくと、ファイルが自動的にダウンロードされます。その後でデータベースタイプをMDBにご変更ください。")
-                        DBType = 0
+                        DBType = DBTypes.SQLite
                         pbl_strConnectionString = "Data Source=bssift.db"
                     Else
                         pbl_strConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & pbl_strMdbFilePath & ";Jet OLEDB:Database Password=" & pbl_strMdbPassword & ";"
                     End If
-                Case 2
+                Case DBTypes.SQLServer
                     If ServerName = "" Then
                         If MsgBox("このコンピュータの中にデータベースがありますか？他のコンピュータやサーバーなどにデータベースがある場合は「いいえ」をクリックして下さい。", MsgBoxStyle.YesNo) = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             ServerName = System.Environment.MachineName
@@ -244,9 +244,9 @@ Module mdlMain
 
         Dim m_SQLCon
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 m_SQLCon = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 m_SQLCon = New System.Data.OleDb.OleDbConnection
             Case Else
                 m_SQLCon = New System.Data.SqlClient.SqlConnection
@@ -262,7 +262,7 @@ Module mdlMain
             m_strSQL = "DELETE FROM data_ReciptSaraly"
             m_strSQL = m_strSQL & " WHERE StaffID = " & intStaffID.ToString
             Select Case DBType
-                Case 2
+                Case DBTypes.SQLServer
                     m_strSQL = m_strSQL & " AND SaralyCloseDate >= '" & startDate.ToShortDateString & "'"
                     m_strSQL = m_strSQL & " AND SaralyCloseDate < '" & endDate.ToShortDateString & "'"
                 Case Else
@@ -271,9 +271,9 @@ Module mdlMain
             End Select
 
             Select Case DBType
-                Case 0
+                Case DBTypes.SQLite
                     m_sqlCom = New System.Data.SQLite.SQLiteCommand(m_strSQL, m_SQLCon)
-                Case 1
+                Case DBTypes.Access
                     m_sqlCom = New System.Data.OleDb.OleDbCommand(m_strSQL, m_SQLCon)
                 Case Else
                     m_sqlCom = New System.Data.SqlClient.SqlCommand(m_strSQL, m_SQLCon)
@@ -293,9 +293,9 @@ Module mdlMain
         m_strSQL = m_strSQL & " WHERE ItemName = @ItemName"
         Dim m_SQLCon
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 m_SQLCon = New System.Data.SQLite.SQLiteConnection
-            Case 1
+            Case DBTypes.Access
                 m_SQLCon = New System.Data.OleDb.OleDbConnection
             Case Else
                 m_SQLCon = New System.Data.SqlClient.SqlConnection
@@ -306,9 +306,9 @@ Module mdlMain
 
         Dim m_objCom
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 m_objCom = New System.Data.SQLite.SQLiteCommand(m_strSQL, m_SQLCon)
-            Case 1
+            Case DBTypes.Access
                 m_objCom = New System.Data.OleDb.OleDbCommand(m_strSQL, m_SQLCon)
             Case Else
                 m_objCom = New System.Data.SqlClient.SqlCommand(m_strSQL, m_SQLCon)

@@ -443,7 +443,7 @@ Module mdlStd
                 ' Server. QuoteIdentifier, DBtoCSV and CSVtoDB use the same split.
                 DBType = GetProfilebytext("DBType", "", pbl_strIniFilePath)
             Catch ex As Exception
-                DBType = 0
+                DBType = DBTypes.SQLite
             End Try
 
 
@@ -637,7 +637,7 @@ Module mdlStd
             pbl_MonthSpanFrom = 1
             pbl_MonthSpanTo = 12
 
-            DBType = 0
+            DBType = DBTypes.SQLite
 
             ret = SaveIniFile()
 
@@ -679,9 +679,9 @@ Module mdlStd
     ''' </summary>
     Private Function QuoteIdentifier(ByVal name As String) As String
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Return """" & name.Replace("""", """""") & """"
-            Case 1
+            Case DBTypes.Access
                 If name.IndexOfAny(New Char() {"["c, "]"c}) >= 0 Then
                     Throw New ArgumentException(name)
                 End If
@@ -846,7 +846,7 @@ Module mdlStd
 
             Dim tt As Boolean = False
             'テーブル名を取得する
-            If DBType = 1 Then
+            If DBType = DBTypes.Access Then
                 Cn2 = New OleDb.OleDbConnection
                 Cn2.ConnectionString = pbl_strConnectionString
                 Cn2.open()
@@ -891,9 +891,9 @@ Module mdlStd
                 End Select
 
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         Cn2 = New SQLite.SQLiteConnection
-                    Case 1
+                    Case DBTypes.Access
                         Cn2 = New OleDb.OleDbConnection
 
                     Case Else
@@ -904,9 +904,9 @@ Module mdlStd
                 Cn2.Open()
 
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         Cmd2 = New SQLite.SQLiteCommand(syori2, Cn2)
-                    Case 1
+                    Case DBTypes.Access
                         Cmd2 = New OleDb.OleDbCommand(syori2, Cn2)
                     Case Else
                         Cmd2 = New SqlClient.SqlCommand(syori2, Cn2)
@@ -1079,10 +1079,10 @@ Module mdlStd
 
         Dim Cn As Object
         Select Case DBType
-            Case 0
+            Case DBTypes.SQLite
                 Cn = New SQLite.SQLiteConnection
 
-            Case 1
+            Case DBTypes.Access
                 Cn = New OleDb.OleDbConnection
 
             Case Else
@@ -1168,9 +1168,9 @@ Module mdlStd
                 ' below is skipped.
                 SQLstr = "SET IDENTITY_INSERT " & quotedTable & " ON;"
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         CMD = New SQLite.SQLiteCommand(SQLstr, Cn)
-                    Case 1
+                    Case DBTypes.Access
                         CMD = New OleDb.OleDbCommand(SQLstr, Cn)
                     Case Else
                         CMD = New SqlClient.SqlCommand(SQLstr, Cn)
@@ -1187,9 +1187,9 @@ Module mdlStd
                 '２．既存データを削除する
                 SQLstr = "DELETE FROM " & quotedTable & ";"
                 Select Case DBType
-                    Case 0
+                    Case DBTypes.SQLite
                         CMD = New SQLite.SQLiteCommand(SQLstr, Cn)
-                    Case 1
+                    Case DBTypes.Access
                         CMD = New OleDb.OleDbCommand(SQLstr, Cn)
                     Case Else
                         CMD = New SqlClient.SqlCommand(SQLstr, Cn)
@@ -1226,7 +1226,7 @@ Module mdlStd
                                 If j > 0 Then
                                     columnName = columnName & ","
                                 End If
-                                If DBType = 1 Then
+                                If DBType = DBTypes.Access Then
                                     ' These four names are stored in Access with a dbname_ prefix,
                                     ' which DBtoCSV removed on export.
                                     If RColumnName(j) = "Month" Or RColumnName(j) = "date" Or RColumnName(j) = "PassWord" Or RColumnName(j) = "memo" Then
@@ -1264,9 +1264,9 @@ Module mdlStd
                         syori2 = "INSERT INTO " & quotedTable & "(" & columnName & ") VALUES (" & itemVal & ");"
 
                         Select Case DBType
-                            Case 0
+                            Case DBTypes.SQLite
                                 CMD = New SQLite.SQLiteCommand(syori2, Cn)
-                            Case 1
+                            Case DBTypes.Access
                                 CMD = New OleDb.OleDbCommand(syori2, Cn)
                             Case Else
                                 CMD = New SqlClient.SqlCommand(syori2, Cn)
@@ -1282,9 +1282,9 @@ Module mdlStd
                 If okFlg Then
                     SQLstr = "SET IDENTITY_INSERT " & quotedTable & " OFF;"
                     Select Case DBType
-                        Case 0
+                        Case DBTypes.SQLite
                             CMD = New SQLite.SQLiteCommand(SQLstr, Cn)
-                        Case 1
+                        Case DBTypes.Access
                             CMD = New OleDb.OleDbCommand(SQLstr, Cn)
                         Case Else
                             CMD = New SqlClient.SqlCommand(SQLstr, Cn)
