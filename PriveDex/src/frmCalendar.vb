@@ -58,11 +58,11 @@ Public Class frmCalendar
         ' Optional leading item with ID 0: subeteType 0 adds なし, 1 adds 全て, and 2 adds 選択して下さい.
         If Subete = True Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toLst.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toLst.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toLst.Items.Add(New MyList("選択して下さい", 0, ""))
             End Select
         End If

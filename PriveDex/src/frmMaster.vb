@@ -111,11 +111,11 @@ Public Class frmMaster
         toLst.Items.Clear()
         If Subete = True Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toLst.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toLst.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toLst.Items.Add(New MyList("選択して下さい", 0, ""))
                 Case Else
 
@@ -181,11 +181,11 @@ Public Class frmMaster
         toCmb.Items.Clear()
         If Subete = True Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toCmb.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
                 Case Else
 

@@ -47,11 +47,11 @@ Partial Public Class frmMasterBySection
         ' The leading entry always carries ID 0. A subeteType other than 0, 1 or 2 adds no entry.
         If Subete = True Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toLst.Items.Add(New MyList("なし", CInt(0), ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toLst.Items.Add(New MyList("全て", CInt(0), ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toLst.Items.Add(New MyList("選択して下さい", CInt(0), ""))
             End Select
         End If

@@ -58,11 +58,11 @@ Partial Public Class frmMstStaff
         toLst.Items.Clear()
         If Subete Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toLst.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toLst.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toLst.Items.Add(New MyList("選択して下さい", 0, ""))
             End Select
         End If
@@ -133,15 +133,15 @@ Partial Public Class frmMstStaff
         toCmb.Items.Clear()
         If Subete Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toCmb.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
                 ' Type 3 adds two fixed entries with IDs 0 and -1, so database rows start at index
                 ' 2.
-                Case 3
+                Case ToriatukaiCode.Huka
                     toCmb.Items.Add(New MyList("なし", 0, ""))
                     toCmb.Items.Add(New MyList("出勤不可", -1, ""))
             End Select

@@ -136,7 +136,7 @@ Partial Public Class frmMstStaff
         HyoujiItem(3).HjName = "割増値"
 
         For cntItem = 0 To 3
-            HyoujiItem(cntItem).Type = 0
+            HyoujiItem(cntItem).Type = INDICATE_STRING
             HyoujiItem(cntItem).Align = DataGridViewContentAlignment.MiddleLeft
             HyoujiItem(cntItem).ReadOn = True
             HyoujiItem(cntItem).Haba = 120
@@ -148,7 +148,7 @@ Partial Public Class frmMstStaff
         HyoujiItem(1).Align = DataGridViewContentAlignment.MiddleCenter
         HyoujiItem(2).ReadOn = False
         HyoujiItem(3).ReadOn = False
-        HyoujiItem(2).Type = 2
+        HyoujiItem(2).Type = INDICATE_COMBO
         HyoujiItem(2).DtSorce = upPatData
         HyoujiItem(2).ComVal = "upTypeID"
         HyoujiItem(2).DispM = "upTypeName"
@@ -220,7 +220,7 @@ Partial Public Class frmMstStaff
         HyoujiItem(3).HjName = "割増値"
 
         For cntItem = 0 To 3
-            HyoujiItem(cntItem).Type = 0
+            HyoujiItem(cntItem).Type = INDICATE_STRING
             HyoujiItem(cntItem).Align = DataGridViewContentAlignment.MiddleLeft
             HyoujiItem(cntItem).ReadOn = False
             HyoujiItem(cntItem).Haba = 120
@@ -231,7 +231,7 @@ Partial Public Class frmMstStaff
         HyoujiItem(0).IME = ImeMode.Hiragana
         HyoujiItem(1).Align = DataGridViewContentAlignment.MiddleCenter
         HyoujiItem(1).ReadOn = True
-        HyoujiItem(2).Type = 2
+        HyoujiItem(2).Type = INDICATE_COMBO
         HyoujiItem(2).DtSorce = upPatData
         HyoujiItem(2).ComVal = "upTypeID"
         HyoujiItem(2).DispM = "upTypeName"

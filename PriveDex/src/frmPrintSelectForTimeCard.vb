@@ -13,19 +13,19 @@ Public Class frmPrintSelectForTimeCard
 
     Private Sub btnPrintMeisai_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintMeisai.Click
         forCSV = False
-        OutState = 1
+        OutState = enmPrintOutType.ptoSlip
         Me.Close()
     End Sub
 
     Private Sub btnCSVTimeCard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCSVTimeCard.Click
         forCSV = True
-        OutState = 1
+        OutState = enmPrintOutType.ptoSlip
         Me.Close()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         forCSV = False
-        OutState = 2
+        OutState = enmPrintOutType.ptoDakoku
         Me.Close()
     End Sub
 

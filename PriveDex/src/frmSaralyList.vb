@@ -136,13 +136,13 @@ Public Class frmSaralyList
         If Subete = True Then
             ' subeteType 3 adds 出勤不可 with ID -1; the others use ID 0.
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toCmb.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
-                Case 3
+                Case ToriatukaiCode.Huka
                     toCmb.Items.Add(New MyList("出勤不可", -1, ""))
             End Select
         End If

@@ -69,7 +69,7 @@ Partial Public Class frmSchedule
                     toCmb.Items.Add(New MyList("なし", 0, ""))
                 Case 1 '全て
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
                 Case 3 '出勤不可
                     ' This header item uses ID -1 so it can be told apart from the ID 0 used by
@@ -162,7 +162,7 @@ Partial Public Class frmSchedule
                     toCmb.Items.Add(New MyList("なし", 0, ""))
                 Case 1 '全て
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
                 Case 3 '出勤不可
                     toCmb.Items.Add(New MyList("出勤不可", -1, ""))

@@ -105,15 +105,15 @@ Public Class frmScheduleByHour
         toCmb.Items.Clear()
         If Subete Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     ' An optional placeholder entry goes ahead of the table rows. Types 0 to 2
                     ' carry ID 0 and type 3 carries -1.
                     toCmb.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
-                Case 3
+                Case ToriatukaiCode.Huka
                     toCmb.Items.Add(New MyList("出勤不可", -1, ""))
             End Select
         End If

@@ -52,11 +52,11 @@ Partial Public Class frmTimeCard
 
         If Subete Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toLst.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toLst.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toLst.Items.Add(New MyList("選択して下さい", 0, ""))
             End Select
         End If
@@ -119,14 +119,14 @@ Partial Public Class frmTimeCard
         toCmb.Items.Clear()
         If Subete Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toCmb.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
                 ' Only the combo offers -1 as a placeholder ID; listSet ignores subeteType 3.
-                Case 3
+                Case ToriatukaiCode.Huka
                     toCmb.Items.Add(New MyList("出勤不可", -1, ""))
             End Select
         End If

@@ -103,13 +103,13 @@ Public Class frmTodayTimeCard
         toCmb.Items.Clear()
         If Subete Then
             Select Case subeteType
-                Case 0
+                Case ToriatukaiCode.NasiAri
                     toCmb.Items.Add(New MyList("なし", 0, ""))
-                Case 1
+                Case ToriatukaiCode.Zentai
                     toCmb.Items.Add(New MyList("全て", 0, ""))
-                Case 2
+                Case ToriatukaiCode.SlectErr
                     toCmb.Items.Add(New MyList("選択して下さい", 0, ""))
-                Case 3
+                Case ToriatukaiCode.Huka
                     ' Only subeteType 3 gives its extra item the ID -1; the others use 0.
                     toCmb.Items.Add(New MyList("出勤不可", -1, ""))
             End Select

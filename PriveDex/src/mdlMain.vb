@@ -162,7 +162,7 @@ Module mdlMain
             End If
             'ログイン
             logInStatus = 0
-            If passUse = 1 Then
+            If passUse = ePassUse.Use Then
                 Dim f As New frmLogIn
                 f.lblTitle.Text = ""
                 f.truePass = PassWord

@@ -580,7 +580,7 @@ Module mdlStd
             ServerName = ""
             SQLIP = ""
             PassWord = ""
-            passUse = 0
+            passUse = ePassUse.NotUse
 
 
             DtIn_Cust_Chk1 = False
