@@ -48,11 +48,11 @@ Partial Public Class frmMasterBySection
         If Subete = True Then
             Select Case subeteType
                 Case ToriatukaiCode.NasiAri
-                    toLst.Items.Add(New MyList("なし", CInt(0), ""))
+                    toLst.Items.Add(New MyList("なし", 0, ""))
                 Case ToriatukaiCode.Zentai
-                    toLst.Items.Add(New MyList("全て", CInt(0), ""))
+                    toLst.Items.Add(New MyList("全て", 0, ""))
                 Case ToriatukaiCode.SlectErr
-                    toLst.Items.Add(New MyList("選択して下さい", CInt(0), ""))
+                    toLst.Items.Add(New MyList("選択して下さい", 0, ""))
             End Select
         End If
 
