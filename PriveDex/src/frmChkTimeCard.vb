@@ -96,11 +96,7 @@ Public Class frmChkTimeCard              '＜＜＜タイムカードの確認�
 
         ' The section's own closing day is merged in, so the array always holds at least one
         ' entry. A day found in both tables is kept once.
-        If ds.Tables(0).Select("CloseDay = " & closeDayFlg.ToString).Length = 0 Then
-            Dim addDr As DataRow = ds.Tables(0).NewRow
-            addDr("CloseDay") = closeDayFlg
-            ds.Tables(0).Rows.Add(addDr)
-        End If
+        addOwnCloseDay(ds.Tables(0), closeDayFlg)
         Me.DrCloseDay = ds.Tables(0).Select("", "CloseDay")
 
         '=締日を取得する===========================

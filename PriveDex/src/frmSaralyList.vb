@@ -272,18 +272,12 @@ Public Class frmSaralyList
             Dim Dts As DataSet
             Dim imY As Integer
             Dim i As Integer
-            Dim DR As DataRow
             Dts = New DataSet
             dataAdapter.fill(Dts)
             ' The section's own closingDate and salaryDate are added to the extra dates from
             ' data_SectionDate unless that CloseDay is already there. DrCloseDay therefore always
             ' has at least one entry, which btnNext, btnPre and indicateSaralyTable index into.
-            If Dts.Tables(0).Select("CloseDay = " & ClosingDate.ToString).Length = 0 Then
-                DR = Dts.Tables(0).NewRow
-                DR.Item("CloseDay") = ClosingDate
-                DR.Item("SaralyDay") = payDay
-                Dts.Tables(0).Rows.Add(DR)
-            End If
+            addOwnCloseDay(Dts.Tables(0), ClosingDate, payDay)
             ' DrCloseDay is sorted ascending by CloseDay, and the period logic walks it
             ' cyclically.
             DrCloseDay = Dts.Tables(0).Select("", "CloseDay")

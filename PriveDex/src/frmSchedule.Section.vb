@@ -210,12 +210,7 @@ Partial Public Class frmSchedule
         End Select
         DS = New DataSet
         dataAdapter.fill(DS)
-        Dim dr2 As DataRow
-        If DS.Tables(0).Select("CloseDay = " & ClosingDate.ToString).Length = 0 Then
-            dr2 = DS.Tables(0).NewRow
-            dr2("CloseDay") = ClosingDate
-            DS.Tables(0).Rows.Add(dr2)
-        End If
+        addOwnCloseDay(DS.Tables(0), ClosingDate)
 
         ' The section's own closing day is added to the stored close days before sorting, so the
         ' list is never empty and the loop below always has a last entry to fall back on.

@@ -297,12 +297,7 @@ Public Class frmSpanSalaryList
         ' The section's master closingDate is appended to its data_SectionDate rows, and the set
         ' is sorted again by CloseDay. A CloseDay present in both is kept once. If the section
         ' has no mst_Section row, simeBi and sitate stay 0.
-        If ds.Tables(0).Select("CloseDay = " & simeBi.ToString).Length = 0 Then
-            Dim Dr1 As DataRow = ds.Tables(0).NewRow
-            Dr1.Item("CloseDay") = simeBi
-            Dr1.Item("SaralyDay") = sitate
-            ds.Tables(0).Rows.Add(Dr1)
-        End If
+        addOwnCloseDay(ds.Tables(0), simeBi, sitate)
 
         DrCloseDay = ds.Tables(0).Select("", "CloseDay")
 

@@ -252,20 +252,13 @@ Partial Public Class frmTimeCard
                 dataAdapter = New SqlClient.SqlDataAdapter(selectSQLstr, pbl_strConnectionString)
         End Select
 
-        Dim Dr As DataRow
         Dim myDS As New DataSet
 
         dataAdapter.fill(myDS)
 
         ' DrCloseDay holds every closing day of the section: the rows of data_SectionDate plus
         ' closingDate and salaryDate from mst_Section.
-        If myDS.Tables(0).Select("CloseDay = " & ClosingDate.ToString).Length = 0 Then
-            Dr = myDS.Tables(0).NewRow()
-
-            Dr("CloseDay") = ClosingDate
-            Dr("SaralyDay") = payDay
-            myDS.Tables(0).Rows.Add(Dr)
-        End If
+        addOwnCloseDay(myDS.Tables(0), ClosingDate, payDay)
         ' The section's own closing day is added as an extra row, so rows are sorted here in
         ' memory; the SQL ORDER BY alone would leave that row last. A day also held in
         ' data_SectionDate is kept once.

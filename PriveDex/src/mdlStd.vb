@@ -1330,6 +1330,18 @@ Module mdlStd
         Return "@p" & (prms.Count - 1).ToString()
     End Function
 
+    ''' <summary>
+    ''' Adds a section's own closing day, and its pay day where one is given, to the closing days
+    ''' read from data_SectionDate, unless that day is there already.
+    ''' </summary>
+    Friend Sub addOwnCloseDay(ByVal closeDays As DataTable, ByVal closeDay As Integer, Optional ByVal payDay As Object = Nothing)
+        If closeDays.Select("CloseDay = " & closeDay.ToString).Length > 0 Then Exit Sub
+        Dim row As DataRow = closeDays.NewRow
+        row("CloseDay") = closeDay
+        If payDay IsNot Nothing Then row("SaralyDay") = payDay
+        closeDays.Rows.Add(row)
+    End Sub
+
     Friend Sub applyValues(ByVal cmd As Object, ByVal prms As List(Of Object))
         Dim k As Integer
         For k = 0 To prms.Count - 1
