@@ -307,14 +307,7 @@ Public Class frmMaster
         If SQL <> "" Then
             For Each stmt As String In SQL.Split(";"c)
                 If stmt <> "" Then
-                    Select Case DBType
-                        Case DBTypes.SQLite
-                            myCmd = New SQLite.SQLiteCommand(stmt, myCon)
-                        Case DBTypes.Access
-                            myCmd = New OleDb.OleDbCommand(stmt, myCon)
-                        Case Else
-                            myCmd = New SqlClient.SqlCommand(stmt, myCon)
-                    End Select
+                    myCmd.CommandText = stmt
                     myCmd.ExecuteNonQuery()
                 End If
             Next
