@@ -414,7 +414,6 @@ Partial Public Class Main
         sql = sql & " VALUES (13,'控除4',1,0,0,0,13);"
         cm = New SQLite.SQLiteCommand(sql, cn)
         cm.ExecuteNonQuery()
-        cn.Close()
         End Using
     End Sub
     Private Sub getSection()
