@@ -24,6 +24,7 @@ Partial Public Class Main
         End Select
         dbCon.ConnectionString = pbl_strConnectionString
         dbCon.Open()
+        Try
 
         Dim sfd As New SaveFileDialog
         Dim fext As String = "ZIP"
@@ -34,7 +35,6 @@ Partial Public Class Main
             '「ファイル名」に選択されたファイル名が表示される
             If sfd.FileName = "" Then
                 MsgBox("処理を中断します")
-                dbCon.Close()
                 Return False
             End If
 
@@ -44,7 +44,6 @@ Partial Public Class Main
             f.Dispose()
             ' Backing out of the format dialog returns False with no message.
             If f.yameta Then
-                dbCon.Close()
                 Exit Function
             End If
 
@@ -369,14 +368,15 @@ Partial Public Class Main
                 ' Any failure during the export shows the full exception, and the function then
                 ' returns False.
                 If f3 IsNot Nothing AndAlso Not f3.IsDisposed Then f3.Close()
-                dbCon.Close()
                 MsgBox(ex.ToString)
             End Try
             Return ret
         End If
 
-        dbCon.Close()
         Return False
+        Finally
+            dbCon.Close()
+        End Try
     End Function
 
     Private Sub btnGetFromChild_Click(sender As System.Object, e As System.EventArgs) Handles btnGetFromChild.Click
