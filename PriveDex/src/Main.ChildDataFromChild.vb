@@ -46,6 +46,7 @@ Partial Public Class Main
         Dim cP As String
 
         Dim bChild As Boolean
+        Dim bHolyday As Boolean = False
 
         Dim iStaffID As Integer
 
@@ -282,6 +283,8 @@ Partial Public Class Main
 
                     Case "base_holyday"
 
+                    Case "data_Holyday"
+                        bHolyday = bChild
                     Case "data_SectionDate"
                         sql = "DELETE FROM data_SectionDate WHERE SectionID = " & importSectionID.ToString
                         Select Case DBType
@@ -1270,10 +1273,10 @@ Partial Public Class Main
 
 
             ' Rows still DBNull in the marker column were not matched during this run. Matching
-            ' only happens when masters are synced. They are deleted for this section from
-            ' judgeDay on.
+            ' only happens when masters are synced, so only a synced holiday file deletes them,
+            ' for this section from judgeDay on.
             For i = 0 To dsHoliDay.Tables(0).Rows.Count - 1
-                If IsDBNull(dsHoliDay.Tables(0).Rows(i).Item("あり")) Then
+                If bHolyday AndAlso IsDBNull(dsHoliDay.Tables(0).Rows(i).Item("あり")) Then
                     sql = "DELETE FROM data_Holyday WHERE holyday = " & bindValue(prm, dsHoliDay.Tables(0).Rows(i).Item("holyday")) & " AND SectionID = " & importSectionID.ToString
                     Select Case DBType
                         Case DBTypes.SQLite

@@ -391,9 +391,9 @@ Partial Public Class Main
                         For ColNum = 0 To ds.Tables(0).Columns.Count - 1
                             frmProgress.ProgressBar1.Value += 1
                             frmProgress.Refresh()
-                            ' Line breaks inside a value become "<br>" so each record stays on one
-                            ' line of the CSV.
-                            RT = RT + """" + ds.Tables(0).Rows(RowNum).Item(ColNum).ToString.Replace(vbNewLine, "<br>") + ""","
+                            ' Line breaks inside a value (CRLF, or a lone CR or LF) become "<br>" so
+                            ' each record stays on one line of the CSV.
+                            RT = RT + """" + ds.Tables(0).Rows(RowNum).Item(ColNum).ToString.Replace(vbNewLine, "<br>").Replace(vbCr, "<br>").Replace(vbLf, "<br>") + ""","
                         Next
 
                         RT = RT + vbNewLine

@@ -7,6 +7,9 @@ Imports System.IO
 ''' <remarks></remarks>
 Public Class clsEncode
 
+    ' EncodeByDES and DecodeByDES share this key and IV, made once for the program run.
+    Private Shared ReadOnly desKey As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
+
     ''' <summary>
     ''' 文字列をFTP形式に変換付(ASCII形式 + 引き算）
     ''' </summary>
@@ -114,8 +117,8 @@ Public Class clsEncode
         Dim des As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         '共有キーと初期化ベクタを生成する
         'Key変数とIV変数は、暗号化と復号化で必ず同じでなければならない
-        Dim key As Byte() = des.Key
-        Dim iv As Byte() = des.IV
+        Dim key As Byte() = desKey.Key
+        Dim iv As Byte() = desKey.IV
         Dim buf As Byte() = System.Text.Encoding.Unicode.GetBytes(val_strObj)
         des = New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         'MemoryStreamオブジェクトの作成
@@ -127,8 +130,8 @@ Public Class clsEncode
         cs.Close()
         Dim encrypted As Byte() = ms.ToArray()
         ms.Close()
-        '暗号化されたデータを文字列に変換して返す
-        Return System.Text.Encoding.Unicode.GetString(encrypted)
+        '暗号化されたデータをBase64の文字列に変換して返す
+        Return Convert.ToBase64String(encrypted)
 
     End Function
 
@@ -144,9 +147,9 @@ Public Class clsEncode
         Dim des As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         '共有キーと初期化ベクタを生成する
         'Key変数とIV変数は、暗号化と復号化で必ず同じでなければならない
-        Dim key As Byte() = des.Key
-        Dim iv As Byte() = des.IV
-        Dim buf As Byte() = System.Text.Encoding.Unicode.GetBytes(val_strObj)
+        Dim key As Byte() = desKey.Key
+        Dim iv As Byte() = desKey.IV
+        Dim buf As Byte() = Convert.FromBase64String(val_strObj)
         des = New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         'MemoryStreamオブジェクトの作成
         Dim ms As New System.IO.MemoryStream()

@@ -52,10 +52,10 @@ Partial Public Class frmMstStaff
                     tmpName = "holydayUpPat"
                 End If
                 Try
-                    ' The row comes from the first selected cell, not e.RowIndex. Val keeps the
+                    ' The row is the edited cell's. Val keeps the
                     ' leading number, so "12abc" stores 12; if reading the cell throws, 0 is
                     ' stored.
-                    flgNum = Val(gridHolyday.Item("upPat", gridHolyday.SelectedCells(0).RowIndex).Value)
+                    flgNum = Val(gridHolyday.Item("upPat", e.RowIndex).Value)
                 Catch ex As Exception
                     flgNum = "0"
 
@@ -68,7 +68,7 @@ Partial Public Class frmMstStaff
                     tmpName = "holydayUpValue"
                 End If
                 Try
-                    flgNum = Val(gridHolyday.Item("upValue", gridHolyday.SelectedCells(0).RowIndex).Value)
+                    flgNum = Val(gridHolyday.Item("upValue", e.RowIndex).Value)
                 Catch ex As Exception
                     flgNum = "0"
 
@@ -80,7 +80,7 @@ Partial Public Class frmMstStaff
         If tmpName <> "" Then
             ' The number goes in as quoted text, e.g. Val("1.5") becomes '1.5'.
             tmpSQL = "UPDATE data_TimeBand SET " & tmpName & " = '" & flgNum & "'"
-            tmpSQL = tmpSQL & " WHERE startTime = " & gridHolyday.Item("startTime", gridHolyday.SelectedCells(0).RowIndex).Value.ToString
+            tmpSQL = tmpSQL & " WHERE startTime = " & gridHolyday.Item("startTime", e.RowIndex).Value.ToString
             tmpSQL = tmpSQL & " AND StaffID = " & lstStaff.SelectedItem.itemdata.ToString
 
 

@@ -23,7 +23,7 @@ Partial Public Class frmMstStaff
                     ' Val keeps only a leading number: "12abc" gives 12, and "abc" gives 0.
                     newVal = Val(gridSalary("salary", e.RowIndex).Value)
                 Catch ex As Exception
-                    newVal = ""
+                    newVal = 0
                 End Try
 
         End Select
@@ -256,7 +256,7 @@ Partial Public Class frmMstStaff
                 Try
                     newVal = Val(gridTeate("salary", e.RowIndex).Value)
                 Catch ex As Exception
-                    newVal = ""
+                    newVal = 0
                 End Try
 
         End Select
@@ -318,7 +318,7 @@ Partial Public Class frmMstStaff
                 Try
                     newVal = Val(gridKoujo("salary", e.RowIndex).Value)
                 Catch ex As Exception
-                    newVal = ""
+                    newVal = 0
                 End Try
 
         End Select

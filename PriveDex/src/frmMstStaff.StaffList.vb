@@ -15,245 +15,245 @@ Partial Public Class frmMstStaff
             Case DataGridView1.Columns("StaffCode").Index
                 strColumnsHenkou = "StaffCode"
                 Try
-                    strData = CType(DataGridView1.Item("StaffCode", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("StaffCode", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("StaffName").Index
                 strColumnsHenkou = "StaffName"
                 Try
-                    strData = CType(DataGridView1.Item("StaffName", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("StaffName", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("StaffNameKana").Index
                 strColumnsHenkou = "StaffNameKana"
                 Try
-                    strData = CType(DataGridView1.Item("StaffNameKana", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("StaffNameKana", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("notIndicate").Index
                 strColumnsHenkou = "notIndicate"
                 Try
-                    strData = If(CBool(DataGridView1.Item("notIndicate", DataGridView1.SelectedCells(0).RowIndex).Value), 1, 0)
+                    strData = If(CBool(DataGridView1.Item("notIndicate", e.RowIndex).Value), 1, 0)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("ClassifyID").Index
                 strColumnsHenkou = "ClassifyID"
                 Try
-                    strData = Val(DataGridView1.Item("ClassifyID", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("ClassifyID", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("SaralyType").Index
                 strColumnsHenkou = "SaralyType"
                 Try
-                    strData = Val(DataGridView1.Item("SaralyType", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("SaralyType", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("SinkokuType").Index
                 strColumnsHenkou = "SinkokuType"
                 Try
-                    strData = Val(DataGridView1.Item("SinkokuType", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("SinkokuType", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("FuyouSuu").Index
                 strColumnsHenkou = "FuyouSuu"
                 Try
-                    strData = Val(DataGridView1.Item("FuyouSuu", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("FuyouSuu", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("SundayPat").Index
                 strColumnsHenkou = "SundayPat"
                 Try
-                    strData = Val(DataGridView1.Item("SundayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("SundayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("MondayPat").Index
                 strColumnsHenkou = "MondayPat"
                 Try
-                    strData = Val(DataGridView1.Item("MondayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("MondayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("TuesdayPat").Index
                 strColumnsHenkou = "TuesdayPat"
                 Try
-                    strData = Val(DataGridView1.Item("TuesdayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("TuesdayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("WednesdayPat").Index
                 strColumnsHenkou = "WednesdayPat"
                 Try
-                    strData = Val(DataGridView1.Item("WednesdayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("WednesdayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("ThirthdayPat").Index
                 strColumnsHenkou = "ThirthdayPat"
                 Try
-                    strData = Val(DataGridView1.Item("ThirthdayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("ThirthdayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("FridayPat").Index
                 strColumnsHenkou = "FridayPat"
                 Try
-                    strData = Val(DataGridView1.Item("FridayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("FridayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("SaturdayPat").Index
                 strColumnsHenkou = "SaturdayPat"
                 Try
-                    strData = Val(DataGridView1.Item("SaturdayPat", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("SaturdayPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("HowToComeNo").Index
                 strColumnsHenkou = "HowToComeNo"
                 Try
-                    strData = Val(DataGridView1.Item("HowToComeNo", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("HowToComeNo", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("station").Index
                 strColumnsHenkou = "station"
                 Try
-                    strData = CType(DataGridView1.Item("station", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("station", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("HowToComeMemo").Index
                 strColumnsHenkou = "HowToComeMemo"
                 Try
-                    strData = CType(DataGridView1.Item("HowToComeMemo", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("HowToComeMemo", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("sex").Index
                 strColumnsHenkou = "sex"
                 Try
-                    strData = Val(DataGridView1.Item("sex", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("sex", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("eto").Index
                 strColumnsHenkou = "eto"
                 Try
-                    strData = Val(DataGridView1.Item("eto", DataGridView1.SelectedCells(0).RowIndex).Value)
+                    strData = Val(DataGridView1.Item("eto", e.RowIndex).Value)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("PostCode").Index
                 strColumnsHenkou = "PostCode"
                 Try
-                    strData = CType(DataGridView1.Item("PostCode", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("PostCode", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("Pref").Index
                 strColumnsHenkou = "Pref"
                 Try
-                    strData = CType(DataGridView1.Item("Pref", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("Pref", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("City").Index
                 strColumnsHenkou = "City"
                 Try
-                    strData = CType(DataGridView1.Item("City", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("City", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("Address").Index
                 strColumnsHenkou = "Address"
                 Try
-                    strData = CType(DataGridView1.Item("Address", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("Address", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("Building").Index
                 strColumnsHenkou = "Building"
                 Try
-                    strData = CType(DataGridView1.Item("Building", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("Building", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("Tel").Index
                 strColumnsHenkou = "Tel"
                 Try
-                    strData = CType(DataGridView1.Item("Tel", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("Tel", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("Mobile").Index
                 strColumnsHenkou = "Mobile"
                 Try
-                    strData = CType(DataGridView1.Item("Mobile", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("Mobile", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("Email").Index
                 strColumnsHenkou = "Email"
                 Try
-                    strData = CType(DataGridView1.Item("Email", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("Email", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellPost").Index
                 strColumnsHenkou = "tellPost"
                 Try
-                    strData = CType(DataGridView1.Item("tellPost", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellPost", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellPref").Index
                 strColumnsHenkou = "tellPref"
                 Try
-                    strData = CType(DataGridView1.Item("tellPref", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellPref", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellCity").Index
                 strColumnsHenkou = "tellCity"
                 Try
-                    strData = CType(DataGridView1.Item("tellCity", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellCity", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellAddress").Index
                 strColumnsHenkou = "tellAddress"
                 Try
-                    strData = CType(DataGridView1.Item("tellAddress", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellAddress", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellBuilding").Index
                 strColumnsHenkou = "tellBuilding"
                 Try
-                    strData = CType(DataGridView1.Item("tellBuilding", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellBuilding", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellTell").Index
                 strColumnsHenkou = "tellTell"
                 Try
-                    strData = CType(DataGridView1.Item("tellTell", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellTell", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
             Case DataGridView1.Columns("tellMemo").Index
                 strColumnsHenkou = "tellMemo"
                 Try
-                    strData = CType(DataGridView1.Item("tellMemo", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                    strData = CType(DataGridView1.Item("tellMemo", e.RowIndex).Value, String)
                 Catch ex As Exception
                     strData = ""
                 End Try
@@ -264,14 +264,14 @@ Partial Public Class frmMstStaff
                 Case DataGridView1.Columns("dbname_PassWord").Index
                     strColumnsHenkou = "dbname_PassWord"
                     Try
-                        strData = CType(DataGridView1.Item("dbname_PassWord", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                        strData = CType(DataGridView1.Item("dbname_PassWord", e.RowIndex).Value, String)
                     Catch ex As Exception
                         strData = ""
                     End Try
                 Case DataGridView1.Columns("dbname_memo").Index
                     strColumnsHenkou = "dbname_memo"
                     Try
-                        strData = CType(DataGridView1.Item("dbname_memo", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                        strData = CType(DataGridView1.Item("dbname_memo", e.RowIndex).Value, String)
                     Catch ex As Exception
                         strData = ""
                     End Try
@@ -281,14 +281,14 @@ Partial Public Class frmMstStaff
                 Case DataGridView1.Columns("PassWord").Index
                     strColumnsHenkou = "PassWord"
                     Try
-                        strData = CType(DataGridView1.Item("PassWord", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                        strData = CType(DataGridView1.Item("PassWord", e.RowIndex).Value, String)
                     Catch ex As Exception
                         strData = ""
                     End Try
                 Case DataGridView1.Columns("memo").Index
                     strColumnsHenkou = "memo"
                     Try
-                        strData = CType(DataGridView1.Item("memo", DataGridView1.SelectedCells(0).RowIndex).Value, String)
+                        strData = CType(DataGridView1.Item("memo", e.RowIndex).Value, String)
                     Catch ex As Exception
                         strData = ""
                     End Try
@@ -300,7 +300,7 @@ Partial Public Class frmMstStaff
             Dim sqlCm
             Dim strSQL = "UPDATE mst_Staff " & _
                           "SET " & strColumnsHenkou & " = '" & Replace(strData, "'", "''") & "'"
-            strSQL = strSQL & " WHERE StaffID = " & DataGridView1.Item("StaffID", DataGridView1.SelectedCells(0).RowIndex).Value.ToString
+            strSQL = strSQL & " WHERE StaffID = " & DataGridView1.Item("StaffID", e.RowIndex).Value.ToString
 
             Select Case DBType
                 Case DBTypes.SQLite

@@ -410,6 +410,7 @@ Partial Public Class frmMstStaff
                 SQLComm.ExecuteNonQuery()
                 SQLCon.Close()
                 indicateTimeZone()
+                indicateHolydayTable()
             End If
             editForm.Dispose()
         End If
@@ -427,7 +428,7 @@ Partial Public Class frmMstStaff
                 Try
                     ' A failure reading the cell, such as a DBNull cell that cannot convert to
                     ' String, stores an empty name.
-                    strEdit = gridTimeZone("TimeZoneName", gridTimeZone.SelectedCells.Item(0).RowIndex).Value
+                    strEdit = gridTimeZone("TimeZoneName", e.RowIndex).Value
                 Catch ex As Exception
                     strEdit = ""
                 End Try
@@ -436,7 +437,7 @@ Partial Public Class frmMstStaff
                 Try
                     ' Val turns non-numeric text into 0, and "12abc" into 12. Any failure reading
                     ' the cell also stores 0.
-                    strEdit = Val(gridTimeZone("upPat", gridTimeZone.SelectedCells.Item(0).RowIndex).Value)
+                    strEdit = Val(gridTimeZone("upPat", e.RowIndex).Value)
                 Catch ex As Exception
                     strEdit = "0"
                 End Try
@@ -445,7 +446,7 @@ Partial Public Class frmMstStaff
             Case gridTimeZone.Columns("upValue").Index
                 strItemName = "upValue"
                 Try
-                    strEdit = Val(gridTimeZone("upValue", gridTimeZone.SelectedCells.Item(0).RowIndex).Value)
+                    strEdit = Val(gridTimeZone("upValue", e.RowIndex).Value)
                 Catch ex As Exception
                     strEdit = "0"
                 End Try
@@ -455,9 +456,9 @@ Partial Public Class frmMstStaff
         ' part of the SET clause that is not a parameter.
         If strItemName <> "" Then
             Dim strUpdate As String = "UPDATE data_TimeBand SET " & strItemName & " = @editValue"
-            ' The row comes from the first selected cell, and the band is found by that row's
-            ' startTime and the selected staff.
-            strUpdate = strUpdate & " WHERE startTime = " & gridTimeZone.Item("startTime", gridTimeZone.SelectedCells.Item(0).RowIndex).Value.ToString
+            ' The row is the edited cell's, and the band is found by that row's startTime and
+            ' the selected staff.
+            strUpdate = strUpdate & " WHERE startTime = " & gridTimeZone.Item("startTime", e.RowIndex).Value.ToString
             strUpdate = strUpdate & " AND StaffID = " & lstStaff.SelectedItem.itemdata.ToString
             Dim SQLCon As Object
             Select Case DBType

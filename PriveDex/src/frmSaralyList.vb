@@ -1305,13 +1305,14 @@ Public Class frmSaralyList
         Dim sectionUpNomalDayWithHoliday As Integer = upNomalDayWithHoliday
         For i = 0 To dtsSalaly.Tables(0).Rows.Count - 1
             SuuSi = 0
-            ' For all sections, every mst_Staff row with this StaffCode is collected. The first
-            ' row supplies the displayed attributes, and the time records of all their
-            ' StaffID/SectionID pairs are added together below.
+            ' For all sections, every mst_Staff row with this StaffCode whose pay for lastDay is
+            ' not yet confirmed is collected. The first row supplies the displayed attributes,
+            ' and the time records of all their StaffID/SectionID pairs are added together below.
             If CInt(cmbSection.SelectedItem.itemdata) = 0 Then
                 SQL = "SELECT StaffID, SectionID, StaffName, SaralyType, baseJikyuu, UseStaffTimeZone, addUsualUpWithHoliday, NoZoneUp, NoHolydayUp"
                 SQL = SQL & " FROM mst_Staff "
                 SQL = SQL & " WHERE StaffCode = @StaffCode"
+                SQL = SQL & " AND StaffID NOT IN (SELECT StaffID FROM data_ReciptSaraly WHERE SaralyCloseDate = @SaralyCloseDate)"
                 Select Case (mdlStd.DBType)
                     Case 0
                         'Sqlite3用コマンドオブジェクト
@@ -1324,6 +1325,7 @@ Public Class frmSaralyList
                         DB_Cmd = New System.Data.SqlClient.SqlCommand(SQL, DBcon)
                 End Select
                 DB_Cmd.Parameters.AddWithValue("@StaffCode", dtsSalaly.Tables(0).Rows(i).Item("StaffCode").ToString)
+                DB_Cmd.Parameters.AddWithValue("@SaralyCloseDate", If(mdlStd.DBType = 2, CObj(lastDay), lastDay.ToOADate))
                 DB_Reader = DB_Cmd.ExecuteReader
                 Do While (DB_Reader.read = True)
                     If SuuSi = 0 Then

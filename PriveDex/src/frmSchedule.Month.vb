@@ -250,7 +250,7 @@ Partial Public Class frmSchedule
             Else
                 csv_SqlStr = csv_SqlStr & ",    CASE WHEN"
             End If
-            csv_SqlStr = csv_SqlStr & "     (SELECT data_Schedule.WorkPatID"
+            csv_SqlStr = csv_SqlStr & "     (SELECT" & If(DBType = DBTypes.SQLite, "", " TOP 1") & " data_Schedule.WorkPatID"
             csv_SqlStr = csv_SqlStr & "      FROM data_Schedule"
             csv_SqlStr = csv_SqlStr & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
 
@@ -265,7 +265,7 @@ Partial Public Class frmSchedule
             End Select
 
             ' When a staff member has several rows on one day, the highest WorkPatID comes first.
-            ' In SQLite a scalar subquery uses that first row.
+            ' The scalar subquery uses that first row (SQLite by itself, the others by TOP 1).
             csv_SqlStr = csv_SqlStr & "      ORDER BY data_Schedule.WorkPatID DESC"
 
             csv_SqlStr = csv_SqlStr & "     )"   'IsNothing()の括弧
@@ -286,7 +286,7 @@ Partial Public Class frmSchedule
                 csv_SqlStr = csv_SqlStr & " ELSE"
             End If
 
-            csv_SqlStr = csv_SqlStr & "     (SELECT data_Schedule.WorkPatID"
+            csv_SqlStr = csv_SqlStr & "     (SELECT" & If(DBType = DBTypes.SQLite, "", " TOP 1") & " data_Schedule.WorkPatID"
             csv_SqlStr = csv_SqlStr & "      FROM data_Schedule"
             csv_SqlStr = csv_SqlStr & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType

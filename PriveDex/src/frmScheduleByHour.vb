@@ -164,11 +164,13 @@ Public Class frmScheduleByHour
     End Sub
 
     Private Sub cmbSection_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSection.SelectedIndexChanged
+        ' The grid still shows the section in selectedSectionID, which SaveContents reads.
         If flgEdit = True Then
             If MsgBox("勤務予定が変更されています。保存しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Call SaveContents()
             End If
         End If
+        selectedSectionID = cmbSection.SelectedItem.itemdata
 
         Dim CN
         Dim CM
@@ -345,7 +347,7 @@ Public Class frmScheduleByHour
         SQL = "SELECT data_Schedule.ScheduleID, data_Schedule.entryDate, data_Schedule.startTime, data_Schedule.endTime, data_Schedule.StaffID"
         SQL = SQL & " FROM data_Schedule "
         SQL = SQL & " INNER JOIN mst_Staff ON mst_Staff.StaffID = data_Schedule.StaffID"
-        SQL = SQL & " WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
+        SQL = SQL & " WHERE mst_Staff.SectionID = " & selectedSectionID.ToString
 
         Select Case DBType
             Case DBTypes.SQLServer
@@ -622,8 +624,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "         WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -649,8 +651,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -677,8 +679,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -701,8 +703,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE data_Schedule.StaffID = mst_Staff.StaffID"
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -793,8 +795,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -818,8 +820,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.ToString("yyyy/MM/dd") & " " & hour.ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -844,8 +846,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString
@@ -869,8 +871,8 @@ Public Class frmScheduleByHour
             SQL = SQL & "      WHERE mst_Staff.SectionID = " & cmbSection.SelectedItem.itemdata.ToString
             Select Case DBType
                 Case DBTypes.SQLServer
-                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToShortDateString & "'"
-                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToShortDateString & "'"
+                    SQL = SQL & " AND startTime <= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToString & "'"
+                    SQL = SQL & " AND endTime >= '" & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToString & "'"
                 Case Else
                     SQL = SQL & " AND startTime <= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").ToOADate.ToString
                     SQL = SQL & " AND endTime >= " & CDate(selectedSchedDate.AddDays(1).ToString("yyyy/MM/dd") & " " & (hour - 24).ToString & ":00:00").AddHours(1).ToOADate.ToString

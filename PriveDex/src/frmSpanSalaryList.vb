@@ -732,17 +732,11 @@ Public Class frmSpanSalaryList
         If Not chkSumByStaff.Checked Then
             '部署選択の時
             If CInt(cmbSection.SelectedItem.itemdata) = 0 Then
-                SQL = SQL & " AND data_SalaryForItem.StaffID = "
-                Select Case DBType
-                    Case DBTypes.SQLite
-                        SQL = SQL & " (SELECT staff.StaffID"
-                    Case Else
-                        SQL = SQL & " (SELECT TOP 1 staff.StaffID"
-                End Select
+                ' Every StaffID that shares the selected StaffCode, as the totals below sum them.
+                SQL = SQL & " AND data_SalaryForItem.StaffID IN "
+                SQL = SQL & " (SELECT staff.StaffID"
                 SQL = SQL & "   FROM mst_Staff AS staff"
                 SQL = SQL & "   WHERE staff.StaffCode = '" & Replace(CStr(lstStaff.SelectedItem.code), "'", "''") & "'"
-                SQL = SQL & "   ORDER BY staff.sortOrder"
-                If DBType = DBTypes.SQLite Then SQL = SQL & " LIMIT 1"
                 SQL = SQL & " )"
             Else
                 SQL = SQL & " AND data_SalaryForItem.StaffID = " & lstStaff.SelectedItem.itemdata.ToString
@@ -960,7 +954,7 @@ Public Class frmSpanSalaryList
                         Drs = dsItem.Tables(0).Select("")
                         For ii As Integer = 0 To Drs.Length - 1
                             Dim readRows() As DataRow
-                            readRows = dataSet2.Tables(0).Select("SalaryItemID = " & Drs(ii).Item("SalaryItemID") & " AND appDate= " & dtmSimeTo.ToOADate.ToString)
+                            readRows = dataSet2.Tables(0).Select("SalaryItemID = " & Drs(ii).Item("SalaryItemID") & " AND appDate= " & If(DBType = DBTypes.SQLServer, "'" & dtmSimeTo.ToString & "'", dtmSimeTo.ToOADate.ToString))
                             If readRows.Length > 0 Then
                                 topRow.Item("SI" & Drs(ii).Item("SalaryItemID")) = readRows(0).Item("ISaraly")
                             End If

@@ -95,7 +95,7 @@ Module mdlMain
                 Try
                     Dim rxWebClient As System.Net.WebClient = New System.Net.WebClient()
 
-                    rxWebClient.DownloadFile("http://downloads.example/PriveDex/shiftdb.zip", pbl_strAppPath & "\shiftdb.zip")
+                    rxWebClient.DownloadFile("https://downloads.example/PriveDex/shiftdb.zip", pbl_strAppPath & "\shiftdb.zip")
                     Dim xfastZip As ICSharpCode.SharpZipLib.Zip.FastZip
                     xfastZip = New ICSharpCode.SharpZipLib.Zip.FastZip
                     xfastZip.ExtractZip(pbl_strAppPath & "\shiftdb.zip", pbl_strAppPath, "")

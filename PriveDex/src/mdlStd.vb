@@ -1003,10 +1003,10 @@ Module mdlStd
                     For k = 0 To ds.Tables(0).Columns.Count - 1
                         frmProg.ProgressBar1.Value += 1
                         frmProg.Refresh()
-                        ' Line breaks in a value become <br> so each row stays on one line;
-                        ' CSVtoDB turns them back. An empty table gives a file with the header
-                        ' only.
-                        str = str & """" & ds.Tables(0).Rows(j).Item(k).ToString.Replace(vbCrLf, "<br>") & ""","
+                        ' Line breaks in a value (CRLF, or a lone CR or LF) become <br> so each row
+                        ' stays on one line; CSVtoDB turns them back into CRLF. An empty table gives
+                        ' a file with the header only.
+                        str = str & """" & ds.Tables(0).Rows(j).Item(k).ToString.Replace(vbCrLf, "<br>").Replace(vbCr, "<br>").Replace(vbLf, "<br>") & ""","
                     Next
                     str = str & vbCrLf
                     sw.Write(str)

@@ -108,6 +108,7 @@ Public Class DataTests
     Public Sub DataForTheChildImportedAsANewSectionGivesTheSectionsRows()
         Using t As New TestFolder()
             Seed(t)
+            t.Execute("UPDATE mst_Staff SET memo = 'a' || char(10) || 'b' WHERE StaffID = 1")
             Using m As New Main
                 Assert.Equal("本店", ExportAndImportAsNewSection(m, Path.Combine(t.Path, "child.zip")))
             End Using
@@ -116,6 +117,30 @@ Public Class DataTests
             Assert.Equal(t.Scalar("SELECT group_concat(recordTime || ':' || recordType) FROM (SELECT * FROM data_RecordTime WHERE StaffID = 1 ORDER BY recordTime)"),
                          t.Scalar("SELECT group_concat(r.recordTime || ':' || r.recordType) FROM (SELECT * FROM data_RecordTime ORDER BY recordTime) r JOIN mst_Staff s ON s.StaffID = r.StaffID WHERE s.SectionID = 2 AND s.InChildID = 1"))
             Assert.Equal(t.Scalar("SELECT holyday FROM data_Holyday WHERE SectionID = 1"), t.Scalar("SELECT group_concat(holyday) FROM data_Holyday WHERE SectionID = 2"))
+        End Using
+    End Sub
+
+    ' A child's data without its masters, dated today: yesterday's punches and the later holiday stay.
+    <Fact>
+    Public Sub ImportFromAChildWithoutItsMastersKeepsEarlierPunchesAndTheHolidays()
+        Using t As New TestFolder()
+            Seed(t)
+            t.Execute("INSERT INTO data_Holyday (SectionID, holyday, holydayName) VALUES (1,'" & Now.Date.AddDays(10).ToString("yyyy/MM/dd") & "','休日')")
+            Dim dir = Path.Combine(t.Path, "child")
+            Directory.CreateDirectory(dir)
+            File.WriteAllText(Path.Combine(dir, "zzzz.csv"), "1,1," & Now.ToString("yyyy/MM/dd"), Text.Encoding.GetEncoding(932))
+            File.WriteAllText(Path.Combine(dir, "data_RecordTime.csv"), """StaffID"",""recordTime""," & vbCrLf, Text.Encoding.GetEncoding(932))
+            Dim zip = Path.Combine(t.Path, "child.zip")
+            Call New ICSharpCode.SharpZipLib.Zip.FastZip().CreateZip(zip, dir, False, "")
+            Using m As New Main
+                m.cmbSection.Items.Add(New MyList("本店", 1, ""))
+                m.cmbSection.SelectedIndex = 0
+                Using Answer(Yes, FileName(zip), Yes, Ok)
+                    Raise(m, "btnGetFromChild_Click")
+                End Using
+            End Using
+            Assert.Equal(2L, t.Scalar("SELECT COUNT(*) FROM data_RecordTime"))
+            Assert.Equal(2L, t.Scalar("SELECT COUNT(*) FROM data_Holyday"))
         End Using
     End Sub
 

@@ -176,16 +176,19 @@ Public Class MasterTests
                 Assert.Equal("010", stored())
                 Assert.Equal({False, True, False}, flags.Select(Function(c) g(c, 0).FormattedValue))
             End Using
-            t.Execute("INSERT INTO mst_Staff (StaffID, SectionID, StaffName, sortOrder, notIndicate) VALUES (1,1,'山田',1,1)")
+            t.Execute("INSERT INTO mst_Staff (StaffID, SectionID, StaffName, sortOrder, notIndicate) VALUES (1,1,'山田',1,1),(2,1,'鈴木',2,0)")
             Using f As New frmMstStaff
                 f.Show()
                 f.TabControl1.SelectedIndex = 1
                 f.btnDGEdit.PerformClick()
                 Assert.Equal(True, f.DataGridView1("notIndicate", 0).FormattedValue)
                 ClickCheck(f.DataGridView1, "notIndicate")
-                Assert.Equal(0L, t.Scalar("SELECT notIndicate FROM mst_Staff"))
+                Assert.Equal(0L, t.Scalar("SELECT notIndicate FROM mst_Staff WHERE StaffID = 1"))
                 ClickCheck(f.DataGridView1, "notIndicate")
-                Assert.Equal(1L, t.Scalar("SELECT notIndicate FROM mst_Staff"))
+                Assert.Equal(1L, t.Scalar("SELECT notIndicate FROM mst_Staff WHERE StaffID = 1"))
+                ' an edit in another row than the current cell's goes to that row's staff
+                f.DataGridView1("StaffName", 1).Value = "佐藤"
+                Assert.Equal("山田,佐藤", t.Scalar("SELECT group_concat(StaffName) FROM (SELECT StaffName FROM mst_Staff ORDER BY StaffID)"))
             End Using
         End Using
     End Sub
@@ -295,11 +298,37 @@ Public Class MasterTests
                 End Using
                 f.gridTeate.CurrentCell = f.gridTeate("salary", 0)
                 f.gridTeate.CurrentCell.Value = 5000
+                ' a deduction cleared is 0
+                f.gridKoujo("salary", 0).Value = 3000
+                f.gridKoujo("salary", 0).Value = DBNull.Value
             End Using
             Assert.Equal({"frmAddSalary", "frmAddSalary", "同じ日付の設定が既に存在しますので、追加できません"}, seen)
             Assert.Equal(New Date(2026, 4, 1).ToOADate, CDbl(t.Scalar("SELECT appDate FROM data_Salary")))
             Assert.Equal(1100.0, t.Scalar("SELECT salary FROM data_Salary"))
             Assert.Equal(5000.0, t.Scalar("SELECT salary FROM data_SalaryForItem WHERE SalaryItemID = (SELECT SalaryItemID FROM mst_SalaryItem WHERE forKoujo = 0 ORDER BY sortOrder LIMIT 1)"))
+            Assert.Equal(0.0, t.Scalar("SELECT salary FROM data_SalaryForItem WHERE SalaryItemID = (SELECT SalaryItemID FROM mst_SalaryItem WHERE forKoujo = 1 ORDER BY sortOrder LIMIT 1)"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AStaffMembersOwnTimeBandMovedByItsEditButtonKeepsItsSaturdayPremiumEditable()
+        Using t As New TestFolder()
+            Seed(t)
+            t.Execute("INSERT INTO mst_Staff (StaffID, SectionID, StaffName, sortOrder, incomeDate, BirthDay, UseStaffTimeZone) VALUES (1,1,'山田',1,'2020/04/01','1990/01/01',1)")
+            t.Execute("INSERT INTO data_TimeBand (SectionID, StaffID, startTime, TimeZoneName) VALUES (0,1,540,'日中')")
+            Using f As New frmMstStaff
+                f.Show()
+                f.lstStaff.SelectedIndex = 0
+                Using Answer(Use(Of frmEditTimeZone)(Sub(d)
+                                                        d.nudSttHour.Value = 10
+                                                        d.btnOK.PerformClick()
+                                                    End Sub))
+                    Raise(f, "gridTimeZone_CellContentClick", New DataGridViewCellEventArgs(f.gridTimeZone.Columns("timeEdit").Index, 0))
+                End Using
+                f.gridHolyday.CurrentCell = f.gridHolyday("upValue", 0)
+                f.gridHolyday.CurrentCell.Value = 30
+            End Using
+            Assert.Equal("600 30.0", t.Scalar("SELECT startTime || ' ' || SaturdayUpValue FROM data_TimeBand"))
         End Using
     End Sub
 

@@ -87,6 +87,13 @@ Public Class SalaryListTests
                 ' closed staff are left out
                 f.btnPre.PerformClick()
                 Assert.Equal(0, g.Rows.Count)
+                ' 山田 closed in 支店 and not in 本店: only 本店's punches count
+                Punch(t, 4, sat.AddDays(3), "09:00", "11:00")
+                Punch(t, 3, sat.AddDays(3), "09:00", "13:00")
+                t.Execute("INSERT INTO data_ReciptSaraly (StaffID,SaralyCloseDate) VALUES (3," & month1.AddMonths(1).AddDays(-1).ToOADate & ")")
+                f.btnNext.PerformClick()
+                f.cmbSection.SelectedIndex = 2
+                Assert.Equal("2", CStr(g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("StaffName").Value) = "山田").Cells("労働時間").Value))
             End Using
         End Using
     End Sub
@@ -146,6 +153,11 @@ Public Class SalaryListTests
                 ' 佐藤: one row per closing date, last month's filled
                 Assert.Equal({prevEnd.ToString("yyyy/MM/dd"), month1.AddMonths(1).AddDays(-1).ToString("yyyy/MM/dd")}, f.grdMain.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("タイトル").Value)))
                 Assert.Equal("10000|1000|11850", Cell(f.grdMain, 0, "基本給") & "|" & Cell(f.grdMain, 0, "SI1") & "|" & Cell(f.grdMain, 0, "総支給額"))
+                ' 山田, on both sections' staff: both closes' items, as their totals
+                f.cmbSection.SelectedIndex = 2
+                f.lstStaff.SelectedItem = f.lstStaff.Items.Cast(Of MyList).First(Function(it) it.code = "001")
+                Assert.Equal("8000|1000", Cell(f.grdMain, 0, "基本給") & "|" & Cell(f.grdMain, 0, "SI1"))
+                f.cmbSection.SelectedIndex = 0
                 f.chkSumByStaff.Checked = True
                 Assert.Equal({"佐藤", "鈴木", "山田"}, f.grdMain.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("タイトル").Value)))
                 Assert.Equal("8000|3000", Cell(f.grdMain, 1, "基本給") & "|" & Cell(f.grdMain, 1, "SI2"))

@@ -185,12 +185,20 @@ Public Class ScheduleTests
         Using t As New TestFolder()
             Seed(t)
             AddShift(t, 4, #12/16/2026#, 4, 10, 18)
+            AddShift(t, 1, #12/16/2026#, 1, 9, 12)
             flgHJ = True
             Dim h As New frmScheduleByHour With {.selectedSectionID = 1, .selectedSchedDate = #12/16/2026#}
             h.Show()
             Try
                 Assert.Equal("5", h.grdShift.Columns(1).HeaderText)
-                h.cmbSection.SelectedIndex = 1
+                ' 山田 given 20時, saved on leaving 本店: her 9-12 stays one row
+                Dim cell As New DataGridViewCellMouseEventArgs(20 - 5 + 1, 0, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Raise(h, "grdShift_CellMouseDown", cell)
+                Raise(h, "grdShift_CellMouseUp", cell)
+                Using Answer(Box(DialogResult.Yes))
+                    h.cmbSection.SelectedIndex = 1
+                End Using
+                Assert.Equal(2L, t.Scalar("SELECT COUNT(*) FROM data_Schedule WHERE StaffID = 1"))
                 ' 支店's day starts at 0時: 田中's 10-18 fills the columns of 10時 to 17時
                 Assert.Equal("0", h.grdShift.Columns(1).HeaderText)
                 Assert.Equal(New Boolean() {False, True, True, False}, New Integer() {9, 10, 17, 18}.Select(Function(hr) h.grdShift.Rows(0).Cells(1 + hr).Value.ToString <> "-1").ToArray())
