@@ -404,7 +404,7 @@ Partial Public Class Main
                         For i = 0 To j - 1
                             If dcStr(i) = "" Then
                             Else
-                                dr(dcStr(i)) = p.TokenStr(i)
+                                dr(dcStr(i)) = p.TokenStr(i).Replace("<br>", vbCrLf)
                             End If
                         Next i
                         dt.Rows.Add(dr)

@@ -305,7 +305,7 @@ Partial Public Class Main
                         tmpRow = dtIndata.NewRow()
                         For j = 0 To n - 1
                             If setCol(j) <> "" Then
-                                tmpRow(setCol(j)) = work1.TokenStr(j)
+                                tmpRow(setCol(j)) = work1.TokenStr(j).Replace("<br>", vbCrLf)
                             End If
 
                         Next

@@ -114,6 +114,7 @@ Public Class DataTests
             End Using
             Assert.Equal("本店", t.Scalar("SELECT SectionName FROM mst_Section WHERE SectionID = 2"))
             Assert.Equal("山田花子,佐藤次郎", t.Scalar("SELECT group_concat(StaffName) FROM (SELECT StaffName FROM mst_Staff WHERE SectionID = 2 ORDER BY InChildID)"))
+            Assert.Equal("a" & vbCrLf & "b", t.Scalar("SELECT memo FROM mst_Staff WHERE SectionID = 2 AND InChildID = 1"))
             Assert.Equal(t.Scalar("SELECT group_concat(recordTime || ':' || recordType) FROM (SELECT * FROM data_RecordTime WHERE StaffID = 1 ORDER BY recordTime)"),
                          t.Scalar("SELECT group_concat(r.recordTime || ':' || r.recordType) FROM (SELECT * FROM data_RecordTime ORDER BY recordTime) r JOIN mst_Staff s ON s.StaffID = r.StaffID WHERE s.SectionID = 2 AND s.InChildID = 1"))
             Assert.Equal(t.Scalar("SELECT holyday FROM data_Holyday WHERE SectionID = 1"), t.Scalar("SELECT group_concat(holyday) FROM data_Holyday WHERE SectionID = 2"))
