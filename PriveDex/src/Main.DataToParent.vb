@@ -333,8 +333,8 @@ Partial Public Class Main
                             f3.ProgressBar1.Value += 1
                             f3.Refresh()
                             ' Line breaks inside a value (CRLF, or a lone CR or LF) become <br>, so
-                            ' each record stays on one physical line. Every field is quoted and followed by a comma,
-                            ' including the last one.
+                            ' each record stays on one physical line. Every field is quoted and
+                            ' followed by a comma, including the last one.
                             t = t & """" & ds.Tables(0).Rows(r)(c).ToString().Replace(vbCrLf, "<br>").Replace(vbCr, "<br>").Replace(vbLf, "<br>") & ""","
                         Next
                         ' The CRLF is added by hand because Write writes none.

@@ -52,9 +52,8 @@ Partial Public Class frmMstStaff
                     tmpName = "holydayUpPat"
                 End If
                 Try
-                    ' The row is the edited cell's. Val keeps the
-                    ' leading number, so "12abc" stores 12; if reading the cell throws, 0 is
-                    ' stored.
+                    ' The row is the edited cell's. Val keeps the leading number, so "12abc"
+                    ' stores 12; if reading the cell throws, 0 is stored.
                     flgNum = Val(gridHolyday.Item("upPat", e.RowIndex).Value)
                 Catch ex As Exception
                     flgNum = "0"
