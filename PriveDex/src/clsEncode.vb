@@ -115,12 +115,11 @@ Public Class clsEncode
 
         'TripleDESオブジェクトの作成
         Dim des As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
-        '共有キーと初期化ベクタを生成する
+        '共有キーと初期化ベクタをdesKeyから取り出す
         'Key変数とIV変数は、暗号化と復号化で必ず同じでなければならない
         Dim key As Byte() = desKey.Key
         Dim iv As Byte() = desKey.IV
         Dim buf As Byte() = System.Text.Encoding.Unicode.GetBytes(val_strObj)
-        des = New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         'MemoryStreamオブジェクトの作成
         Dim ms As New System.IO.MemoryStream()
         'CryptoStreamオブジェクトの作成
@@ -145,12 +144,11 @@ Public Class clsEncode
 
         'TripleDESオブジェクトの作成
         Dim des As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
-        '共有キーと初期化ベクタを生成する
+        '共有キーと初期化ベクタをdesKeyから取り出す
         'Key変数とIV変数は、暗号化と復号化で必ず同じでなければならない
         Dim key As Byte() = desKey.Key
         Dim iv As Byte() = desKey.IV
         Dim buf As Byte() = Convert.FromBase64String(val_strObj)
-        des = New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         'MemoryStreamオブジェクトの作成
         Dim ms As New System.IO.MemoryStream()
         'CryptoStreamオブジェクトの作成
