@@ -421,8 +421,8 @@ Partial Public Class Main
                 Next l
 
                 ' After the records come blocks that each hold one entry per staff in record
-                ' order. Any failure in them silently ends this department's remaining blocks.
-                ' Rows already written are kept, and the next department still runs.
+                ' order. Any failure in them ends this department's remaining blocks with a
+                ' message. Rows already written are kept, and the next department still runs.
                 Try
                     For o = 0 To (intMax - 1)
                         strCmd = "UPDATE mst_Staff "
@@ -643,6 +643,7 @@ Partial Public Class Main
                         Next r
                     Next q
                 Catch ex As Exception
+                    MsgBox(SectionNames(nCnt) & "の従業員データの取り込みに失敗している可能性がありますので、「従業員マスタ」のところで設定を見直して下さい。")
                 End Try
 
                 objRead.Close()

@@ -226,6 +226,30 @@ Public Class MainJobsTests
         End Using
     End Sub
 
+    ' 旧データ取込 (behind the purchase check) reads each department's meibo.dat: a count, a
+    ' 140-line record per staff member, then blocks of one entry per staff member.
+    <Fact>
+    Public Sub AnOldStaffFileWhoseDayPatternsCannotBeReadKeepsTheStaffAndSaysSo()
+        Using t As New TestFolder()
+            Dim rec = Enumerable.Repeat("1", 140).ToArray
+            rec(1) = "7"
+            rec(15) = "2010" : rec(16) = "4" : rec(17) = "1"
+            rec(18) = "50" : rec(51) = "0"
+            ' its Windows name, as the import asks for it
+            File.WriteAllLines("c:\bssift\本店\meibo.dat", {"1"}.Concat(rec).Concat({"x"}), Text.Encoding.GetEncoding(932))
+            Dim seen As New List(Of String)
+            Using m As New Main
+                GetType(Main).GetField("SecIDs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(m, New Integer() {1})
+                GetType(Main).GetField("SectionNames", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(m, New String() {"本店"})
+                Using Answer(seen, Ok)
+                    m.GetType().GetMethod("getStaff", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m, Nothing)
+                End Using
+            End Using
+            Assert.Equal("1|2010/04/01|1975/01/01", t.Scalar("SELECT SectionID || '|' || incomeDate || '|' || BirthDay FROM mst_Staff WHERE StaffID = 7"))
+            Assert.Equal({"本店の従業員データの取り込みに失敗している可能性がありますので、「従業員マスタ」のところで設定を見直して下さい。"}, seen)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheClockButtonsLieInsideTheMainWindowOnceItIsUp()
         Using t As New TestFolder()
